@@ -1,0 +1,51 @@
+using System;
+using Inventor;
+using System.Runtime.InteropServices;
+using System.Windows.Forms;
+using Prj_Common;
+
+namespace Prj_Setup_Project
+{
+    public static class FileManager
+    { 
+        private static frm_file_management frm = null;
+
+        [DllImport("user32.dll", EntryPoint = "SetParent", SetLastError = true)]
+        private static extern IntPtr SetParent(IntPtr hWndChild, IntPtr hWndNewParent);
+
+        public static void oButton_OnExecute(Application app)
+        {
+            try
+            {
+                if (frm == null || frm.IsDisposed)
+                {
+                   var obj = Marshal2.GetActiveObject("Inventor.Application") as Application;
+
+                    var doc = obj.ActiveDocument;
+
+                    frm = new frm_file_management();
+
+                    frm.Show(new InventorMainFrame(obj.MainFrameHWND));
+                }
+
+                else
+                {
+                    frm.BringToFront();
+
+                    frm.Focus();
+                }
+            }
+            catch (Exception ex)
+            {
+
+                throw ex;
+            }
+        }
+
+        private static void frm_FormClosed(object sender, FormClosedEventArgs e)
+        {
+            frm = null;
+        }
+
+    }
+}

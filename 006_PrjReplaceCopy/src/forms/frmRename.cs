@@ -1,0 +1,966 @@
+using System;
+using System.Collections.Generic;
+using System.Drawing;
+using System.Reflection;
+using System.Windows.Forms;
+
+namespace Prj_ReplaceCopy.forms
+{
+    /// <summary>
+    /// From the InitializeFormLayout method is set the form layout
+    /// in second place, From the InitializecustomGridView method
+    /// is created the grid of DataGridView
+    /// </summary>
+    public partial class frmRename : Form
+    {
+        private DataGridView dataGridView1;
+        private DataGridView dataGridView2;
+        private PictureBox pictureBox;
+        private Button actionButton;
+        private Panel controlPanel;
+        private GroupBox groupBox_rename;
+        private Button Btn_rename;
+        private PictureBox pictureBox2;
+        private TextBox txtprefix;
+        private RadioButton rdbPrefix;
+        private TextBox txtconsecutive;
+        private RadioButton rdbConsecutive;
+        private Label label3;
+        private RadioButton rdbNone;
+        private GroupBox groupBox1;
+        private Button btnClose;
+        private Button btnRename_parts;
+        private Panel panel1;
+        private Label label5;
+        private Panel panel2;
+        private Label lblParts;
+        private PictureBox pictureBoxLoad;
+        private StatusStrip statusStrip1;
+        private ToolStripStatusLabel toolStripStatusLabel1;
+        private Panel panel3;
+        private Label label6;
+        private TextBox txtname_filter;
+        private Label label8;
+        private TextBox txtnameParent_assembly_filter;
+        private Label label7;
+        private TextBox txtPartNumber_assembly_filter;
+        private Panel panel4;
+        private Label label10;
+        private TextBox txtfilter_by_partnumber;
+        private Label label11;
+        private TextBox txtfilter_by_partName;
+        private TextBox txtRegularExpresion;
+        private ComboBox comboBox1;
+        private TextBox txtValue;
+        private Button btnAddregularExpression;
+        private TextBox txtQuantity;
+        private Label label9;
+        private Label label13;
+        private Label label12;
+        private ListView listview_regexpre;
+        private Button btnDeleteRowRegexp;
+        private Label label1;
+        private Panel pnlprefix;
+        private Panel pnlcustom;
+
+        /// <summary>
+        /// Initiate the layout to the form
+        /// </summary>
+        public frmRename()
+        {
+            InitializeComponent();
+            InitializeFormLayout();
+        }
+
+        private void InitializeFormLayout()
+        {
+
+            /// <summary>
+            /// This code initializes the main form layout, setting the title, 
+            /// size, and docking properties of controls to ensure proper 
+            /// alignment and responsiveness across different window sizes.
+            /// </summary>
+            // Set the title and size of the form
+            this.Text = "Rename assemblies and parts";
+            this.Size = new Size(1400, 800);
+
+            // Create a TableLayoutPanel to manage the form layout
+            TableLayoutPanel mainLayout = new TableLayoutPanel
+            {
+                Dock = DockStyle.Fill,
+                ColumnCount = 2,
+                RowCount = 2,
+                AutoSize = true
+            };
+            mainLayout.ColumnStyles.Add(new ColumnStyle(SizeType.Percent, 70)); // Left column takes 70% width
+            mainLayout.ColumnStyles.Add(new ColumnStyle(SizeType.Percent, 70)); // Right column takes 70% width
+            mainLayout.RowStyles.Add(new RowStyle(SizeType.Percent, 50));       // Upper row takes 50% height
+            mainLayout.RowStyles.Add(new RowStyle(SizeType.Percent, 50));       // Lower row takes 50% height
+            this.Controls.Add(mainLayout); // Add the TableLayoutPanel to the form
+
+            InitializeCustomDataGridView1(); // Initialize the first DataGridView
+
+            // Add the first DataGridView to the main layout
+            mainLayout.Controls.Add(dataGridView1, 0, 0);
+
+            // Create a panel for the image and button on the right side
+            Panel rightTopPanel = new Panel
+            {
+                Dock = DockStyle.Fill,
+                Padding = new Padding(10)
+            };
+
+            // Add a PictureBox to the right panel
+            pictureBox = new PictureBox
+            {
+                Dock = DockStyle.Top,
+                SizeMode = PictureBoxSizeMode.Zoom,
+                Height = 100,
+                Image = Image.FromFile(@"G:\Mi unidad\Projects\TOOLS\INVENTOR\code\sln_inventor_tools-2025\Prj_ReplaceCopy\Images\spinner2.gif")
+            };
+            rightTopPanel.Controls.Add(pictureBox);
+
+            // Add a Label to the right panel
+            Label imageDescriptionLabel = new Label
+            {
+                Text = "Image Description",
+                Dock = DockStyle.Top,
+                TextAlign = ContentAlignment.MiddleCenter,
+                Padding = new Padding(5)
+            };
+            rightTopPanel.Controls.Add(imageDescriptionLabel);
+
+            // Add a Button to the right panel
+            actionButton = new Button
+            {
+                Text = "Perform Action",
+                Dock = DockStyle.Top,
+                Height = 30
+            };
+            rightTopPanel.Controls.Add(actionButton);
+
+            mainLayout.Controls.Add(rightTopPanel, 1, 0); // Add the right top panel to the main layout
+
+            InitializeCustomDataGridView2(); // Initialize the second DataGridView
+            mainLayout.Controls.Add(dataGridView2, 0, 1); // Add the second DataGridView to the main layout
+
+            // Create a control panel for the right bottom
+            controlPanel = new Panel
+            {
+                Dock = DockStyle.Fill,
+                Padding = new Padding(10),
+                BackColor = Color.LightGray
+            };
+            mainLayout.Controls.Add(controlPanel, 1, 1); // Add the control panel to the main layout
+        }
+
+        /// <summary>
+        /// Creates a custom DataGridView object 
+        /// that contains several type elements as columns. 
+        /// </summary>
+        private void InitializeCustomDataGridView1()
+        {
+            dataGridView1 = new DataGridView
+            {
+                Dock = DockStyle.Fill,
+                ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.DisableResizing,
+                ColumnHeadersHeight = 30,
+                AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill,
+                EnableHeadersVisualStyles = false,
+                BackgroundColor = Color.FromArgb(239, 239, 239), // Slightly darker than 'RGB(255, 255, 255)'
+                BorderStyle = BorderStyle.None, // Eliminate the border to avoid duplication with 'RGB(199, 199, 199)'
+                GridColor = Color.FromArgb(204, 204, 204) // Grid line color
+            };
+
+            // Header style
+            dataGridView1.ColumnHeadersDefaultCellStyle = new DataGridViewCellStyle
+            {
+                BackColor = Color.FromArgb(210, 210, 210),
+                ForeColor = Color.Black,
+                Font = new Font("Segoe UI", 10F, FontStyle.Regular),
+                Alignment = DataGridViewContentAlignment.MiddleCenter
+            };
+
+            // Cell style
+            dataGridView1.DefaultCellStyle = new DataGridViewCellStyle
+            {
+                BackColor = Color.White,
+                ForeColor = Color.Black,
+                Font = new Font("Segoe UI", 10F, FontStyle.Regular),
+                SelectionBackColor = Color.FromArgb(196, 225, 255),
+                SelectionForeColor = Color.Black
+            };
+
+            // Create a button column for renaming
+            DataGridViewButtonColumn renameButtonColumn = new DataGridViewButtonColumn
+            {
+                HeaderText = "Rename",
+                Text = "Rename",
+                Visible = true,
+                Name = "btnRename",
+                UseColumnTextForButtonValue = true
+            };
+
+            DataGridViewCheckBoxColumn chk_EqualCNtoPN = new DataGridViewCheckBoxColumn
+            {
+                HeaderText = "Rename part Number as assembly name",
+                Width = (int)(dataGridView1.Width * 0.1), // 10% of the total width
+                Name = "EqualCNtoPN",
+                DataPropertyName = "EqualPartNumber"
+            };
+
+            DataGridViewTextBoxColumn clmnassembly_name = new DataGridViewTextBoxColumn
+            {
+                HeaderText = "Assembly",
+                Name = "AssemblyName",
+                DataPropertyName = "AssemblyName",
+                Visible = true,
+                Width = (int)(dataGridView1.Width * 0.15),
+                ReadOnly = true,
+                MaxInputLength = 30
+            };
+
+
+            DataGridViewTextBoxColumn clmnNewName = new DataGridViewTextBoxColumn
+            {
+                HeaderText = "New Name",
+                Name = "NewName",
+                Visible = true,
+                Width = (int)(dataGridView1.Width * 0.2),
+                ReadOnly = false,
+                MaxInputLength = 30
+            };
+
+            DataGridViewTextBoxColumn clmnIioComponentNumber = new DataGridViewTextBoxColumn
+            {
+                HeaderText = "Part Number",
+                Name = "ComponentNumber",
+                DataPropertyName = "ComponentNumber",
+                Visible = true,
+                Width = (int)(dataGridView1.Width * 0.15),
+                ReadOnly = true,
+                MaxInputLength = 30
+            };
+
+
+            DataGridViewTextBoxColumn clmnIioParentName = new DataGridViewTextBoxColumn
+            {
+                HeaderText = "Parent",
+                Name = "ParentName",
+                DataPropertyName = "ParentName",
+                Visible = true,
+                Width = (int)(dataGridView1.Width * 0.15),
+                ReadOnly = true,
+                MaxInputLength = 30
+            };
+
+            DataGridViewTextBoxColumn clmnIioFullfilename = new DataGridViewTextBoxColumn
+            {
+                HeaderText = "Location",
+                Name = "FullFileName",
+                DataPropertyName = "FullFileName",
+                Visible = true,
+                Width = (int)(dataGridView1.Width * 0.2),
+                ReadOnly = true,
+                MaxInputLength = 30
+            };
+
+            DataGridViewTextBoxColumn clmnIioId = new DataGridViewTextBoxColumn
+            {
+                Name = "AssemblyId",
+                HeaderText = "AssemblyId",
+                DataPropertyName = "AssemblyId",
+                Visible = false,
+                ReadOnly = true,
+                MaxInputLength = 30
+            };
+
+            DataGridViewTextBoxColumn clmnimage = new DataGridViewTextBoxColumn
+            {
+                HeaderText = "Image",
+                Name = "Image",
+                DataPropertyName = "image",
+                Visible = false,
+                ReadOnly = true,
+                MaxInputLength = 30
+            };
+
+            DataGridViewTextBoxColumn clmparentId = new DataGridViewTextBoxColumn
+            {
+                HeaderText = "ParentId",
+                Name = "ParentId",
+                DataPropertyName = "ParentId",
+                Visible = false,
+                ReadOnly = true,
+                MaxInputLength = 30
+            };
+            // Add columns to the DataGridView
+            dataGridView1.Columns.AddRange(
+                renameButtonColumn
+               , clmnassembly_name
+               , clmnNewName
+               , clmnIioComponentNumber
+               , clmnIioParentName
+               , clmnIioFullfilename
+               , clmnIioId
+               , clmnimage
+               , clmparentId);
+        }
+
+        /// <summary>
+        /// Creates a custom DataGridView object
+        ///  that contains several type elements as columns. 
+        /// </summary>
+        private void InitializeCustomDataGridView2()
+        {
+            dataGridView2 = new DataGridView
+            {
+                Dock = DockStyle.Fill,
+                ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.DisableResizing,
+                ColumnHeadersHeight = 30,
+                AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill,
+                EnableHeadersVisualStyles = false,
+                BackgroundColor = Color.FromArgb(239, 239, 239), // Slightly darker than 'RGB(255, 255, 255)'
+                BorderStyle = System.Windows.Forms.BorderStyle.None, // Eliminate the border to avoid duplication with 'RGB(199, 199, 199)'
+                GridColor = Color.FromArgb(204, 204, 204) // Grid line color
+            };
+
+            // Header style
+            dataGridView2.ColumnHeadersDefaultCellStyle = new DataGridViewCellStyle
+            {
+                BackColor = Color.FromArgb(210, 210, 210),
+                ForeColor = Color.Black,
+                Font = new Font("Segoe UI", 10F, FontStyle.Regular),
+                Alignment = DataGridViewContentAlignment.MiddleCenter
+            };
+
+            // Cell style
+            dataGridView2.DefaultCellStyle = new DataGridViewCellStyle
+            {
+                BackColor = Color.White,
+                ForeColor = Color.Black,
+                Font = new Font("Segoe UI", 10F, FontStyle.Regular),
+                SelectionBackColor = Color.FromArgb(196, 225, 255),
+                SelectionForeColor = Color.Black
+            };
+
+            DataGridViewCheckBoxColumn Rename_part = new DataGridViewCheckBoxColumn
+            {
+                HeaderText = "",
+                Width = (int)(dataGridView2.Width * 0.05), // 5% of the total width
+                Name = "",
+                DataPropertyName = "Rename",
+                HeaderCell =new Helpers.DatagridViewCheckBoxHeaderCell()
+            };
+
+            DataGridViewCheckBoxColumn chk_EqualCNtoPN = new DataGridViewCheckBoxColumn
+            {
+                HeaderText = "Rename part Number as part name",
+                Width = (int)(dataGridView2.Width * 0.1), // 10% of the total width
+                Name = "EqualCNtoPN",
+                DataPropertyName = "EqualPartNumber"
+            };
+
+            DataGridViewTextBoxColumn clm_partname = new DataGridViewTextBoxColumn
+            {
+                HeaderText = "Part",
+                Name = "PartName",
+                DataPropertyName = "PartName",
+                Visible = true,
+                Width = (int)(dataGridView2.Width * 0.15), // 15% of the total width
+                ReadOnly = true,
+                MaxInputLength = 30
+            };
+
+
+            DataGridViewTextBoxColumn clmn_partnewname = new DataGridViewTextBoxColumn
+            {
+                HeaderText = "New Name",
+                Name = "NewName",
+                Visible = true,
+                Width = (int)(dataGridView2.Width * 0.2),// 20% of the total width
+                ReadOnly = false,
+                MaxInputLength = 30
+            };
+
+            DataGridViewTextBoxColumn clmnIioComponentNumber = new DataGridViewTextBoxColumn
+            {
+                HeaderText = "Part Number",
+                Name = "ComponentNumber",
+                DataPropertyName = "ComponentNumber",
+                Visible = true,
+                Width = (int)(dataGridView2.Width * 0.15),// 15% of the total width
+                ReadOnly = true,
+                MaxInputLength = 30
+            };
+
+
+            DataGridViewTextBoxColumn clmnIioParentName = new DataGridViewTextBoxColumn
+            {
+                HeaderText = "Parent",
+                Name = "ParentName",
+                DataPropertyName = "ParentName",
+                Visible = true,
+                Width = (int)(dataGridView2.Width * 0.15),// 15% of the total width
+                ReadOnly = true,
+                MaxInputLength = 30
+            };
+
+            DataGridViewTextBoxColumn clmnIioFullfilename = new DataGridViewTextBoxColumn
+            {
+                HeaderText = "Location",
+                Name = "FullFileName",
+                DataPropertyName = "FullFileName",
+                Visible = true,
+                Width = (int)(dataGridView2.Width * 0.2),// 20% of the total width
+                ReadOnly = true,
+                MaxInputLength = 30
+            };
+
+            DataGridViewTextBoxColumn clmnIioId = new DataGridViewTextBoxColumn
+            {
+                Name = "PartId",
+                HeaderText = "PartId",
+                DataPropertyName = "PartId",
+                Visible = false,
+                ReadOnly = true,
+                MaxInputLength = 30
+            };
+
+            DataGridViewTextBoxColumn clmnimage = new DataGridViewTextBoxColumn
+            {
+                HeaderText = "Image",
+                Name = "Image",
+                DataPropertyName = "image",
+                Visible = false,
+                ReadOnly = true,
+                MaxInputLength = 30
+            };
+
+            DataGridViewTextBoxColumn clmparentId = new DataGridViewTextBoxColumn
+            {
+                HeaderText = "ParentId",
+                Name = "ParentId",
+                DataPropertyName = "ParentId",
+                Visible = false,
+                ReadOnly = true,
+                MaxInputLength = 30
+            };
+            // Add columns to the DataGridView
+            dataGridView2.Columns.AddRange( clm_partname
+                ,clmn_partnewname
+                ,clmnIioComponentNumber
+                ,clmnIioParentName
+                ,clmnIioFullfilename
+                , clmnIioId
+                , clmnimage
+                , clmparentId);
+        }
+
+
+        private void InitializeCumtomcontrolsRename()
+        {
+            groupBox_rename.Controls.Add(pnlcustom);
+            groupBox_rename.Controls.Add(pnlprefix);
+            groupBox_rename.Controls.Add(rdbNone);
+            groupBox_rename.Controls.Add(rdbConsecutive);
+            groupBox_rename.Controls.Add(rdbPrefix);
+            groupBox_rename.Location = new System.Drawing.Point(967, 470);
+            groupBox_rename.Margin = new System.Windows.Forms.Padding(3, 4, 3, 4);
+            groupBox_rename.Name = "groupBox1";
+            groupBox_rename.Padding = new System.Windows.Forms.Padding(3, 4, 3, 4);
+            groupBox_rename.Size = new System.Drawing.Size(358, 489);
+            groupBox_rename.TabIndex = 11;
+            groupBox_rename.TabStop = false;
+            groupBox_rename.Text = "Options to rename parts";
+            // 
+            // txtprefix
+            // 
+            txtprefix.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle;
+            txtprefix.Location = new Point(110, 10);
+            txtprefix.Margin = new Padding(3, 4, 3, 4);
+            txtprefix.Name = "txtprefix";
+            txtprefix.Size = new System.Drawing.Size(113, 27);
+            txtprefix.TabIndex = 9;
+            // 
+            // rdbPrefix
+            // 
+            rdbPrefix.AutoSize = true;
+            rdbPrefix.Location = new Point(97, 29);
+            rdbPrefix.Margin = new Padding(3, 4, 3, 4);
+            rdbPrefix.Name = "rdbPrefix";
+            rdbPrefix.Size = new System.Drawing.Size(103, 24);
+            rdbPrefix.TabIndex = 11;
+            rdbPrefix.TabStop = true;
+            rdbPrefix.Text = "With prefix";
+            rdbPrefix.UseVisualStyleBackColor = true;
+            // 
+            // txtconsecutive
+            // 
+            txtconsecutive.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle;
+            txtconsecutive.Location = new Point(307, 9);
+            txtconsecutive.Margin = new Padding(3, 4, 3, 4);
+            txtconsecutive.Name = "txtconsecutive";
+            txtconsecutive.Size = new System.Drawing.Size(39, 27);
+            txtconsecutive.TabIndex = 12;
+            txtconsecutive.TabStop = false;
+            // 
+            // rdbConsecutive
+            // 
+            rdbConsecutive.AutoSize = true;
+            rdbConsecutive.Location = new Point(200, 29);
+            rdbConsecutive.Margin = new Padding(3, 4, 3, 4);
+            rdbConsecutive.Name = "rdbConsecutive";
+            rdbConsecutive.Size = new System.Drawing.Size(157, 24);
+            rdbConsecutive.TabIndex = 12;
+            rdbConsecutive.TabStop = true;
+            rdbConsecutive.Text = "Build custom name";
+            rdbConsecutive.UseVisualStyleBackColor = true;
+            // 
+            // label3
+            // 
+            label3.AutoSize = true;
+            label3.Location = new Point(6, 11);
+            label3.Name = "label3";
+            label3.Size = new System.Drawing.Size(286, 20);
+            label3.TabIndex = 11;
+            label3.Text = "Number to start for the  numerical session";
+            // 
+            // rdbNone
+            // 
+            rdbNone.AutoSize = true;
+            rdbNone.Checked = true;
+            rdbNone.Location = new Point(24, 29);
+            rdbNone.Margin = new Padding(3, 4, 3, 4);
+            rdbNone.Name = "rdbNone";
+            rdbNone.Size = new System.Drawing.Size(66, 24);
+            rdbNone.TabIndex = 13;
+            rdbNone.TabStop = true;
+            rdbNone.Text = "None";
+            rdbNone.UseVisualStyleBackColor = true;
+            // 
+            // groupBox1
+            // 
+            groupBox1.Controls.Add(pnlcustom);
+            groupBox1.Controls.Add(pnlprefix);
+            groupBox1.Controls.Add(rdbNone);
+            groupBox1.Controls.Add(rdbConsecutive);
+            groupBox1.Controls.Add(rdbPrefix);
+            groupBox1.Location = new System.Drawing.Point(967, 470);
+            groupBox1.Margin = new System.Windows.Forms.Padding(3, 4, 3, 4);
+            groupBox1.Name = "groupBox1";
+            groupBox1.Padding = new System.Windows.Forms.Padding(3, 4, 3, 4);
+            groupBox1.Size = new System.Drawing.Size(358, 489);
+            groupBox1.TabIndex = 11;
+            groupBox1.TabStop = false;
+            groupBox1.Text = "Options to rename parts";
+            // 
+            // pnlcustom
+            // 
+            pnlcustom.Controls.Add(btnDeleteRowRegexp);
+            pnlcustom.Controls.Add(listview_regexpre);
+            pnlcustom.Controls.Add(label13);
+            pnlcustom.Controls.Add(label3);
+            pnlcustom.Controls.Add(txtRegularExpresion);
+            pnlcustom.Controls.Add(txtconsecutive);
+            pnlcustom.Controls.Add(txtQuantity);
+            pnlcustom.Controls.Add(label12);
+            pnlcustom.Controls.Add(btnAddregularExpression);
+            pnlcustom.Controls.Add(label9);
+            pnlcustom.Controls.Add(txtValue);
+            pnlcustom.Controls.Add(comboBox1);
+            pnlcustom.Location = new Point(6, 112);
+            pnlcustom.Margin = new Padding(3, 4, 3, 4);
+            pnlcustom.Name = "pnlcustom";
+            pnlcustom.Size = new System.Drawing.Size(350, 371);
+            pnlcustom.TabIndex = 37;
+            // 
+            // btnDeleteRowRegexp
+            // 
+            btnDeleteRowRegexp.Location = new Point(251, 111);
+            btnDeleteRowRegexp.Margin = new Padding(3, 4, 3, 4);
+            btnDeleteRowRegexp.Name = "btnDeleteRowRegexp";
+            btnDeleteRowRegexp.Size = new System.Drawing.Size(63, 29);
+            btnDeleteRowRegexp.TabIndex = 34;
+            btnDeleteRowRegexp.Text = "Delete";
+            btnDeleteRowRegexp.UseVisualStyleBackColor = true;
+            // 
+            // listview_regexpre
+            // 
+            listview_regexpre.FullRowSelect = true;
+            listview_regexpre.GridLines = true;
+            listview_regexpre.Location = new Point(3, 149);
+            listview_regexpre.Margin = new Padding(3, 4, 3, 4);
+            listview_regexpre.Name = "listview_regexpre";
+            listview_regexpre.Size = new System.Drawing.Size(343, 180);
+            listview_regexpre.TabIndex = 33;
+            listview_regexpre.UseCompatibleStateImageBehavior = false;
+            listview_regexpre.View = View.Details;
+            // 
+            // label13
+            // 
+            label13.AutoSize = true;
+            label13.Location = new Point(6, 116);
+            label13.Name = "label13";
+            label13.Size = new System.Drawing.Size(65, 20);
+            label13.TabIndex = 32;
+            label13.Text = "Quantity";
+            // 
+            // txtRegularExpresion
+            // 
+            txtRegularExpresion.BorderStyle = BorderStyle.FixedSingle;
+            txtRegularExpresion.Enabled = false;
+            txtRegularExpresion.Location = new Point(6, 337);
+            txtRegularExpresion.Margin = new Padding(3, 4, 3, 4);
+            txtRegularExpresion.Name = "txtRegularExpresion";
+            txtRegularExpresion.Size = new System.Drawing.Size(340, 27);
+            txtRegularExpresion.TabIndex = 17;
+            txtRegularExpresion.TabStop = false;
+            // 
+            // txtQuantity
+            // 
+            txtQuantity.BorderStyle = BorderStyle.FixedSingle;
+            txtQuantity.Location = new Point(110, 112);
+            txtQuantity.Margin = new Padding(3, 4, 3, 4);
+            txtQuantity.Name = "txtQuantity";
+            txtQuantity.Size = new System.Drawing.Size(51, 27);
+            txtQuantity.TabIndex = 29;
+            // 
+            // label12
+            // 
+            label12.AutoSize = true;
+            label12.Location = new Point(6, 78);
+            label12.Name = "label12";
+            label12.Size = new System.Drawing.Size(45, 20);
+            label12.TabIndex = 31;
+            label12.Text = "Value";
+            // 
+            // btnAddregularExpression
+            // 
+            btnAddregularExpression.Location = new Point(182, 112);
+            btnAddregularExpression.Margin = new Padding(3, 4, 3, 4);
+            btnAddregularExpression.Name = "btnAddregularExpression";
+            btnAddregularExpression.Size = new System.Drawing.Size(63, 29);
+            btnAddregularExpression.TabIndex = 28;
+            btnAddregularExpression.Text = "Add ";
+            btnAddregularExpression.UseVisualStyleBackColor = true;
+            // 
+            // label9
+            // 
+            label9.AutoSize = true;
+            label9.Location = new Point(6, 43);
+            label9.Name = "label9";
+            label9.Size = new System.Drawing.Size(40, 20);
+            label9.TabIndex = 30;
+            label9.Text = "Type";
+            // 
+            // txtValue
+            // 
+            txtValue.BorderStyle = BorderStyle.FixedSingle;
+            txtValue.Location = new Point(111, 76);
+            txtValue.Margin = new Padding(3, 4, 3, 4);
+            txtValue.Name = "txtValue";
+            txtValue.Size = new System.Drawing.Size(235, 27);
+            txtValue.TabIndex = 27;
+            // 
+            // comboBox1
+            // 
+            comboBox1.FormattingEnabled = true;
+            comboBox1.Items.AddRange(new object[] { "Number", "String", "Character" });
+            comboBox1.Location = new Point(111, 40);
+            comboBox1.Margin = new Padding(3, 4, 3, 4);
+            comboBox1.Name = "comboBox1";
+            comboBox1.Size = new System.Drawing.Size(235, 28);
+            comboBox1.TabIndex = 26;
+            // 
+            // pnlprefix
+            // 
+            pnlprefix.Controls.Add(label1);
+            pnlprefix.Controls.Add(txtprefix);
+            pnlprefix.Location = new Point(7, 61);
+            pnlprefix.Margin = new Padding(3, 4, 3, 4);
+            pnlprefix.Name = "pnlprefix";
+            pnlprefix.Size = new System.Drawing.Size(349, 43);
+            pnlprefix.TabIndex = 36;
+            // 
+            // label1
+            // 
+            label1.AutoSize = true;
+            label1.Location = new Point(23, 12);
+            label1.Name = "label1";
+            label1.Size = new System.Drawing.Size(46, 20);
+            label1.TabIndex = 35;
+            label1.Text = "Prefix";
+            // 
+            // btnClose
+            // 
+            btnClose.BackColor = Color.WhiteSmoke;
+            btnClose.Font = new System.Drawing.Font("Microsoft Sans Serif", 8.5F, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, 0);
+            btnClose.ForeColor = Color.FromArgb(45, 66, 91);
+            btnClose.Location = new Point(1149, 975);
+            btnClose.Margin = new Padding(3, 4, 3, 4);
+            btnClose.Name = "btnClose";
+            btnClose.Size = new System.Drawing.Size(170, 30);
+            btnClose.TabIndex = 13;
+            btnClose.Text = "Close";
+            btnClose.UseVisualStyleBackColor = false;
+            // 
+            // btnRename_parts
+            // 
+            btnRename_parts.BackColor = Color.WhiteSmoke;
+            btnRename_parts.Font = new System.Drawing.Font("Microsoft Sans Serif", 8.5F, FontStyle.Bold, GraphicsUnit.Point, 0);
+            btnRename_parts.ForeColor = Color.FromArgb(45, 66, 91);
+            btnRename_parts.Location = new Point(967, 975);
+            btnRename_parts.Margin = new Padding(3, 4, 3, 4);
+            btnRename_parts.Name = "btnRename_parts";
+            btnRename_parts.Size = new System.Drawing.Size(165, 30);
+            btnRename_parts.TabIndex = 17;
+            btnRename_parts.Text = "Rename parts";
+            btnRename_parts.UseVisualStyleBackColor = false;
+            // 
+            // panel1
+            // 
+            panel1.BackColor = Color.FromArgb(45, 66, 91);
+            panel1.Controls.Add(label5);
+            panel1.Location = new Point(12, 141);
+            panel1.Margin = new Padding(3, 4, 3, 4);
+            panel1.Name = "panel1";
+            panel1.Size = new System.Drawing.Size(945, 28);
+            panel1.TabIndex = 20;
+            // 
+            // label5
+            // 
+            label5.AutoSize = true;
+            label5.Dock = DockStyle.Fill;
+            label5.Font = new System.Drawing.Font("Microsoft Sans Serif", 10F, FontStyle.Bold, GraphicsUnit.Point, 0);
+            label5.ForeColor = Color.White;
+            label5.Location = new Point(0, 0);
+            label5.Name = "label5";
+            label5.Size = new System.Drawing.Size(106, 20);
+            label5.TabIndex = 0;
+            label5.Text = "Assemblies";
+            // 
+            // panel2
+            // 
+            panel2.BackColor = Color.FromArgb(45, 66, 91);
+            panel2.Controls.Add(lblParts);
+            panel2.Location = new Point(12, 484);
+            panel2.Margin = new Padding(3, 4, 3, 4);
+            panel2.Name = "panel2";
+            panel2.Size = new System.Drawing.Size(945, 28);
+            panel2.TabIndex = 21;
+            // 
+            // lblParts
+            // 
+            lblParts.AutoSize = true;
+            lblParts.Dock = DockStyle.Fill;
+            lblParts.Font = new System.Drawing.Font("Microsoft Sans Serif", 10F, FontStyle.Bold, GraphicsUnit.Point, 0);
+            lblParts.ForeColor = Color.White;
+            lblParts.Location = new Point(0, 0);
+            lblParts.Name = "lblParts";
+            lblParts.Size = new System.Drawing.Size(54, 20);
+            lblParts.TabIndex = 0;
+            lblParts.Text = "Parts";
+            // 
+            // pictureBoxLoad
+            // 
+            pictureBoxLoad.Image = Properties.Resources.loading2;
+            pictureBoxLoad.InitialImage = Properties.Resources.loading2;
+            pictureBoxLoad.Location = new Point(381, 327);
+            pictureBoxLoad.Margin = new Padding(3, 4, 3, 4);
+            pictureBoxLoad.Name = "pictureBoxLoad";
+            pictureBoxLoad.Size = new System.Drawing.Size(203, 79);
+            pictureBoxLoad.SizeMode = PictureBoxSizeMode.CenterImage;
+            pictureBoxLoad.TabIndex = 22;
+            pictureBoxLoad.TabStop = false;
+            // 
+            // pictureBox2
+            // 
+            pictureBox2.BorderStyle = BorderStyle.FixedSingle;
+            pictureBox2.Location = new Point(963, 141);
+            pictureBox2.Margin = new Padding(3, 4, 3, 4);
+            pictureBox2.Name = "pictureBox2";
+            pictureBox2.Size = new System.Drawing.Size(361, 335);
+            pictureBox2.TabIndex = 10;
+            pictureBox2.TabStop = false;
+            // 
+            // statusStrip1
+            // 
+            statusStrip1.ImageScalingSize = new System.Drawing.Size(20, 20);
+            statusStrip1.Items.AddRange(new ToolStripItem[] { toolStripStatusLabel1 });
+            statusStrip1.Location = new Point(0, 1033);
+            statusStrip1.Name = "statusStrip1";
+            statusStrip1.Size = new System.Drawing.Size(1337, 22);
+            statusStrip1.TabIndex = 23;
+            statusStrip1.Text = "statusStrip1";
+            // 
+            // toolStripStatusLabel1
+            // 
+            toolStripStatusLabel1.Name = "toolStripStatusLabel1";
+            toolStripStatusLabel1.Size = new System.Drawing.Size(0, 16);
+            // 
+            // panel3
+            // 
+            panel3.BorderStyle = BorderStyle.FixedSingle;
+            panel3.Controls.Add(label8);
+            panel3.Controls.Add(txtnameParent_assembly_filter);
+            panel3.Controls.Add(label7);
+            panel3.Controls.Add(txtPartNumber_assembly_filter);
+            panel3.Controls.Add(label6);
+            panel3.Controls.Add(txtname_filter);
+            panel3.Location = new Point(12, 170);
+            panel3.Margin = new Padding(3, 4, 3, 4);
+            panel3.Name = "panel3";
+            panel3.Size = new System.Drawing.Size(945, 306);
+            panel3.TabIndex = 24;
+            // 
+            // label8
+            // 
+            label8.AutoSize = true;
+            label8.Location = new Point(605, 8);
+            label8.Name = "label8";
+            label8.Size = new System.Drawing.Size(150, 20);
+            label8.TabIndex = 5;
+            label8.Text = "Filter by parent name";
+            // 
+            // txtnameParent_assembly_filter
+            // 
+            txtnameParent_assembly_filter.BorderStyle = BorderStyle.FixedSingle;
+            txtnameParent_assembly_filter.Location = new Point(761, 3);
+            txtnameParent_assembly_filter.Margin = new Padding(3, 4, 3, 4);
+            txtnameParent_assembly_filter.Name = "txtnameParent_assembly_filter";
+            txtnameParent_assembly_filter.Size = new System.Drawing.Size(179, 27);
+            txtnameParent_assembly_filter.TabIndex = 4;
+            // 
+            // label7
+            // 
+            label7.AutoSize = true;
+            label7.Location = new Point(285, 8);
+            label7.Name = "label7";
+            label7.Size = new System.Drawing.Size(148, 20);
+            label7.TabIndex = 3;
+            label7.Text = "Filter by part number";
+            // 
+            // txtPartNumber_assembly_filter
+            // 
+            txtPartNumber_assembly_filter.BorderStyle = BorderStyle.FixedSingle;
+            txtPartNumber_assembly_filter.Location = new Point(439, 3);
+            txtPartNumber_assembly_filter.Margin = new Padding(3, 4, 3, 4);
+            txtPartNumber_assembly_filter.Name = "txtPartNumber_assembly_filter";
+            txtPartNumber_assembly_filter.Size = new System.Drawing.Size(160, 27);
+            txtPartNumber_assembly_filter.TabIndex = 2;
+            // 
+            // label6
+            // 
+            label6.AutoSize = true;
+            label6.Location = new Point(5, 8);
+            label6.Name = "label6";
+            label6.Size = new System.Drawing.Size(103, 20);
+            label6.TabIndex = 1;
+            label6.Text = "Filter by name";
+            // 
+            // txtname_filter
+            // 
+            txtname_filter.BorderStyle = BorderStyle.FixedSingle;
+            txtname_filter.Location = new Point(114, 3);
+            txtname_filter.Margin = new Padding(3, 4, 3, 4);
+            txtname_filter.Name = "txtname_filter";
+            txtname_filter.Size = new System.Drawing.Size(165, 27);
+            txtname_filter.TabIndex = 0;
+            // 
+            // panel4
+            // 
+            panel4.BorderStyle = BorderStyle.FixedSingle;
+            panel4.Controls.Add(label10);
+            panel4.Controls.Add(txtfilter_by_partnumber);
+            panel4.Controls.Add(label11);
+            panel4.Controls.Add(txtfilter_by_partName);
+            panel4.Location = new Point(12, 513);
+            panel4.Margin = new Padding(3, 4, 3, 4);
+            panel4.Name = "panel4";
+            panel4.Size = new System.Drawing.Size(945, 457);
+            panel4.TabIndex = 25;
+            // 
+            // label10
+            // 
+            label10.AutoSize = true;
+            label10.Location = new Point(325, 12);
+            label10.Name = "label10";
+            label10.Size = new System.Drawing.Size(148, 20);
+            label10.TabIndex = 3;
+            label10.Text = "Filter by part number";
+            // 
+            // txtfilter_by_partnumber
+            // 
+            txtfilter_by_partnumber.BorderStyle = BorderStyle.FixedSingle;
+            txtfilter_by_partnumber.Location = new Point(479, 10);
+            txtfilter_by_partnumber.Margin = new Padding(3, 4, 3, 4);
+            txtfilter_by_partnumber.Name = "txtfilter_by_partnumber";
+            txtfilter_by_partnumber.Size = new System.Drawing.Size(179, 27);
+            txtfilter_by_partnumber.TabIndex = 2;
+            // 
+            // label11
+            // 
+            label11.AutoSize = true;
+            label11.Location = new Point(12, 10);
+            label11.Name = "label11";
+            label11.Size = new System.Drawing.Size(103, 20);
+            label11.TabIndex = 1;
+            label11.Text = "Filter by name";
+            // 
+            // txtfilter_by_partName
+            // 
+            txtfilter_by_partName.BorderStyle = BorderStyle.FixedSingle;
+            txtfilter_by_partName.Location = new Point(121, 10);
+            txtfilter_by_partName.Margin = new Padding(3, 4, 3, 4);
+            txtfilter_by_partName.Name = "txtfilter_by_partName";
+            txtfilter_by_partName.Size = new System.Drawing.Size(179, 27);
+            txtfilter_by_partName.TabIndex = 0;
+            // 
+            // frmRename
+            // 
+            AutoScaleDimensions = new System.Drawing.SizeF(8F, 20F);
+            AutoScaleMode = AutoScaleMode.Font;
+            BackColor = Color.White;
+            ClientSize = new System.Drawing.Size(1337, 1055);
+            Controls.Add(statusStrip1);
+            Controls.Add(pictureBoxLoad);
+            Controls.Add(dataGridView1);
+            Controls.Add(panel2);
+            Controls.Add(panel1);
+            Controls.Add(btnRename_parts);
+            Controls.Add(btnClose);
+            Controls.Add(groupBox1);
+            Controls.Add(pictureBox2);
+            Controls.Add(Btn_rename);
+            Controls.Add(panel3);
+            Controls.Add(panel4);
+            FormBorderStyle = FormBorderStyle.FixedSingle;
+            Margin = new Padding(3, 4, 3, 4);
+            MaximizeBox = false;
+            MinimizeBox = false;
+            Name = "frmReplaceCopy";
+            Text = "Rename part";
+            groupBox1.ResumeLayout(false);
+            groupBox1.PerformLayout();
+            pnlcustom.ResumeLayout(false);
+            pnlcustom.PerformLayout();
+            pnlprefix.ResumeLayout(false);
+            pnlprefix.PerformLayout();
+            panel1.ResumeLayout(false);
+            panel1.PerformLayout();
+            panel2.ResumeLayout(false);
+            panel2.PerformLayout();
+            ((System.ComponentModel.ISupportInitialize)pictureBoxLoad).EndInit();
+            ((System.ComponentModel.ISupportInitialize)pictureBox2).EndInit();
+            statusStrip1.ResumeLayout(false);
+            statusStrip1.PerformLayout();
+            panel3.ResumeLayout(false);
+            panel3.PerformLayout();
+            panel4.ResumeLayout(false);
+            panel4.PerformLayout();
+            ResumeLayout(false);
+            PerformLayout();
+        }
+    }
+}

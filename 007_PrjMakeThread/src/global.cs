@@ -1,0 +1,41 @@
+using System;
+using Prj_Common;
+
+namespace Prj_Make_Thread
+{
+    public static class Global
+    {
+        static Inventor.Application _app = Marshal2.GetActiveObject("Inventor.Application") as Inventor.Application;
+        public static Inventor.Application app
+        {
+            get
+            {
+                return _app;
+            }
+            set
+            {
+                _app = value;
+            }
+        }
+
+        public static Inventor.SoftwareVersion InventorVerion
+        {
+            get
+            {
+                return _app.SoftwareVersion;
+            }
+        }
+        public static string PathThread
+        {
+            get
+            {
+                //gives the major, minor, bugfix, and build version numbers ("major.minor.bugfix.build")
+                string[] values = InventorVerion.DisplayVersion.Split('.');
+                if (Convert.ToDouble(values[0].ToString()) <= 2024)
+                    return @"C:\Users\Public\Documents\Autodesk\Inventor " + values[0].ToString() + @"\Design Data\XLS\en-US\thread.xls";
+                else
+                    return @"C:\Users\Public\Documents\Autodesk\Inventor " + values[0].ToString() + @"\Design Data\XLS\en-US\thread.xlsx";
+            }
+        }
+    }
+}

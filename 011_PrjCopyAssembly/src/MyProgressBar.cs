@@ -1,0 +1,48 @@
+using System.Drawing;
+using System.Windows.Forms;
+
+namespace Prj_CopyAssembly
+{
+    public class MyProgressBar : Control
+    {
+        private decimal mValue;
+
+
+        public MyProgressBar():base()
+        {
+            this.SetStyle(ControlStyles.ResizeRedraw, true);
+            this.SetStyle(ControlStyles.Selectable, false);
+            this.Maximum = 100;
+            this.ForeColor = Color.FromArgb(45, 66, 91);
+            this.BackColor = Color.White;
+        }
+
+        public decimal Minimum { get; set; }
+
+        public decimal Maximum { get; set; }
+
+        public decimal Value
+        {
+            get
+            {
+                return this.mValue;
+            }
+
+            set
+            {
+                this.mValue = value;
+                this.Invalidate();
+            }
+        }
+
+        protected override void OnPaint(PaintEventArgs e)
+        {
+            RectangleF rect = new RectangleF(0, 0, (float)(this.Width * (this.Value - Minimum) / Maximum), this.Height);
+            using (SolidBrush brush = new SolidBrush(this.ForeColor))
+            {
+                e.Graphics.FillRectangle(brush, rect);
+            }
+            base.OnPaint(e);
+        }
+    }
+}
