@@ -48,7 +48,7 @@ namespace Prj_Common.Helpers
 
                 });
 
-                await RecurseFileDescriptors(oRefFileDescs, assembly, recordId, ProcessFileDescriptor);
+                await RecurseFileDescriptors(oRefFileDescs, assembly, recordId, (Func<FileDescriptor, AssemblyDocument, Guid, Guid, Task>)ProcessFileDescriptor);
 
 
                 return documentList;

@@ -5,7 +5,7 @@ using System.Windows.Forms;
 using Inventor;
 using GarvaVel.Dtos;
 using GarvaVel.Helpers;
-using Lorbelio_Common;
+using Prj_Common;
 
 namespace GarvaVel
 {
@@ -98,7 +98,7 @@ namespace GarvaVel
                             }
                         }
                     }
-                    Enum.TryParse(_config.Every.Unit, out Every _every);
+                    Enum.TryParse(_config.Every.Unit, out Helpers.Every _every);
 
                     double timeInMilliseconds = Helper.ConvertTime(_config.Every.Value, _every);
 

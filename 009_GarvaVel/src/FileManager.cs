@@ -3,6 +3,7 @@ using System.Collections.Generic;
 using System.IO;
 using Inventor;
 using GarvaVel.Helpers;
+using File = System.IO.File;
 
 namespace GarvaVel
 {
@@ -67,7 +68,7 @@ namespace GarvaVel
                     if (_config.RemoveFiles)
                     {
                         string[] files = await Helper.getlistFilesOfDocumentAsync(_document, _config.DocLocation, _config.Location);
-                        Enum.TryParse(_config.RemOldThan.Unit, out Every every);
+                        Enum.TryParse(_config.RemOldThan.Unit, out Helpers.Every every);
                         double timeToRemove = Helper.ConvertTime(_config.RemOldThan.Value, every);
 
                         DateTime timeNow = DateTime.Now;

@@ -11,7 +11,7 @@ Public Class ButtonCmdCopyPart
     Private _AddInSite As Inventor.ApplicationAddInSite
     Public Sub New(ByVal addInSite As Inventor.ApplicationAddInSite)
         MyBase.New(addInSite.Application)
-        addInSite = addInSite
+        _AddInSite = addInSite
     End Sub
     Public Property AddInSite As Inventor.ApplicationAddInSite
         Get

@@ -232,7 +232,7 @@ Namespace Prj_Inventor_Tools
         End Sub
 
 
-        Public Sub Deactivate()
+        Public Overrides Sub Deactivate()
 
             ' This method is called when the add-in is being deactivated.
 

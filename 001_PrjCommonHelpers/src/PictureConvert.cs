@@ -4,7 +4,7 @@ using System.Drawing.Imaging;
 using System.Runtime.InteropServices;
 using System.Threading.Tasks;
 
-namespace Prj_ReplaceCopy.Helpers
+namespace Prj_Common
 {
    
     public static class PictureConvert

@@ -1,15 +1,15 @@
 using System;
 using System.Windows.Forms;
 
-namespace Prj_Make_Thread.helpers
+namespace Prj_Common
 {
-    internal class WindowWrapper : IWin32Window
+    public class InventorMainFrame : IWin32Window
     {
         private readonly IntPtr _hwnd;
 
-        public WindowWrapper(IntPtr handle)
+        public InventorMainFrame(int handle)
         {
-            _hwnd = handle;
+            _hwnd = new IntPtr(handle);
         }
 
         public IntPtr Handle

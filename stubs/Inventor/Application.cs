@@ -1,0 +1,147 @@
+// Stand-in for the host's object model: the application, its add-in site, events and project manager.
+// It owns a real main window (MainWindow.cs) and registers itself as the running "Inventor.Application".
+using System;
+using System.Collections;
+using System.Collections.Generic;
+using System.Windows.Forms;
+
+namespace Inventor
+{
+    public class Application
+    {
+        public const string ProgId = "Inventor.Application";
+        private readonly MainWindow _mainWindow;
+        private bool _quitRaised;
+
+        public Application()
+        {
+            Documents = new Documents(this);
+            ApplicationEvents = new ApplicationEvents();
+            CommandManager = new CommandManager();
+            UserInterfaceManager = new UserInterfaceManager(this);
+            DesignProjectManager = new DesignProjectManager();
+            _mainWindow = new MainWindow(this);
+            MainFrameHWND = (int)_mainWindow.Handle;
+            _mainWindow.FormClosed += (s, e) => RaiseQuit();
+            // No COM running-object table under Mono: the process-wide slot stands for it.
+            AppDomain.CurrentDomain.SetData(ProgId, this);
+        }
+
+        public int MainFrameHWND { get; }
+        public Form MainWindow => _mainWindow;
+        public SoftwareVersion SoftwareVersion { get; } = new SoftwareVersion();
+        public Documents Documents { get; }
+        public Document ActiveDocument { get; private set; }
+        public ApplicationEvents ApplicationEvents { get; }
+        public CommandManager CommandManager { get; }
+        public UserInterfaceManager UserInterfaceManager { get; }
+        public DesignProjectManager DesignProjectManager { get; }
+
+        /// <summary>Closes the main window, which raises OnQuit.</summary>
+        public void Quit()
+        {
+            if (_mainWindow.Visible) _mainWindow.Close();
+            else RaiseQuit();
+        }
+
+        internal void Activate(Document document)
+        {
+            var context = new NameValueMap();
+            ApplicationEvents.RaiseActivateDocument(document, EventTimingEnum.kBefore, context);
+            ActiveDocument = document;
+            ApplicationEvents.RaiseActivateDocument(document, EventTimingEnum.kAfter, context);
+            _mainWindow.RefreshDocuments();
+        }
+
+        internal void Closed(Document document)
+        {
+            if (ActiveDocument == document)
+            {
+                ActiveDocument = null;
+                Document next = null;
+                foreach (Document d in Documents) if (d.Visible) next = d;
+                if (next != null) Activate(next);
+            }
+            _mainWindow.RefreshDocuments();
+        }
+
+        internal void RefreshRibbon() => _mainWindow.RefreshButtons();
+
+        private void RaiseQuit()
+        {
+            if (_quitRaised) return;
+            _quitRaised = true;
+            ApplicationEvents.RaiseQuit();
+            if (AppDomain.CurrentDomain.GetData(ProgId) == this) AppDomain.CurrentDomain.SetData(ProgId, null);
+        }
+    }
+
+    public class ApplicationAddInSite
+    {
+        public ApplicationAddInSite(Application application) { Application = application; }
+        public Application Application { get; }
+    }
+
+    public interface ApplicationAddInServer
+    {
+        void Activate(ApplicationAddInSite AddInSiteObject, bool FirstTime);
+        void Deactivate();
+        void ExecuteCommand(int CommandID);
+        object Automation { get; }
+    }
+
+    public class SoftwareVersion
+    {
+        public string DisplayVersion { get; } = "2026.0";
+        public int Major { get; } = 30;
+    }
+
+    public delegate void ApplicationEventsSink_OnQuitEventHandler(EventTimingEnum BeforeOrAfter, NameValueMap Context, out HandlingCodeEnum HandlingCode);
+    public delegate void ApplicationEventsSink_OnActivateDocumentEventHandler(Document DocumentObject, EventTimingEnum BeforeOrAfter, NameValueMap Context, out HandlingCodeEnum HandlingCode);
+
+    public class ApplicationEvents
+    {
+        public event ApplicationEventsSink_OnQuitEventHandler OnQuit;
+        public event ApplicationEventsSink_OnActivateDocumentEventHandler OnActivateDocument;
+
+        internal void RaiseQuit()
+        {
+            foreach (ApplicationEventsSink_OnQuitEventHandler handler in OnQuit?.GetInvocationList() ?? new Delegate[0])
+                Guard(() => handler(EventTimingEnum.kBefore, new NameValueMap(), out _));
+        }
+
+        internal void RaiseActivateDocument(Document document, EventTimingEnum timing, NameValueMap context)
+        {
+            foreach (ApplicationEventsSink_OnActivateDocumentEventHandler handler in OnActivateDocument?.GetInvocationList() ?? new Delegate[0])
+                Guard(() => handler(document, timing, context, out _));
+        }
+
+        // An add-in's failing handler is reported and does not stop the host, as COM events do.
+        private static void Guard(Action raise)
+        {
+            try { raise(); }
+            catch (Exception ex) { Console.Error.WriteLine("Event handler failed: " + ex); }
+        }
+    }
+
+    public class NameValueMap : IEnumerable
+    {
+        private readonly List<KeyValuePair<string, object>> _items = new List<KeyValuePair<string, object>>();
+        public int Count => _items.Count;
+        public void Add(string Name, object Value) => _items.Add(new KeyValuePair<string, object>(Name, Value));
+        public dynamic get_Value(string Name) => _items.Find(i => i.Key == Name).Value;
+        public string get_Name(int Index) => _items[Index - 1].Key;
+        public IEnumerator GetEnumerator() => _items.GetEnumerator();
+    }
+
+    public class DesignProjectManager
+    {
+        public DesignProject ActiveDesignProject { get; } = new DesignProject();
+    }
+
+    public class DesignProject
+    {
+        public string FullFileName { get; internal set; } = "";
+        public string WorkspacePath { get; internal set; } = Environment.CurrentDirectory;
+    }
+}

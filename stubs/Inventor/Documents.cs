@@ -1,0 +1,258 @@
+// Stand-in for the host's object model: documents in memory and on disk. A document file holds the
+// stand-in's own JSON text: { "DocumentType": "kPartDocumentObject", "InternalName": "{...}",
+// "PropertySets": { "Design Tracking Properties": { "Part Number": "P-1" } },
+// "References": [ "relative\\path.ipt" ] }. Later members of a document read further keys of it.
+using System;
+using System.Collections;
+using System.Collections.Generic;
+using System.IO;
+using System.Linq;
+using Newtonsoft.Json;
+using Newtonsoft.Json.Linq;
+
+namespace Inventor
+{
+    public class Documents : IEnumerable
+    {
+        private readonly Application _application;
+        private readonly List<Document> _items = new List<Document>();
+        internal Documents(Application application) { _application = application; }
+
+        public int Count => _items.Count;
+        public Document this[int Index] => _items[Index - 1];
+        public IEnumerator GetEnumerator() => _items.ToList().GetEnumerator();
+
+        /// <summary>An open document by its full file name; throws when none is open under it.</summary>
+        public Document get_ItemByName(string FullDocumentName) =>
+            Find(FullDocumentName) ?? throw new ArgumentException("The document is not open: " + FullDocumentName);
+
+        /// <summary>Opens a document with the documents it references; a visible one becomes active.</summary>
+        public Document Open(string FullDocumentName, bool OpenVisible = true)
+        {
+            var document = Find(FullDocumentName) ?? Load(Document.Normalize(FullDocumentName));
+            if (OpenVisible)
+            {
+                document.Visible = true;
+                _application.Activate(document);
+            }
+            return document;
+        }
+
+        internal Document Find(string fullFileName)
+        {
+            var path = Document.Normalize(fullFileName);
+            return _items.Find(d => string.Equals(d.FullFileName, path, StringComparison.OrdinalIgnoreCase));
+        }
+
+        private Document Load(string path)
+        {
+            if (!System.IO.File.Exists(path)) throw new FileNotFoundException("Cannot open the document.", path);
+            var document = Document.Create(_application, path, Document.Read(path));
+            _items.Add(document);
+            foreach (var reference in document.ReferencePaths)
+                if (System.IO.File.Exists(reference) && Find(reference) == null) Load(reference);
+            return document;
+        }
+
+        internal void Remove(Document document) => _items.Remove(document);
+    }
+
+    public class Document
+    {
+        protected readonly Application _application;
+        internal JObject Data;
+
+        internal Document(Application application, string fullFileName, JObject data)
+        {
+            _application = application;
+            FullFileName = fullFileName;
+            Data = data;
+            if (Data["InternalName"] == null) Data["InternalName"] = Guid.NewGuid().ToString("B");
+            PropertySets = new PropertySets(this);
+        }
+
+        internal static Document Create(Application application, string path, JObject data)
+        {
+            var type = TypeOf(path, data);
+            data["DocumentType"] = type.ToString();
+            switch (type)
+            {
+                case DocumentTypeEnum.kPartDocumentObject: return new PartDocument(application, path, data);
+                case DocumentTypeEnum.kAssemblyDocumentObject: return new AssemblyDocument(application, path, data);
+                case DocumentTypeEnum.kDrawingDocumentObject: return new DrawingDocument(application, path, data);
+                case DocumentTypeEnum.kPresentationDocumentObject: return new PresentationDocument(application, path, data);
+                default: return new Document(application, path, data);
+            }
+        }
+
+        internal static string Normalize(string path) => Path.GetFullPath(path.Replace('\\', Path.DirectorySeparatorChar));
+
+        internal static JObject Read(string path)
+        {
+            var text = System.IO.File.ReadAllText(path);
+            return string.IsNullOrWhiteSpace(text) ? new JObject() : JObject.Parse(text);
+        }
+
+        internal static DocumentTypeEnum TypeOf(string path, JObject data)
+        {
+            if (Enum.TryParse((string)data?["DocumentType"], out DocumentTypeEnum stored)) return stored;
+            switch (Path.GetExtension(path).ToLowerInvariant())
+            {
+                case ".ipt": return DocumentTypeEnum.kPartDocumentObject;
+                case ".iam": return DocumentTypeEnum.kAssemblyDocumentObject;
+                case ".idw": case ".dwg": return DocumentTypeEnum.kDrawingDocumentObject;
+                case ".ipn": return DocumentTypeEnum.kPresentationDocumentObject;
+                default: return DocumentTypeEnum.kUnknownDocumentObject;
+            }
+        }
+
+        public string FullFileName { get; private set; }
+        public string DisplayName => Path.GetFileName(FullFileName);
+        public string InternalName => (string)Data["InternalName"];
+        public DocumentTypeEnum DocumentType => TypeOf(FullFileName, Data);
+        public PropertySets PropertySets { get; }
+        public File File => new File(_application, FullFileName);
+        public bool Visible { get; internal set; }
+        public bool Dirty { get; set; }
+        public stdole.IPictureDisp Thumbnail => null;
+
+        /// <summary>The full paths this document references, resolved against its own folder.</summary>
+        internal IEnumerable<string> ReferencePaths =>
+            (Data["References"] as JArray ?? new JArray()).Select(r => Normalize(Path.Combine(Path.GetDirectoryName(FullFileName), (string)r)))
+            .Distinct(StringComparer.OrdinalIgnoreCase);
+
+        public void Activate() => _application.Activate(this);
+        public void Update() { }
+        public void Update2(bool AcceptErrorsAndContinue = false) { }
+
+        public void Save() => Write(FullFileName);
+
+        public void Save2(bool SaveDependents = true, object DocumentsToSave = null)
+        {
+            Save();
+            if (!SaveDependents) return;
+            foreach (var path in ReferencePaths)
+            {
+                var dependent = _application.Documents.Find(path);
+                if (dependent != null && dependent.Dirty) dependent.Save2(true);
+            }
+        }
+
+        /// <summary>Writes the document under a new name; without SaveCopyAs it becomes that file.</summary>
+        public void SaveAs(string FileName, bool SaveCopyAs)
+        {
+            var path = Normalize(FileName);
+            var oldFolder = Path.GetDirectoryName(FullFileName);
+            var newFolder = Path.GetDirectoryName(path);
+            var saved = (JObject)Data.DeepClone();
+            // References stay pointed at the same files from the new folder.
+            if (saved["References"] is JArray references)
+                saved["References"] = new JArray(references.Select(r => Relative(newFolder, Path.Combine(oldFolder, (string)r))));
+            if (SaveCopyAs) { saved["InternalName"] = Guid.NewGuid().ToString("B"); WriteData(path, saved); return; }
+            Data = saved;
+            FullFileName = path;
+            Write(path);
+        }
+
+        public void SaveAs2(string FileName, bool SaveCopyAs, object Options = null) => SaveAs(FileName, SaveCopyAs);
+
+        public void Close(bool SkipSave = false)
+        {
+            _application.Documents.Remove(this);
+            _application.Closed(this);
+        }
+
+        private void Write(string path)
+        {
+            WriteData(path, Data);
+            Dirty = false;
+        }
+
+        private static void WriteData(string path, JObject data)
+        {
+            Directory.CreateDirectory(Path.GetDirectoryName(path));
+            System.IO.File.WriteAllText(path, data.ToString(Formatting.Indented));
+        }
+
+        internal static string Relative(string folder, string path)
+        {
+            var from = new Uri(Normalize(folder).TrimEnd(Path.DirectorySeparatorChar) + Path.DirectorySeparatorChar);
+            return Uri.UnescapeDataString(from.MakeRelativeUri(new Uri(Normalize(path))).ToString()).Replace('/', Path.DirectorySeparatorChar);
+        }
+    }
+
+    public class PartDocument : Document
+    {
+        internal PartDocument(Application application, string path, JObject data) : base(application, path, data) { }
+    }
+
+    public class AssemblyDocument : Document
+    {
+        internal AssemblyDocument(Application application, string path, JObject data) : base(application, path, data) { }
+    }
+
+    public class DrawingDocument : Document
+    {
+        internal DrawingDocument(Application application, string path, JObject data) : base(application, path, data) { }
+    }
+
+    public class PresentationDocument : Document
+    {
+        internal PresentationDocument(Application application, string path, JObject data) : base(application, path, data) { }
+    }
+
+    /// <summary>A file on disk and the files it references, whether or not it is open.</summary>
+    public class File
+    {
+        private readonly Application _application;
+        internal File(Application application, string fullFileName) { _application = application; FullFileName = fullFileName; }
+
+        public string FullFileName { get; }
+
+        public FileDescriptorsEnumerator ReferencedFileDescriptors
+        {
+            get
+            {
+                var document = _application.Documents.Find(FullFileName);
+                var data = document?.Data ?? (System.IO.File.Exists(FullFileName) ? Document.Read(FullFileName) : new JObject());
+                var holder = document ?? new Document(_application, FullFileName, data);
+                return new FileDescriptorsEnumerator(holder.ReferencePaths.Select(p => new FileDescriptor(_application, p)).ToList());
+            }
+        }
+    }
+
+    public class FileDescriptorsEnumerator : IEnumerable
+    {
+        private readonly List<FileDescriptor> _items;
+        internal FileDescriptorsEnumerator(List<FileDescriptor> items) { _items = items; }
+        public int Count => _items.Count;
+        public FileDescriptor this[int Index] => _items[Index - 1];
+        public IEnumerator GetEnumerator() => _items.GetEnumerator();
+    }
+
+    public class FileDescriptor
+    {
+        private readonly Application _application;
+        internal FileDescriptor(Application application, string fullFileName) { _application = application; FullFileName = fullFileName; }
+
+        public string FullFileName { get; }
+        public bool ReferenceMissing => !System.IO.File.Exists(FullFileName);
+        public bool ReferenceDisabled => false;
+        public File ReferencedFile => ReferenceMissing ? null : new File(_application, FullFileName);
+
+        public FileTypeEnum ReferencedFileType
+        {
+            get
+            {
+                switch (Document.TypeOf(FullFileName, null))
+                {
+                    case DocumentTypeEnum.kPartDocumentObject: return FileTypeEnum.kPartFileType;
+                    case DocumentTypeEnum.kAssemblyDocumentObject: return FileTypeEnum.kAssemblyFileType;
+                    case DocumentTypeEnum.kDrawingDocumentObject: return FileTypeEnum.kDrawingFileType;
+                    case DocumentTypeEnum.kPresentationDocumentObject: return FileTypeEnum.kPresentationFileType;
+                    default: return FileTypeEnum.kUnknownFileType;
+                }
+            }
+        }
+    }
+}

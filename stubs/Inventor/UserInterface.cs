@@ -1,0 +1,182 @@
+// Stand-in for the host's object model: command definitions and the ribbon the main window shows.
+using System;
+using System.Collections;
+using System.Collections.Generic;
+
+namespace Inventor
+{
+    public class CommandManager
+    {
+        public ControlDefinitions ControlDefinitions { get; } = new ControlDefinitions();
+    }
+
+    public class ControlDefinitions : IEnumerable
+    {
+        private readonly List<ButtonDefinition> _items = new List<ButtonDefinition>();
+        public int Count => _items.Count;
+        public ButtonDefinition this[object Index] =>
+            Index is int i ? _items[i - 1] : _items.Find(b => b.InternalName == (string)Index) ?? throw new ArgumentException("No control definition " + Index);
+
+        public ButtonDefinition AddButtonDefinition(string DisplayName, string InternalName, CommandTypesEnum Classification,
+            object ClientId = null, string DescriptionText = "", string ToolTipText = "", object StandardIcon = null,
+            object LargeIcon = null, ButtonDisplayEnum ButtonDisplay = ButtonDisplayEnum.kDisplayTextInLearningMode)
+        {
+            if (_items.Exists(b => b.InternalName == InternalName))
+                throw new ArgumentException("A control definition named " + InternalName + " already exists.");
+            var definition = new ButtonDefinition
+            {
+                DisplayName = DisplayName, InternalName = InternalName, Classification = Classification,
+                ClientId = ClientId as string, DescriptionText = DescriptionText, ToolTipText = ToolTipText,
+                StandardIcon = StandardIcon, LargeIcon = LargeIcon, ButtonDisplay = ButtonDisplay
+            };
+            _items.Add(definition);
+            return definition;
+        }
+
+        public IEnumerator GetEnumerator() => _items.GetEnumerator();
+    }
+
+    public delegate void ButtonDefinitionSink_OnExecuteEventHandler(NameValueMap Context);
+
+    public class ButtonDefinition
+    {
+        public string DisplayName { get; set; }
+        public string InternalName { get; internal set; }
+        public CommandTypesEnum Classification { get; internal set; }
+        public string ClientId { get; internal set; }
+        public string DescriptionText { get; set; }
+        public string ToolTipText { get; set; }
+        public object StandardIcon { get; set; }
+        public object LargeIcon { get; set; }
+        public ButtonDisplayEnum ButtonDisplay { get; set; }
+        public bool Enabled { get; set; } = true;
+
+        public event ButtonDefinitionSink_OnExecuteEventHandler OnExecute;
+
+        /// <summary>Runs the command as a click on its control does.</summary>
+        public void Execute()
+        {
+            if (Enabled) OnExecute?.Invoke(new NameValueMap());
+        }
+    }
+
+    public class UserInterfaceManager
+    {
+        internal UserInterfaceManager(Application application) { Ribbons = new Ribbons(application); }
+        public Ribbons Ribbons { get; }
+        public UserInterfaceEvents UserInterfaceEvents { get; } = new UserInterfaceEvents();
+    }
+
+    public delegate void UserInterfaceEventsSink_OnResetRibbonInterfaceEventHandler(NameValueMap Context);
+
+    public class UserInterfaceEvents
+    {
+        public event UserInterfaceEventsSink_OnResetRibbonInterfaceEventHandler OnResetRibbonInterface;
+    }
+
+    /// <summary>The ribbons by environment: ZeroDoc, Part, Assembly, Drawing, Presentation.</summary>
+    public class Ribbons : IEnumerable
+    {
+        private readonly List<Ribbon> _items = new List<Ribbon>();
+        internal Ribbons(Application application)
+        {
+            foreach (var name in new[] { "ZeroDoc", "Part", "Assembly", "Drawing", "Presentation" })
+                _items.Add(new Ribbon(application, name));
+        }
+        public int Count => _items.Count;
+        public Ribbon this[object Index] =>
+            Index is int i ? _items[i - 1] : _items.Find(r => r.InternalName == (string)Index) ?? throw new ArgumentException("No ribbon " + Index);
+        public IEnumerator GetEnumerator() => _items.GetEnumerator();
+    }
+
+    public class Ribbon
+    {
+        internal Ribbon(Application application, string name) { InternalName = name; RibbonTabs = new RibbonTabs(application); }
+        public string InternalName { get; }
+        public RibbonTabs RibbonTabs { get; }
+    }
+
+    public class RibbonTabs : IEnumerable
+    {
+        private readonly Application _application;
+        private readonly List<RibbonTab> _items = new List<RibbonTab>();
+        internal RibbonTabs(Application application) { _application = application; }
+        public int Count => _items.Count;
+        public RibbonTab this[object Index] =>
+            Index is int i ? _items[i - 1] : _items.Find(t => t.InternalName == (string)Index) ?? throw new ArgumentException("No tab " + Index);
+
+        public RibbonTab Add(string DisplayName, string InternalName, string ClientId, string TargetTabInternalName = "", bool InsertBeforeTargetTab = false, bool Contextual = false)
+        {
+            var tab = new RibbonTab(_application) { DisplayName = DisplayName, InternalName = InternalName, ClientId = ClientId };
+            _items.Add(tab);
+            return tab;
+        }
+
+        public IEnumerator GetEnumerator() => _items.GetEnumerator();
+    }
+
+    public class RibbonTab
+    {
+        internal RibbonTab(Application application) { RibbonPanels = new RibbonPanels(application); }
+        public string DisplayName { get; internal set; }
+        public string InternalName { get; internal set; }
+        public string ClientId { get; internal set; }
+        public RibbonPanels RibbonPanels { get; }
+    }
+
+    public class RibbonPanels : IEnumerable
+    {
+        private readonly Application _application;
+        private readonly List<RibbonPanel> _items = new List<RibbonPanel>();
+        internal RibbonPanels(Application application) { _application = application; }
+        public int Count => _items.Count;
+        public RibbonPanel this[object Index] =>
+            Index is int i ? _items[i - 1] : _items.Find(p => p.InternalName == (string)Index) ?? throw new ArgumentException("No panel " + Index);
+
+        public RibbonPanel Add(string DisplayName, string InternalName, string ClientId, string TargetPanelInternalName = "", bool InsertBeforeTargetPanel = false)
+        {
+            var panel = new RibbonPanel(_application) { DisplayName = DisplayName, InternalName = InternalName, ClientId = ClientId };
+            _items.Add(panel);
+            return panel;
+        }
+
+        public IEnumerator GetEnumerator() => _items.GetEnumerator();
+    }
+
+    public class RibbonPanel
+    {
+        internal RibbonPanel(Application application) { CommandControls = new CommandControls(application); }
+        public string DisplayName { get; internal set; }
+        public string InternalName { get; internal set; }
+        public string ClientId { get; internal set; }
+        public CommandControls CommandControls { get; }
+    }
+
+    public class CommandControls : IEnumerable
+    {
+        private readonly Application _application;
+        private readonly List<CommandControl> _items = new List<CommandControl>();
+        internal CommandControls(Application application) { _application = application; }
+        public int Count => _items.Count;
+        public CommandControl this[object Index] =>
+            Index is int i ? _items[i - 1] : _items.Find(c => c.InternalName == (string)Index) ?? throw new ArgumentException("No control " + Index);
+
+        public CommandControl AddButton(ButtonDefinition ButtonDefinition, bool UseLargeIcon = false, bool ShowText = true, string TargetControlInternalName = "", bool InsertBeforeTargetControl = false)
+        {
+            var control = new CommandControl { ControlDefinition = ButtonDefinition, UseLargeIcon = UseLargeIcon, ShowText = ShowText };
+            _items.Add(control);
+            _application.RefreshRibbon();
+            return control;
+        }
+
+        public IEnumerator GetEnumerator() => _items.GetEnumerator();
+    }
+
+    public class CommandControl
+    {
+        public ButtonDefinition ControlDefinition { get; internal set; }
+        public string InternalName => ControlDefinition.InternalName;
+        public bool UseLargeIcon { get; internal set; }
+        public bool ShowText { get; internal set; }
+    }
+}

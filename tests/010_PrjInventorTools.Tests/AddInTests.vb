@@ -1,0 +1,68 @@
+Imports Inventor
+Imports TestSupport
+Imports Xunit
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>The add-in as the host loads it: its ribbon, the licence gate, About and activation.</summary>
+Public Class AddInTests
+    Private Const Prefix As String = "Autodesk.ADN.Prj_Inventor_Tools."
+    Private Shared ReadOnly App As Inventor.Application = Start()
+
+    Private Shared Function Start() As Inventor.Application
+        ' The update check asks this machine, never the server the code names.
+        Using key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("SOFTWARE\ValneRo\InventorTools")
+            key.SetValue("UpdateApiBase", "http://127.0.0.1:5080")
+        End Using
+        Dim application As New Inventor.Application()
+        InventorHost.Program.LoadAddIns(application, AppDomain.CurrentDomain.BaseDirectory)
+        Return application
+    End Function
+
+    Private Shared Function Click(button As String, ParamArray steps() As Action(Of Form)) As List(Of String)
+        Return Dialogs.Answer(Sub() App.CommandManager.ControlDefinitions(Prefix & button).Execute(), steps)
+    End Function
+
+    <Fact>
+    Public Sub LoadsAndBuildsItsRibbon()
+        Dim panel = App.UserInterfaceManager.Ribbons("Part").RibbonTabs(Prefix & "TabPart").RibbonPanels(Prefix & "PartTools")
+        Dim names = panel.CommandControls.Cast(Of CommandControl)().Select(Function(c) c.InternalName).ToList()
+        Assert.Equal({Prefix & "ButtonCmdAutoSave", Prefix & "ButtonCmdTest", Prefix & "ButtonActivateLicense", Prefix & "ButtonCmdAbout"}, names)
+        Dim about = App.CommandManager.ControlDefinitions(Prefix & "ButtonCmdAbout")
+        Assert.Equal("{0898AB19-300D-410A-BE23-E5BC329B8635}", about.ClientId.ToUpperInvariant())
+        Assert.NotNull(about.LargeIcon)
+        Dim shown = App.MainWindow.Controls.Cast(Of Control)().SelectMany(Function(c) c.Controls.OfType(Of Button)()).Select(Function(b) b.Text)
+        Assert.Equal({"Auto" & vbCrLf & "Save", "test move", "Activate" & vbCrLf & "License", "About"}, shown)
+    End Sub
+
+    <Fact>
+    Public Sub ToolButtonIsRefusedWithoutLicence()
+        For Each button In {"ButtonCmdAutoSave", "ButtonCmdTest"}
+            Dim texts = Click(button)
+            Assert.Contains("license is invalid or expired", Assert.Single(texts), StringComparison.OrdinalIgnoreCase)
+        Next
+        Assert.Empty(System.Windows.Forms.Application.OpenForms.OfType(Of GarvaVel.FrmConfig)())
+    End Sub
+
+    <Fact>
+    Public Sub AboutShowsTheHostVersion()
+        Dim texts = Click("ButtonCmdAbout")
+        Assert.Contains("Inventor: " & App.SoftwareVersion.DisplayVersion, Assert.Single(texts))
+    End Sub
+
+    <Fact>
+    Public Sub ActivationAsksForAKeyAndRefusesATypedOne()
+        Dim texts = Click("ButtonActivateLicense",
+                          Sub(dialog) Dialogs.Find(Of Button)(dialog, "btnActivate").PerformClick(),
+                          Sub(box) Return,
+                          Sub(dialog) Return)
+        Assert.Contains("Please provide the license key", texts(1))
+        texts = Click("ButtonActivateLicense",
+                      Sub(dialog)
+                          Dialogs.Find(Of TextBox)(dialog, "txtlicense").Text = "AAAA-BBBB-CCCC-DDDD"
+                          Dialogs.Find(Of Button)(dialog, "btnActivate").PerformClick()
+                      End Sub)
+        Assert.Equal(2, texts.Count)
+        Assert.Contains("does not appear to be valid", texts(1))
+    End Sub
+End Class
