@@ -140,7 +140,8 @@ namespace GarvaVel
         {
             if (Enum.TryParse(value, out Every result))
             {
-                cbx.SelectedItem = result;
+                // By name: the interval lists hold EveryMinutes or EveryHours, not Every.
+                cbx.SelectedIndex = cbx.FindStringExact(result.ToString());
             }
             else
             {

@@ -3,6 +3,7 @@
 using System;
 using System.Collections;
 using System.Collections.Generic;
+using System.IO;
 using System.Windows.Forms;
 
 namespace Inventor
@@ -136,12 +137,42 @@ namespace Inventor
 
     public class DesignProjectManager
     {
-        public DesignProject ActiveDesignProject { get; } = new DesignProject();
+        public DesignProjectManager() { DesignProjects = new DesignProjects(this); }
+        /// <summary>Until a project is activated: a default one whose workspace is the current folder.</summary>
+        public DesignProject ActiveDesignProject { get; internal set; } = new DesignProject { WorkspacePath = Environment.CurrentDirectory };
+        public DesignProjects DesignProjects { get; }
+    }
+
+    public class DesignProjects : IEnumerable
+    {
+        private readonly DesignProjectManager _manager;
+        private readonly List<DesignProject> _items = new List<DesignProject>();
+        internal DesignProjects(DesignProjectManager manager) { _manager = manager; }
+
+        public int Count => _items.Count;
+
+        /// <summary>Reads a project file: the stand-in's JSON { "WorkspacePath": "." }, relative to the file's folder.</summary>
+        public DesignProject AddExisting(string FullFileName)
+        {
+            var path = Document.Normalize(FullFileName);
+            var data = Document.Read(path);
+            var project = new DesignProject
+            {
+                Manager = _manager, FullFileName = path,
+                WorkspacePath = Document.Normalize(Path.Combine(Path.GetDirectoryName(path), (string)data["WorkspacePath"] ?? "."))
+            };
+            _items.Add(project);
+            return project;
+        }
+
+        public IEnumerator GetEnumerator() => _items.GetEnumerator();
     }
 
     public class DesignProject
     {
+        internal DesignProjectManager Manager;
         public string FullFileName { get; internal set; } = "";
-        public string WorkspacePath { get; internal set; } = Environment.CurrentDirectory;
+        public string WorkspacePath { get; set; }
+        public void Activate(bool SetAsDefaultProject = false) => Manager.ActiveDesignProject = this;
     }
 }

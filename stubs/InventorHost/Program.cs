@@ -1,6 +1,6 @@
 // Stand-in for the host program: starts the application stand-in, loads every add-in whose .addin
 // manifest lies beside this program, activates it, opens the documents named on the command line
-// (the last one active) and runs the main window; closing it raises OnQuit and deactivates the add-ins.
+// (the last one active; a project file .ipj is made the active project) and runs the main window; closing it raises OnQuit and deactivates the add-ins.
 using System;
 using System.Collections.Generic;
 using System.IO;
@@ -19,7 +19,12 @@ namespace InventorHost
         {
             var application = new Inventor.Application();
             var servers = LoadAddIns(application, AppDomain.CurrentDomain.BaseDirectory);
-            foreach (var path in args) application.Documents.Open(path, true);
+            foreach (var path in args)
+            {
+                if (Path.GetExtension(path).Equals(".ipj", StringComparison.OrdinalIgnoreCase))
+                    application.DesignProjectManager.DesignProjects.AddExisting(path).Activate();
+                else application.Documents.Open(path, true);
+            }
             System.Windows.Forms.Application.Run(application.MainWindow);
             foreach (var server in servers) server.Deactivate();
             return 0;

@@ -2,7 +2,6 @@ Imports Inventor
 Imports TestSupport
 Imports Xunit
 
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>The add-in as the host loads it: its ribbon, the licence gate, About and activation.</summary>
 Public Class AddInTests
@@ -64,5 +63,22 @@ Public Class AddInTests
                       End Sub)
         Assert.Equal(2, texts.Count)
         Assert.Contains("does not appear to be valid", texts(1))
+    End Sub
+
+    <Fact>
+    Public Sub ActivatingADocumentRunsAutosaveAndQuittingTurnsItOff()
+        Dim config = GarvaVel.Helpers.Helper.readConfigAutosave()
+        config.EnableAutosave = True
+        IO.File.WriteAllText(GarvaVel.Global.PathJsonConfig, Newtonsoft.Json.JsonConvert.SerializeObject(config))
+        Dim folder = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName
+        IO.File.WriteAllText(IO.Path.Combine(folder, "Pin.ipt"), "{}")
+
+        Assert.Empty(Dialogs.Answer(Sub() App.Documents.Open(IO.Path.Combine(folder, "Pin.ipt"))))
+        Assert.True(GarvaVel.AutoSaveService.GetInstance().Timer.Enabled)
+        App.Quit()
+        Assert.False(GarvaVel.Helpers.Helper.readConfigAutosave().EnableAutosave)
+        GarvaVel.AutoSave.launch_autoSave()
+        Assert.False(GarvaVel.AutoSaveService.GetInstance().Timer.Enabled)
+        IO.Directory.Delete(folder, True)
     End Sub
 End Class

@@ -26,8 +26,11 @@ namespace GarvaVel.Properties
 
         internal static string dev => ResourceManager.GetString("dev", resourceCulture);
 
-        internal static string PathConfiAutoSaveDEV => ResourceManager.GetString("PathConfiAutoSaveDEV", resourceCulture);
+        // A relative path is taken from the folder this assembly was loaded from.
+        internal static string PathConfiAutoSaveDEV => global::System.IO.Path.Combine(Folder, ResourceManager.GetString("PathConfiAutoSaveDEV", resourceCulture));
 
-        internal static string PathConfiAutoSavePRD => ResourceManager.GetString("PathConfiAutoSavePRD", resourceCulture);
+        internal static string PathConfiAutoSavePRD => global::System.IO.Path.Combine(Folder, ResourceManager.GetString("PathConfiAutoSavePRD", resourceCulture));
+
+        private static string Folder => global::System.IO.Path.GetDirectoryName(typeof(Resources).Assembly.Location);
     }
 }

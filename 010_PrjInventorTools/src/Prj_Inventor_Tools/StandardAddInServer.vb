@@ -24,6 +24,7 @@ Namespace Prj_Inventor_Tools
             _inventorApplication = addInSiteObject.Application
 
             _applicationEvents = _inventorApplication.ApplicationEvents
+            AddHandler _applicationEvents.OnActivateDocument, AddressOf OnDocumentActiveEventHandler
 
             ' Needed before Encoding.GetEncoding on the OEM code page in WriteUpdaterScript;
             ' otherwise that call can throw.
