@@ -59,7 +59,7 @@ namespace GarvaVel.Tests
             Dialogs.Find<CheckBox>(form, "chk_docLocation_short").Checked = false;
             var location = Dialogs.Find<TextBox>(form, "txt_path_location_short");
             var apply = Dialogs.Find<Button>(form, "btnOk");
-            Action<Form> yes = box => box.Controls.OfType<Button>().First(b => b.Text.Contains("Yes")).PerformClick();
+            Action<Form> yes = box => Dialogs.Press(box, "Yes");
 
             location.Text = "";
             var texts = Dialogs.Answer(apply.PerformClick, yes);

@@ -6,17 +6,8 @@ Imports Xunit
 ''' <summary>The add-in as the host loads it: its ribbon, the licence gate, About and activation.</summary>
 Public Class AddInTests
     Private Const Prefix As String = "Autodesk.ADN.Prj_Inventor_Tools."
-    Private Shared ReadOnly App As Inventor.Application = Start()
-
-    Private Shared Function Start() As Inventor.Application
-        ' The update check asks this machine, never the server the code names.
-        Using key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("SOFTWARE\ValneRo\InventorTools")
-            key.SetValue("UpdateApiBase", "http://127.0.0.1:5080")
-        End Using
-        Dim application As New Inventor.Application()
-        InventorHost.Program.LoadAddIns(application, AppDomain.CurrentDomain.BaseDirectory)
-        Return application
-    End Function
+    ' No update server answers on this port.
+    Private Shared ReadOnly App As Inventor.Application = TestHost.Start("http://127.0.0.1:" & TestHost.FreePort())
 
     Private Shared Function Click(button As String, ParamArray steps() As Action(Of Form)) As List(Of String)
         Return Dialogs.Answer(Sub() App.CommandManager.ControlDefinitions(Prefix & button).Execute(), steps)

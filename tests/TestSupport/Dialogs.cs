@@ -14,7 +14,23 @@ namespace TestSupport
         /// text of its controls), then handed to the next step, which may fill and click it; a form the
         /// step leaves open is closed. Returns what each form said, in the order they opened.
         /// </summary>
-        public static List<string> Answer(Action action, params Action<Form>[] steps)
+        public static List<string> Answer(Action action, params Action<Form>[] steps) => Run(texts => action(), steps);
+
+        /// <summary>
+        /// Pumps this thread's messages, as the host's main loop does, until the given number of modal
+        /// forms have opened and closed (each answered as by Answer) or the seconds have passed.
+        /// </summary>
+        public static List<string> Pump(int forms, int seconds, params Action<Form>[] steps) => Run(texts =>
+        {
+            var end = DateTime.Now.AddSeconds(seconds);
+            while (DateTime.Now < end && (texts.Count < forms || Application.OpenForms.Cast<Form>().Any(f => f.Modal && f.Visible)))
+            {
+                Application.DoEvents();
+                System.Threading.Thread.Sleep(20);
+            }
+        }, steps);
+
+        private static List<string> Run(Action<List<string>> action, Action<Form>[] steps)
         {
             var texts = new List<string>();
             var seen = new HashSet<Form>(Application.OpenForms.Cast<Form>());
@@ -36,7 +52,7 @@ namespace TestSupport
                     }));
                 };
                 timer.Start();
-                action();
+                action(texts);
             }
             return texts;
         }
@@ -47,6 +63,12 @@ namespace TestSupport
             return string.Join("\n", new[] { control.Text, message }.Concat(control.Controls.Cast<Control>().Select(TextOf))
                                                                  .Where(t => !string.IsNullOrEmpty(t)));
         }
+
+        /// <summary>Clicks the button of the form whose text holds the given words.</summary>
+        public static void Press(Control form, string text) => Buttons(form).First(b => b.Text.Contains(text)).PerformClick();
+
+        private static IEnumerable<Button> Buttons(Control control) =>
+            control.Controls.OfType<Button>().Concat(control.Controls.Cast<Control>().SelectMany(Buttons));
 
         /// <summary>The control of the form with that name.</summary>
         public static T Find<T>(Form form, string name) where T : Control => (T)form.Controls.Find(name, true).Single();

@@ -112,8 +112,9 @@ Namespace Prj_Inventor_Tools
         ''' reach the Tick handler's Catch, which stops the timer silently.
         ''' </summary>
         Private Sub InstallUpdate(info As UpdateInfo)
-            ' Download and verify the MSI (blocking).
-            Dim msiPath = UpdateService.DownloadAsync(info).GetAwaiter().GetResult()
+            ' Download and verify the MSI (blocking), on a pool thread: awaiting on this window
+            ' thread while it blocks here would never resume.
+            Dim msiPath = Task.Run(Function() UpdateService.DownloadAsync(info)).GetAwaiter().GetResult()
             If String.IsNullOrEmpty(msiPath) Then
                 MessageBox.Show("The update could not be downloaded, or the downloaded file does not " &
                                 "match the one published on the website. Nothing was installed." & vbCrLf & vbCrLf &
