@@ -328,7 +328,7 @@ namespace Prj_Copy_Part
             {
                 return;
             }
-            if (oFD.ReferencedFileType != Inventor.ReferencedFileTypeEnum.kInventorDocumentFileType)
+            if (oFD.ReferencedFileType == Inventor.FileTypeEnum.kForeignFileType || oFD.ReferencedFileType == Inventor.FileTypeEnum.kUnknownFileType)
             {
                 return;
             }

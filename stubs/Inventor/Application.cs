@@ -37,6 +37,8 @@ namespace Inventor
         public CommandManager CommandManager { get; }
         public UserInterfaceManager UserInterfaceManager { get; }
         public DesignProjectManager DesignProjectManager { get; }
+        public FileManager FileManager { get; } = new FileManager();
+        public TransientGeometry TransientGeometry { get; } = new TransientGeometry();
 
         /// <summary>Closes the main window, which raises OnQuit.</summary>
         public void Quit()

@@ -116,10 +116,51 @@ namespace Inventor
         public bool Dirty { get; set; }
         public stdole.IPictureDisp Thumbnail => null;
 
-        /// <summary>The full paths this document references, resolved against its own folder.</summary>
+        /// <summary>The full paths this document references.</summary>
         internal IEnumerable<string> ReferencePaths =>
-            (Data["References"] as JArray ?? new JArray()).Select(r => Normalize(Path.Combine(Path.GetDirectoryName(FullFileName), (string)r)))
-            .Distinct(StringComparer.OrdinalIgnoreCase);
+            (Data["References"] as JArray ?? new JArray()).Select(r => Resolve((string)r)).Distinct(StringComparer.OrdinalIgnoreCase);
+
+        /// <summary>
+        /// A reference is relative to the document's folder. Where a copy of an open document lies
+        /// elsewhere, it still finds its files beside the original of the same name (the host's last
+        /// known location).
+        /// </summary>
+        internal string Resolve(string relative)
+        {
+            var path = Normalize(Path.Combine(Path.GetDirectoryName(FullFileName), relative));
+            if (System.IO.File.Exists(path)) return path;
+            var besideOriginal = _application.Documents.Cast<Document>()
+                .Where(d => d != this && string.Equals(d.DisplayName, DisplayName, StringComparison.OrdinalIgnoreCase))
+                .Select(d => Normalize(Path.Combine(Path.GetDirectoryName(d.FullFileName), relative))).FirstOrDefault(System.IO.File.Exists);
+            return besideOriginal ?? path;
+        }
+
+        /// <summary>Every document this one references, directly or below, opened invisibly.</summary>
+        public DocumentsEnumerator AllReferencedDocuments
+        {
+            get
+            {
+                var found = new List<Document>();
+                void Walk(Document document)
+                {
+                    foreach (var path in document.ReferencePaths.Where(System.IO.File.Exists))
+                    {
+                        var referenced = _application.Documents.Open(path, false);
+                        if (referenced == this || found.Contains(referenced)) continue;
+                        found.Add(referenced);
+                        Walk(referenced);
+                    }
+                }
+                Walk(this);
+                return new DocumentsEnumerator(found);
+            }
+        }
+
+        internal void Reference(string path)
+        {
+            var references = Data["References"] as JArray ?? (JArray)(Data["References"] = new JArray());
+            if (!ReferencePaths.Contains(path, StringComparer.OrdinalIgnoreCase)) references.Add(Relative(Path.GetDirectoryName(FullFileName), path));
+        }
 
         public void Activate() => _application.Activate(this);
         public void Update() { }
@@ -189,6 +230,16 @@ namespace Inventor
     public class AssemblyDocument : Document
     {
         internal AssemblyDocument(Application application, string path, JObject data) : base(application, path, data) { }
+        public AssemblyComponentDefinition ComponentDefinition => new AssemblyComponentDefinition(_application, this);
+    }
+
+    public class DocumentsEnumerator : IEnumerable
+    {
+        private readonly List<Document> _items;
+        internal DocumentsEnumerator(List<Document> items) { _items = items; }
+        public int Count => _items.Count;
+        public Document this[int Index] => _items[Index - 1];
+        public IEnumerator GetEnumerator() => _items.GetEnumerator();
     }
 
     public class DrawingDocument : Document

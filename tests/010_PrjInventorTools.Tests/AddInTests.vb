@@ -21,17 +21,19 @@ Public Class AddInTests
         Dim about = App.CommandManager.ControlDefinitions(Prefix & "ButtonCmdAbout")
         Assert.Equal("{0898AB19-300D-410A-BE23-E5BC329B8635}", about.ClientId.ToUpperInvariant())
         Assert.NotNull(about.LargeIcon)
-        Dim shown = App.MainWindow.Controls.Cast(Of Control)().SelectMany(Function(c) c.Controls.OfType(Of Button)()).Select(Function(b) b.Text)
-        Assert.Equal({"Auto" & vbCrLf & "Save", "test move", "Activate" & vbCrLf & "License", "About"}, shown)
+        Dim shown = App.MainWindow.Controls.Cast(Of Control)().SelectMany(Function(c) c.Controls.OfType(Of Button)()).Select(Function(b) b.Text).ToList()
+        Assert.Equal(App.CommandManager.ControlDefinitions.Count, shown.Count)
+        Assert.Equal({"Auto" & vbCrLf & "Save", "test move", "Activate" & vbCrLf & "License", "About"}, shown.Skip(shown.Count - 4))
     End Sub
 
     <Fact>
     Public Sub ToolButtonIsRefusedWithoutLicence()
-        For Each button In {"ButtonCmdAutoSave", "ButtonCmdTest"}
+        For Each button In {"ButtonCmdAutoSave", "ButtonCmdTest", "ButtonCmdCopyPart", "ButtonCmdCopyAssembly", "ButtonCmdCopyDesign"}
             Dim texts = Click(button)
             Assert.Contains("license is invalid or expired", Assert.Single(texts), StringComparison.OrdinalIgnoreCase)
         Next
-        Assert.Empty(System.Windows.Forms.Application.OpenForms.OfType(Of GarvaVel.FrmConfig)())
+        Assert.Empty(System.Windows.Forms.Application.OpenForms.Cast(Of Form)().Where(
+                     Function(f) TypeOf f Is GarvaVel.FrmConfig OrElse TypeOf f Is Prj_Copy_Part.frmCopy OrElse TypeOf f Is Prj_CopyAssembly.forms.frmCopyAssembly))
     End Sub
 
     <Fact>

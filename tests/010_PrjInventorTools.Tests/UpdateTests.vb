@@ -35,7 +35,7 @@ Public Class UpdateTests
     ''' <summary>Starts the add-in and answers what its update timer shows (the first tick is 20 s in).</summary>
     Private Function StartAndAnswer(forms As Integer, ParamArray steps() As Action(Of Form)) As List(Of String)
         TestHost.Start(_server)
-        Return Dialogs.Pump(forms, 90, steps)
+        Return Dialogs.Pump(forms, 90, Nothing, steps)
     End Function
 
     Private Shared Function Pref(name As String) As String

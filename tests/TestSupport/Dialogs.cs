@@ -17,11 +17,12 @@ namespace TestSupport
         public static List<string> Answer(Action action, params Action<Form>[] steps) => Run(texts => action(), steps);
 
         /// <summary>
-        /// Pumps this thread's messages, as the host's main loop does, until the given number of modal
-        /// forms have opened and closed (each answered as by Answer) or the seconds have passed.
+        /// Runs start, then pumps this thread's messages, as the host's main loop does, until the given
+        /// number of modal forms have opened and closed (each answered as by Answer) or the seconds have passed.
         /// </summary>
-        public static List<string> Pump(int forms, int seconds, params Action<Form>[] steps) => Run(texts =>
+        public static List<string> Pump(int forms, int seconds, Action start = null, params Action<Form>[] steps) => Run(texts =>
         {
+            start?.Invoke();
             var end = DateTime.Now.AddSeconds(seconds);
             while (DateTime.Now < end && (texts.Count < forms || Application.OpenForms.Cast<Form>().Any(f => f.Modal && f.Visible)))
             {

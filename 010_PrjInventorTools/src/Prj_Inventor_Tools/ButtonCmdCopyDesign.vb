@@ -84,8 +84,8 @@ Public Class ButtonCmdCopyDesign
         ' The license flag is read at every click. Usage is recorded before the copy runs.
         If GlobalVariables.LicenseValid Then
             ValidateLicense.updateToolUsage()
-            ' Unlike the other tools, this entry point takes no Application argument.
-            Prj_Copy_Design.ModuleCopyDesing.Main()
+            ' Copying a design and relinking its references is the Copy Assembly tool's job.
+            Prj_CopyAssembly.Main.oButton_OnExecute(Application)
         Else
             MessageBox.Show("License is invalid or expired", "Infomation", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End If

@@ -3,12 +3,12 @@ using System.Windows.Forms;
 
 namespace Prj_CopyAssembly
 {
-    public class MyProgressBar : Control
+    public class CustomProgressBar : Control
     {
         private decimal mValue;
 
 
-        public MyProgressBar():base()
+        public CustomProgressBar():base()
         {
             this.SetStyle(ControlStyles.ResizeRedraw, true);
             this.SetStyle(ControlStyles.Selectable, false);
@@ -16,6 +16,8 @@ namespace Prj_CopyAssembly
             this.ForeColor = Color.FromArgb(45, 66, 91);
             this.BackColor = Color.White;
         }
+
+        public Color BarColor { get; set; }
 
         public decimal Minimum { get; set; }
 

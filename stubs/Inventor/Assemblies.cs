@@ -1,0 +1,136 @@
+// Stand-in for the host's object model: an assembly's occurrences, kept in its "Occurrences" key as
+// [ { "Name": "Plate:1", "File": "Plate.ipt" } ] (files relative to the assembly's folder). An assembly
+// written without that key has one occurrence of each part or assembly it references.
+using System;
+using System.Collections;
+using System.Collections.Generic;
+using System.IO;
+using System.Linq;
+using Newtonsoft.Json.Linq;
+
+namespace Inventor
+{
+    public class AssemblyComponentDefinition
+    {
+        internal AssemblyComponentDefinition(Application application, AssemblyDocument document)
+        {
+            Document = document;
+            Occurrences = new ComponentOccurrences(application, document);
+        }
+        public dynamic Document { get; }
+        public ComponentOccurrences Occurrences { get; }
+    }
+
+    /// <summary>The definition an occurrence places: the document it stands for.</summary>
+    public class ComponentDefinition
+    {
+        internal ComponentDefinition(Document document) { Document = document; }
+        public dynamic Document { get; }
+    }
+
+    public class ComponentOccurrences : IEnumerable
+    {
+        private readonly Application _application;
+        private readonly AssemblyDocument _assembly;
+
+        internal ComponentOccurrences(Application application, AssemblyDocument assembly)
+        {
+            _application = application;
+            _assembly = assembly;
+        }
+
+        internal JArray Stored
+        {
+            get
+            {
+                if (_assembly.Data["Occurrences"] is JArray stored) return stored;
+                var derived = new JArray(_assembly.ReferencePaths
+                    .Where(p => Document.TypeOf(p, null) == DocumentTypeEnum.kPartDocumentObject || Document.TypeOf(p, null) == DocumentTypeEnum.kAssemblyDocumentObject)
+                    .Select(p => new JObject { ["Name"] = Path.GetFileNameWithoutExtension(p) + ":1", ["File"] = Document.Relative(Path.GetDirectoryName(_assembly.FullFileName), p) }));
+                _assembly.Data["Occurrences"] = derived;
+                return derived;
+            }
+        }
+
+        public int Count => Stored.Count;
+        public ComponentOccurrence this[int Index] => new ComponentOccurrence(_application, _assembly, (JObject)Stored[Index - 1]);
+        public IEnumerator GetEnumerator() => Stored.Cast<JObject>().Select(o => new ComponentOccurrence(_application, _assembly, o)).ToList().GetEnumerator();
+
+        /// <summary>Places the file in the assembly once more.</summary>
+        public ComponentOccurrence Add(string FullDocumentName, Matrix Position)
+        {
+            var path = Document.Normalize(FullDocumentName);
+            _application.Documents.Open(path, false);
+            var stem = Path.GetFileNameWithoutExtension(path);
+            var number = Stored.Count(o => ((string)o["Name"]).StartsWith(stem + ":")) + 1;
+            var occurrence = new JObject { ["Name"] = $"{stem}:{number}", ["File"] = Document.Relative(Path.GetDirectoryName(_assembly.FullFileName), path) };
+            Stored.Add(occurrence);
+            _assembly.Reference(path);
+            _assembly.Dirty = true;
+            return new ComponentOccurrence(_application, _assembly, occurrence);
+        }
+    }
+
+    public class ComponentOccurrence
+    {
+        private readonly Application _application;
+        private readonly AssemblyDocument _assembly;
+        private readonly JObject _stored;
+
+        internal ComponentOccurrence(Application application, AssemblyDocument assembly, JObject stored)
+        {
+            _application = application;
+            _assembly = assembly;
+            _stored = stored;
+        }
+
+        public string Name => (string)_stored["Name"];
+        private string FilePath => _assembly.Resolve((string)_stored["File"]);
+        public ComponentDefinition Definition => new ComponentDefinition(_application.Documents.Open(FilePath, false));
+        public DocumentTypeEnum DefinitionDocumentType => Document.TypeOf(FilePath, null);
+
+        // Reference equality is what callers key dictionaries on.
+        public override bool Equals(object obj) => obj is ComponentOccurrence other && other._stored == _stored;
+        public override int GetHashCode() => _stored.GetHashCode();
+
+        /// <summary>Puts another file in this occurrence's place, or in every occurrence of the same file.</summary>
+        public void Replace(string FileName, bool ReplaceAll)
+        {
+            var oldPath = FilePath;
+            var newPath = Document.Normalize(FileName);
+            _application.Documents.Open(newPath, false);
+            var relative = Document.Relative(Path.GetDirectoryName(_assembly.FullFileName), newPath);
+            foreach (var occurrence in _assembly.ComponentDefinition.Occurrences.Stored.Cast<JObject>())
+                if (occurrence == _stored || (ReplaceAll && string.Equals(_assembly.Resolve((string)occurrence["File"]), oldPath, StringComparison.OrdinalIgnoreCase)))
+                    occurrence["File"] = relative;
+            var stillUsed = _assembly.ComponentDefinition.Occurrences.Stored.Any(o => string.Equals(_assembly.Resolve((string)o["File"]), oldPath, StringComparison.OrdinalIgnoreCase));
+            if (!stillUsed && _assembly.Data["References"] is JArray references)
+                foreach (var reference in references.Where(r => string.Equals(_assembly.Resolve((string)r), oldPath, StringComparison.OrdinalIgnoreCase)).ToList())
+                    reference.Remove();
+            _assembly.Reference(newPath);
+            _assembly.Dirty = true;
+        }
+    }
+
+    public class Matrix { }
+
+    public class TransientGeometry
+    {
+        public Matrix CreateMatrix() => new Matrix();
+    }
+
+    [Flags]
+    public enum FileManagementEnum
+    {
+        kFileManagementIgnoreReadOnly = 1,
+        kFileManagementCompleteResolution = 2,
+        kFileManagementResetAssociativeId = 4
+    }
+
+    public class FileManager
+    {
+        /// <summary>Copies a document's file as it is.</summary>
+        public void CopyFile(string SourceFullFileName, string DestinationFullFileName, FileManagementEnum Options = 0) =>
+            System.IO.File.Copy(Document.Normalize(SourceFullFileName), Document.Normalize(DestinationFullFileName));
+    }
+}
