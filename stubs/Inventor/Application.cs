@@ -96,7 +96,6 @@ namespace Inventor
     public class SoftwareVersion
     {
         public string DisplayVersion { get; } = "2026.0";
-        public int Major { get; } = 30;
     }
 
     public delegate void ApplicationEventsSink_OnQuitEventHandler(EventTimingEnum BeforeOrAfter, NameValueMap Context, out HandlingCodeEnum HandlingCode);
@@ -132,8 +131,6 @@ namespace Inventor
         private readonly List<KeyValuePair<string, object>> _items = new List<KeyValuePair<string, object>>();
         public int Count => _items.Count;
         public void Add(string Name, object Value) => _items.Add(new KeyValuePair<string, object>(Name, Value));
-        public dynamic get_Value(string Name) => _items.Find(i => i.Key == Name).Value;
-        public string get_Name(int Index) => _items[Index - 1].Key;
         public IEnumerator GetEnumerator() => _items.GetEnumerator();
     }
 

@@ -53,7 +53,6 @@ namespace Inventor
         }
 
         public int Count => Stored.Count;
-        public ComponentOccurrence this[int Index] => new ComponentOccurrence(_application, _assembly, (JObject)Stored[Index - 1]);
         public IEnumerator GetEnumerator() => Stored.Cast<JObject>().Select(o => new ComponentOccurrence(_application, _assembly, o)).ToList().GetEnumerator();
 
         /// <summary>Places the file in the assembly once more.</summary>

@@ -19,7 +19,6 @@ namespace Inventor
         internal Documents(Application application) { _application = application; }
 
         public int Count => _items.Count;
-        public Document this[int Index] => _items[Index - 1];
         public IEnumerator GetEnumerator() => _items.ToList().GetEnumerator();
 
         /// <summary>An open document by its full file name; throws when none is open under it.</summary>
@@ -162,7 +161,6 @@ namespace Inventor
             if (!ReferencePaths.Contains(path, StringComparer.OrdinalIgnoreCase)) references.Add(Relative(Path.GetDirectoryName(FullFileName), path));
         }
 
-        public void Activate() => _application.Activate(this);
         public void Update() { }
         public void Update2(bool AcceptErrorsAndContinue = false) { }
 
@@ -238,7 +236,6 @@ namespace Inventor
         private readonly List<Document> _items;
         internal DocumentsEnumerator(List<Document> items) { _items = items; }
         public int Count => _items.Count;
-        public Document this[int Index] => _items[Index - 1];
         public IEnumerator GetEnumerator() => _items.GetEnumerator();
     }
 
@@ -277,7 +274,6 @@ namespace Inventor
         private readonly List<FileDescriptor> _items;
         internal FileDescriptorsEnumerator(List<FileDescriptor> items) { _items = items; }
         public int Count => _items.Count;
-        public FileDescriptor this[int Index] => _items[Index - 1];
         public IEnumerator GetEnumerator() => _items.GetEnumerator();
     }
 

@@ -53,15 +53,6 @@ namespace Inventor
         public string DisplayName { get; }
         public int Count => Names.Count;
 
-        internal JObject Stored
-        {
-            get
-            {
-                var sets = _document.Data["PropertySets"] as JObject ?? (JObject)(_document.Data["PropertySets"] = new JObject());
-                return sets[Name] as JObject ?? (JObject)(sets[Name] = new JObject());
-            }
-        }
-
         private List<string> Names
         {
             get
@@ -79,15 +70,6 @@ namespace Inventor
                 if (name == null) throw new ArgumentException("No property " + Index + " in " + Name);
                 return new Property(_document, this, name);
             }
-        }
-
-        /// <summary>Adds a property to the set (user-defined properties).</summary>
-        public Property Add(object PropValue, string Name = "", object PropId = null)
-        {
-            if (Names.Contains(Name)) throw new ArgumentException("The property exists: " + Name);
-            Stored[Name] = PropValue == null ? JValue.CreateNull() : JToken.FromObject(PropValue);
-            _document.Dirty = true;
-            return new Property(_document, this, Name);
         }
 
         public IEnumerator GetEnumerator() => Names.Select(n => new Property(_document, this, n)).ToList().GetEnumerator();
@@ -117,11 +99,6 @@ namespace Inventor
                 if (Name == "Thumbnail") return null;
                 // Like the host, the part number defaults to the file's name.
                 return Name == "Part Number" ? Path.GetFileNameWithoutExtension(_document.FullFileName) : "";
-            }
-            set
-            {
-                _set.Stored[Name] = value == null ? JValue.CreateNull() : JToken.FromObject(value);
-                _document.Dirty = true;
             }
         }
     }

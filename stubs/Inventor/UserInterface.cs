@@ -49,14 +49,13 @@ namespace Inventor
         public object StandardIcon { get; set; }
         public object LargeIcon { get; set; }
         public ButtonDisplayEnum ButtonDisplay { get; set; }
-        public bool Enabled { get; set; } = true;
 
         public event ButtonDefinitionSink_OnExecuteEventHandler OnExecute;
 
         /// <summary>Runs the command as a click on its control does.</summary>
         public void Execute()
         {
-            if (Enabled) OnExecute?.Invoke(new NameValueMap());
+            OnExecute?.Invoke(new NameValueMap());
         }
     }
 
