@@ -13,13 +13,13 @@ namespace Prj_Setup_Project
         [DllImport("user32.dll", EntryPoint = "SetParent", SetLastError = true)]
         private static extern IntPtr SetParent(IntPtr hWndChild, IntPtr hWndNewParent);
 
-        public static void oButton_OnExecute(Application app)
+        public static void oButton_OnExecute(Inventor.Application app)
         {
             try
             {
                 if (frm == null || frm.IsDisposed)
                 {
-                   var obj = Marshal2.GetActiveObject("Inventor.Application") as Application;
+                   var obj = Marshal2.GetActiveObject("Inventor.Application") as Inventor.Application;
 
                     var doc = obj.ActiveDocument;
 

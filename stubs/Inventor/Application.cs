@@ -38,6 +38,7 @@ namespace Inventor
         public UserInterfaceManager UserInterfaceManager { get; }
         public DesignProjectManager DesignProjectManager { get; }
         public FileManager FileManager { get; } = new FileManager();
+        public FileOptions FileOptions { get; } = new FileOptions();
         public TransientGeometry TransientGeometry { get; } = new TransientGeometry();
 
         /// <summary>Closes the main window, which raises OnQuit.</summary>
@@ -164,14 +165,50 @@ namespace Inventor
             return project;
         }
 
+        /// <summary>A new project file Name.ipj in the folder; Save writes it.</summary>
+        public DesignProject Add(MultiUserModeEnum ProjectType, string Name, string Path)
+        {
+            var project = new DesignProject { Manager = _manager, FullFileName = Document.Normalize(System.IO.Path.Combine(Path, Name + ".ipj")), WorkspacePath = Path };
+            _items.Add(project);
+            return project;
+        }
+
         public IEnumerator GetEnumerator() => _items.GetEnumerator();
     }
+
+    public enum MultiUserModeEnum { kSingleUserMode = 53249, kVaultMode = 53250, kSharedContentMode = 53251, kSemiIsolatedMode = 53252 }
 
     public class DesignProject
     {
         internal DesignProjectManager Manager;
         public string FullFileName { get; internal set; } = "";
         public string WorkspacePath { get; set; }
+        public string TemplatesPath { get; set; }
+        public string DesignDataPath { get; set; }
+        public string PresetsPath { get; set; }
+        public string ContentCenterPath { get; set; }
         public void Activate(bool SetAsDefaultProject = false) => Manager.ActiveDesignProject = this;
+
+        /// <summary>Writes the project file; the workspace is kept relative to it.</summary>
+        public void Save()
+        {
+            var data = new Newtonsoft.Json.Linq.JObject
+            {
+                ["WorkspacePath"] = Document.Relative(System.IO.Path.GetDirectoryName(FullFileName), WorkspacePath),
+                ["TemplatesPath"] = TemplatesPath, ["DesignDataPath"] = DesignDataPath,
+                ["PresetsPath"] = PresetsPath, ["ContentCenterPath"] = ContentCenterPath
+            };
+            System.IO.File.WriteAllText(FullFileName, data.ToString());
+        }
+    }
+
+    /// <summary>The host's own library folders, beside the stand-in.</summary>
+    public class FileOptions
+    {
+        private static readonly string Library = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(typeof(FileOptions).Assembly.Location), "Inventor 2026");
+        public string TemplatesPath => System.IO.Path.Combine(Library, "Templates");
+        public string DesignDataPath => System.IO.Path.Combine(Library, "Design Data");
+        public string PresetsPath => System.IO.Path.Combine(Library, "Presets");
+        public string ContentCenterPath => System.IO.Path.Combine(Library, "Content Center Files");
     }
 }

@@ -11,11 +11,4 @@ namespace Prj_FrameGenerator.dtos
         public string StandardName { get; set; } //e.g., UKCATIA2
         public string CategoryName { get; set; } //e.g., EN Angle Sections
     }
-
-    public class TreeNodeModel
-    {
-        public string Key { get; set; }
-        public string Text { get; set; }
-        public List<TreeNodeModel> Children { get; set; } = new();
-    }
 }

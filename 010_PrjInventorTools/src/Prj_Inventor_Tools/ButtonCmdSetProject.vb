@@ -92,6 +92,7 @@ Namespace Prj_Inventor_Tools
             ' Usage is recorded only when the license check passes.
             If LicenseValid = True Then
                 Call updateToolUsage()
+                Prj_Setup_Project.FileManager.oButton_OnExecute(Me.Application)
             Else
                 MessageBox.Show("Your license is invalid or expired, please install the tools with a valid license.", "Infomation", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If

@@ -1,6 +1,6 @@
 using System.Windows.Forms;
 
-namespace Prj_FrameGenerator.Helpers
+namespace Prj_Setup_Project.Helpers
 {
     public static class Prompt
     {

@@ -3,7 +3,7 @@ using System;
 using Inventor;
 
 
-namespace Prj_FrameGenerator.Helpers
+namespace Prj_Setup_Project.Helpers
 {
     class InventorProjectCreator
     {

@@ -5,10 +5,10 @@ using System.IO;
 using System.Linq;
 using Newtonsoft.Json;
 using System.IO;
-using Prj_FrameGenerator.dtos;
+using Prj_Setup_Project.dtos;
 using System.Runtime.CompilerServices;
 
-namespace Prj_FrameGenerator.Helpers
+namespace Prj_Setup_Project.Helpers
 {
     public static class FolderManagement
     {
