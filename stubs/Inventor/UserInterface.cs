@@ -10,12 +10,21 @@ namespace Inventor
         public ControlDefinitions ControlDefinitions { get; } = new ControlDefinitions();
     }
 
-    public class ControlDefinitions : IEnumerable
+    /// <summary>A host collection: items by 1-based number or by internal name.</summary>
+    public abstract class NamedItems<T> : IEnumerable where T : class
     {
-        private readonly List<ButtonDefinition> _items = new List<ButtonDefinition>();
+        protected readonly List<T> _items = new List<T>();
+        private readonly Func<T, string> _name;
+        protected NamedItems(Func<T, string> name) { _name = name; }
         public int Count => _items.Count;
-        public ButtonDefinition this[object Index] =>
-            Index is int i ? _items[i - 1] : _items.Find(b => b.InternalName == (string)Index) ?? throw new ArgumentException("No control definition " + Index);
+        public T this[object Index] =>
+            Index is int i ? _items[i - 1] : _items.Find(t => _name(t) == (string)Index) ?? throw new ArgumentException("Nothing named " + Index);
+        public IEnumerator GetEnumerator() => _items.GetEnumerator();
+    }
+
+    public class ControlDefinitions : NamedItems<ButtonDefinition>
+    {
+        public ControlDefinitions() : base(b => b.InternalName) { }
 
         public ButtonDefinition AddButtonDefinition(string DisplayName, string InternalName, CommandTypesEnum Classification,
             object ClientId = null, string DescriptionText = "", string ToolTipText = "", object StandardIcon = null,
@@ -32,8 +41,6 @@ namespace Inventor
             _items.Add(definition);
             return definition;
         }
-
-        public IEnumerator GetEnumerator() => _items.GetEnumerator();
     }
 
     public delegate void ButtonDefinitionSink_OnExecuteEventHandler(NameValueMap Context);
@@ -74,18 +81,13 @@ namespace Inventor
     }
 
     /// <summary>The ribbons by environment: ZeroDoc, Part, Assembly, Drawing, Presentation.</summary>
-    public class Ribbons : IEnumerable
+    public class Ribbons : NamedItems<Ribbon>
     {
-        private readonly List<Ribbon> _items = new List<Ribbon>();
-        internal Ribbons(Application application)
+        internal Ribbons(Application application) : base(r => r.InternalName)
         {
             foreach (var name in new[] { "ZeroDoc", "Part", "Assembly", "Drawing", "Presentation" })
                 _items.Add(new Ribbon(application, name));
         }
-        public int Count => _items.Count;
-        public Ribbon this[object Index] =>
-            Index is int i ? _items[i - 1] : _items.Find(r => r.InternalName == (string)Index) ?? throw new ArgumentException("No ribbon " + Index);
-        public IEnumerator GetEnumerator() => _items.GetEnumerator();
     }
 
     public class Ribbon
@@ -95,14 +97,10 @@ namespace Inventor
         public RibbonTabs RibbonTabs { get; }
     }
 
-    public class RibbonTabs : IEnumerable
+    public class RibbonTabs : NamedItems<RibbonTab>
     {
         private readonly Application _application;
-        private readonly List<RibbonTab> _items = new List<RibbonTab>();
-        internal RibbonTabs(Application application) { _application = application; }
-        public int Count => _items.Count;
-        public RibbonTab this[object Index] =>
-            Index is int i ? _items[i - 1] : _items.Find(t => t.InternalName == (string)Index) ?? throw new ArgumentException("No tab " + Index);
+        internal RibbonTabs(Application application) : base(i => i.InternalName) { _application = application; }
 
         public RibbonTab Add(string DisplayName, string InternalName, string ClientId, string TargetTabInternalName = "", bool InsertBeforeTargetTab = false, bool Contextual = false)
         {
@@ -110,8 +108,6 @@ namespace Inventor
             _items.Add(tab);
             return tab;
         }
-
-        public IEnumerator GetEnumerator() => _items.GetEnumerator();
     }
 
     public class RibbonTab
@@ -123,14 +119,10 @@ namespace Inventor
         public RibbonPanels RibbonPanels { get; }
     }
 
-    public class RibbonPanels : IEnumerable
+    public class RibbonPanels : NamedItems<RibbonPanel>
     {
         private readonly Application _application;
-        private readonly List<RibbonPanel> _items = new List<RibbonPanel>();
-        internal RibbonPanels(Application application) { _application = application; }
-        public int Count => _items.Count;
-        public RibbonPanel this[object Index] =>
-            Index is int i ? _items[i - 1] : _items.Find(p => p.InternalName == (string)Index) ?? throw new ArgumentException("No panel " + Index);
+        internal RibbonPanels(Application application) : base(i => i.InternalName) { _application = application; }
 
         public RibbonPanel Add(string DisplayName, string InternalName, string ClientId, string TargetPanelInternalName = "", bool InsertBeforeTargetPanel = false)
         {
@@ -138,8 +130,6 @@ namespace Inventor
             _items.Add(panel);
             return panel;
         }
-
-        public IEnumerator GetEnumerator() => _items.GetEnumerator();
     }
 
     public class RibbonPanel
@@ -151,14 +141,10 @@ namespace Inventor
         public CommandControls CommandControls { get; }
     }
 
-    public class CommandControls : IEnumerable
+    public class CommandControls : NamedItems<CommandControl>
     {
         private readonly Application _application;
-        private readonly List<CommandControl> _items = new List<CommandControl>();
-        internal CommandControls(Application application) { _application = application; }
-        public int Count => _items.Count;
-        public CommandControl this[object Index] =>
-            Index is int i ? _items[i - 1] : _items.Find(c => c.InternalName == (string)Index) ?? throw new ArgumentException("No control " + Index);
+        internal CommandControls(Application application) : base(i => i.InternalName) { _application = application; }
 
         public CommandControl AddButton(ButtonDefinition ButtonDefinition, bool UseLargeIcon = false, bool ShowText = true, string TargetControlInternalName = "", bool InsertBeforeTargetControl = false)
         {
@@ -167,8 +153,6 @@ namespace Inventor
             _application.RefreshRibbon();
             return control;
         }
-
-        public IEnumerator GetEnumerator() => _items.GetEnumerator();
     }
 
     public class CommandControl
