@@ -19,6 +19,11 @@ namespace Inventor
         }
         public dynamic Document { get; }
         public ComponentOccurrences Occurrences { get; }
+
+        /// <summary>The stored extents, else those of all the occurrences' models together.</summary>
+        public Box RangeBox =>
+            ((Document)Document).Data["RangeBox"] != null ? Box.Of(((Document)Document).Data["RangeBox"])
+            : Occurrences.Cast<ComponentOccurrence>().Select(o => ((Document)Document).Extents(o.FilePath)).DefaultIfEmpty(new Box()).Aggregate((a, b) => a.Union(b));
     }
 
     /// <summary>The definition an occurrence places: the document it stands for.</summary>
@@ -84,7 +89,7 @@ namespace Inventor
         }
 
         public string Name => (string)_stored["Name"];
-        private string FilePath => _assembly.Resolve((string)_stored["File"]);
+        internal string FilePath => _assembly.Resolve((string)_stored["File"]);
         public ComponentDefinition Definition => new ComponentDefinition(_application.Documents.Open(FilePath, false));
         public DocumentTypeEnum DefinitionDocumentType => Document.TypeOf(FilePath, null);
 
@@ -116,6 +121,7 @@ namespace Inventor
     public class TransientGeometry
     {
         public Matrix CreateMatrix() => new Matrix();
+        public Point2d CreatePoint2d(double XCoord = 0, double YCoord = 0) => new Point2d { X = XCoord, Y = YCoord };
     }
 
     [Flags]

@@ -161,6 +161,14 @@ namespace Inventor
             if (!ReferencePaths.Contains(path, StringComparer.OrdinalIgnoreCase)) references.Add(Relative(Path.GetDirectoryName(FullFileName), path));
         }
 
+        /// <summary>The extents of a part or assembly, opened invisibly.</summary>
+        internal Box Extents(string path)
+        {
+            var model = _application.Documents.Open(path, false);
+            return model is PartDocument part ? part.ComponentDefinition.RangeBox
+                 : model is AssemblyDocument assembly ? assembly.ComponentDefinition.RangeBox : new Box();
+        }
+
         public void Update() { }
         public void Update2(bool AcceptErrorsAndContinue = false) { }
 
@@ -223,6 +231,7 @@ namespace Inventor
     public class PartDocument : Document
     {
         internal PartDocument(Application application, string path, JObject data) : base(application, path, data) { }
+        public PartComponentDefinition ComponentDefinition => new PartComponentDefinition(this);
     }
 
     public class AssemblyDocument : Document
@@ -239,7 +248,7 @@ namespace Inventor
         public IEnumerator GetEnumerator() => _items.GetEnumerator();
     }
 
-    public class DrawingDocument : Document
+    public partial class DrawingDocument : Document
     {
         internal DrawingDocument(Application application, string path, JObject data) : base(application, path, data) { }
     }

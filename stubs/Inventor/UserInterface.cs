@@ -162,4 +162,9 @@ namespace Inventor
         public bool UseLargeIcon { get; internal set; }
         public bool ShowText { get; internal set; }
     }
+
+    // Named by a button's handlers; the stand-in raises no user input or marking menus.
+    public class UserInputEvents { }
+    public class RadialMarkingMenu { }
+    public class ObjectsEnumerator { }
 }

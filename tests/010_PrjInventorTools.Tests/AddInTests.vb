@@ -28,7 +28,7 @@ Public Class AddInTests
 
     <Fact>
     Public Sub ToolButtonIsRefusedWithoutLicence()
-        For Each button In {"ButtonCmdAutoSave", "ButtonCmdTest", "ButtonCmdCopyPart", "ButtonCmdCopyAssembly", "ButtonCmdCopyDesign", "ButtonCmdSetProject", "ButtonCmdTest2"}
+        For Each button In {"ButtonCmdAutoSave", "ButtonCmdTest", "ButtonCmdCopyPart", "ButtonCmdCopyAssembly", "ButtonCmdCopyDesign", "ButtonCmdSetProject", "ButtonCmdTest2", "ButtonCmdFeatureStatistics", "ButtonCmdScanViews"}
             Dim texts = Click(button)
             Assert.Contains("license is invalid or expired", Assert.Single(texts), StringComparison.OrdinalIgnoreCase)
         Next

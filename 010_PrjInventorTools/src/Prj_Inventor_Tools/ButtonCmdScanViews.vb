@@ -7,8 +7,7 @@ Imports Inventor
 
 Namespace Prj_Inventor_Tools
     ''' <summary>
-    ''' Button that lists drawing view information. With no constructor declared, _AddInSite is
-    ''' Nothing until it is assigned through AddInSite.
+    ''' Button that lists drawing view information.
     ''' </summary>
     <AdnCommand()>
     Public Class ButtonCmdScanViews
@@ -16,6 +15,10 @@ Namespace Prj_Inventor_Tools
         Dim _userInputEvents As UserInputEvents
 
         Private _AddInSite As ApplicationAddInSite
+        Public Sub New(ByVal addInSite As ApplicationAddInSite)
+            MyBase.New(addInSite.Application)
+            _AddInSite = addInSite
+        End Sub
         Public Property AddInSite As ApplicationAddInSite
             Get
                 Return _AddInSite
