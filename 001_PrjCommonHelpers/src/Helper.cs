@@ -324,7 +324,7 @@ namespace Prj_Common.Helpers
                 case FileTypeEnum.kDrawingFileType:
                     return "Drawing";
                 case FileTypeEnum.kPresentationFileType:
-                    return "Assembly";
+                    return "Presentation";
                 default:
                     return "Not Found";
             }

@@ -169,6 +169,16 @@ namespace Inventor
                  : model is AssemblyDocument assembly ? assembly.ComponentDefinition.RangeBox : new Box();
         }
 
+        /// <summary>Every reference to oldPath (file list, occurrences, drawing views) now names newPath.</summary>
+        internal void Repoint(string oldPath, string newPath)
+        {
+            var relative = Relative(Path.GetDirectoryName(FullFileName), newPath);
+            var holders = new[] { Data["References"] }.Concat(Data.SelectTokens("Occurrences[*].File")).Concat(Data.SelectTokens("Sheets[*].Views[*].Model"));
+            foreach (var value in holders.OfType<JValue>().Concat(holders.OfType<JArray>().SelectMany(a => a.OfType<JValue>())).ToList())
+                if (string.Equals(Resolve((string)value), oldPath, StringComparison.OrdinalIgnoreCase)) value.Value = relative;
+            Dirty = true;
+        }
+
         public void Update() { }
         public void Update2(bool AcceptErrorsAndContinue = false) { }
 
@@ -273,7 +283,7 @@ namespace Inventor
                 var document = _application.Documents.Find(FullFileName);
                 var data = document?.Data ?? (System.IO.File.Exists(FullFileName) ? Document.Read(FullFileName) : new JObject());
                 var holder = document ?? new Document(_application, FullFileName, data);
-                return new FileDescriptorsEnumerator(holder.ReferencePaths.Select(p => new FileDescriptor(_application, p)).ToList());
+                return new FileDescriptorsEnumerator(holder.ReferencePaths.Select(p => new FileDescriptor(_application, p, holder)).ToList());
             }
         }
     }
@@ -289,12 +299,25 @@ namespace Inventor
     public class FileDescriptor
     {
         private readonly Application _application;
-        internal FileDescriptor(Application application, string fullFileName) { _application = application; FullFileName = fullFileName; }
+        private readonly Document _holder;
+        internal FileDescriptor(Application application, string fullFileName, Document holder)
+        {
+            _application = application;
+            FullFileName = fullFileName;
+            _holder = holder;
+        }
 
         public string FullFileName { get; }
         public bool ReferenceMissing => !System.IO.File.Exists(FullFileName);
         public bool ReferenceDisabled => false;
         public File ReferencedFile => ReferenceMissing ? null : new File(_application, FullFileName);
+
+        /// <summary>Points the referencing file at another file; a file that is not open is written at once.</summary>
+        public void ReplaceReference(string FullFileName)
+        {
+            _holder.Repoint(this.FullFileName, Document.Normalize(FullFileName));
+            if (_application.Documents.Find(_holder.FullFileName) != _holder) _holder.Save();
+        }
 
         public FileTypeEnum ReferencedFileType
         {
