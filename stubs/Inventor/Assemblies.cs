@@ -134,6 +134,11 @@ namespace Inventor
 
     public class FileManager
     {
+        /// <summary>The standard template of a document type, in the stand-in's template folder.</summary>
+        public string GetTemplateFile(DocumentTypeEnum DocumentType, object SystemOfMeasure = null, object DraftingStandard = null, object DocumentSubType = null) =>
+            Path.Combine(new FileOptions().TemplatesPath, "Standard" + (DocumentType == DocumentTypeEnum.kPartDocumentObject ? ".ipt"
+                : DocumentType == DocumentTypeEnum.kAssemblyDocumentObject ? ".iam" : DocumentType == DocumentTypeEnum.kDrawingDocumentObject ? ".idw" : ".ipn"));
+
         /// <summary>Copies a document's file as it is.</summary>
         public void CopyFile(string SourceFullFileName, string DestinationFullFileName, FileManagementEnum Options = 0) =>
             System.IO.File.Copy(Document.Normalize(SourceFullFileName), Document.Normalize(DestinationFullFileName));

@@ -37,6 +37,25 @@ namespace Inventor
             return document;
         }
 
+        /// <summary>A new, unsaved document made from a template file.</summary>
+        public Document Add(DocumentTypeEnum DocumentType, string TemplateFileName = "", bool CreateVisible = true)
+        {
+            var data = Document.Read(Document.Normalize(TemplateFileName));
+            data["DocumentType"] = DocumentType.ToString();
+            data.Remove("InternalName");
+            var document = Document.Create(_application, "", data);
+            var kind = DocumentType.ToString().Substring(1).Replace("DocumentObject", "");
+            document.NewName = kind + (_items.Count(d => d.FullFileName == "" && d.DocumentType == DocumentType) + 1);
+            document.Dirty = true;
+            _items.Add(document);
+            if (CreateVisible)
+            {
+                document.Visible = true;
+                _application.Activate(document);
+            }
+            return document;
+        }
+
         internal Document Find(string fullFileName)
         {
             var path = Document.Normalize(fullFileName);
@@ -106,7 +125,8 @@ namespace Inventor
         }
 
         public string FullFileName { get; private set; }
-        public string DisplayName => Path.GetFileName(FullFileName);
+        internal string NewName;
+        public string DisplayName => FullFileName == "" ? NewName : Path.GetFileName(FullFileName);
         public string InternalName => (string)Data["InternalName"];
         public DocumentTypeEnum DocumentType => TypeOf(FullFileName, Data);
         public PropertySets PropertySets { get; }
@@ -199,8 +219,8 @@ namespace Inventor
         public void SaveAs(string FileName, bool SaveCopyAs)
         {
             var path = Normalize(FileName);
-            var oldFolder = Path.GetDirectoryName(FullFileName);
             var newFolder = Path.GetDirectoryName(path);
+            var oldFolder = FullFileName == "" ? newFolder : Path.GetDirectoryName(FullFileName);
             var saved = (JObject)Data.DeepClone();
             // References stay pointed at the same files from the new folder.
             if (saved["References"] is JArray references)

@@ -4,7 +4,8 @@
 //     { "Name": "VIEW2", "Parent": "VIEW1", "Orientation": "kTopViewOrientation", "X": 10, "Y": 20 } ] } ]
 // (cm; models relative to the drawing's folder). A projected view shows its parent's model at its
 // parent's scale unless it holds its own. A view's size is its model's extents seen from its
-// orientation, times its scale.
+// orientation, times its scale. A sheet's "Sketches" hold placed images: [ { "Images": [ { "File": ...,
+// "X": 1, "Y": 1, "Width": 3, "Height": 3, "Data": base64 of the image when it is not linked } ] } ].
 using System;
 using System.Collections;
 using System.Collections.Generic;
@@ -58,6 +59,7 @@ namespace Inventor
         public double Width => (double?)Stored["Width"] ?? 42.0;
         public double Height => (double?)Stored["Height"] ?? 29.7;
         public DrawingViews DrawingViews => new DrawingViews(this);
+        public DrawingSketches Sketches => new DrawingSketches(this);
         internal JArray StoredViews => Stored["Views"] as JArray ?? (JArray)(Stored["Views"] = new JArray());
     }
 
@@ -143,5 +145,60 @@ namespace Inventor
                 default: return (x, y);
             }
         }
+    }
+
+    public class DrawingSketches
+    {
+        private readonly Sheet _sheet;
+        internal DrawingSketches(Sheet sheet) { _sheet = sheet; }
+
+        public DrawingSketch Add()
+        {
+            var sketches = _sheet.Stored["Sketches"] as JArray ?? (JArray)(_sheet.Stored["Sketches"] = new JArray());
+            var stored = new JObject { ["Images"] = new JArray() };
+            sketches.Add(stored);
+            _sheet.Drawing.Dirty = true;
+            return new DrawingSketch(_sheet, stored);
+        }
+    }
+
+    public class DrawingSketch
+    {
+        private readonly Sheet _sheet;
+        private readonly JObject _stored;
+        internal DrawingSketch(Sheet sheet, JObject stored) { _sheet = sheet; _stored = stored; }
+
+        public void Edit() { }
+        public void ExitEdit() { }
+        public SketchImages SketchImages => new SketchImages(_sheet, (JArray)_stored["Images"]);
+    }
+
+    public class SketchImages
+    {
+        private readonly Sheet _sheet;
+        private readonly JArray _stored;
+        internal SketchImages(Sheet sheet, JArray stored) { _sheet = sheet; _stored = stored; }
+
+        /// <summary>Places a PNG file at 96 dpi with its lower left corner at the position; unlinked, the drawing keeps its bytes.</summary>
+        public SketchImage Add(string FullFileName, Point2d Position, bool Link = true)
+        {
+            var bytes = System.IO.File.ReadAllBytes(Document.Normalize(FullFileName));
+            int Pixels(int at) => (bytes[at] << 24) | (bytes[at + 1] << 16) | (bytes[at + 2] << 8) | bytes[at + 3];
+            var image = new JObject
+            {
+                ["File"] = FullFileName, ["X"] = Position.X, ["Y"] = Position.Y,
+                ["Width"] = Pixels(16) * 2.54 / 96, ["Height"] = Pixels(20) * 2.54 / 96
+            };
+            if (!Link) image["Data"] = Convert.ToBase64String(bytes);
+            _stored.Add(image);
+            _sheet.Drawing.Dirty = true;
+            return new SketchImage { Width = (double)image["Width"], Height = (double)image["Height"] };
+        }
+    }
+
+    public class SketchImage
+    {
+        public double Width { get; internal set; }
+        public double Height { get; internal set; }
     }
 }

@@ -98,7 +98,14 @@ namespace Inventor
                 if (stored != null && stored.Type != JTokenType.Null) return ((JValue)stored).Value;
                 if (Name == "Thumbnail") return null;
                 // Like the host, the part number defaults to the file's name.
-                return Name == "Part Number" ? Path.GetFileNameWithoutExtension(_document.FullFileName) : "";
+                return Name == "Part Number" ? Path.GetFileNameWithoutExtension(_document.DisplayName) : "";
+            }
+            set
+            {
+                var sets = _document.Data["PropertySets"] as JObject ?? (JObject)(_document.Data["PropertySets"] = new JObject());
+                var set = sets[_set.Name] as JObject ?? (JObject)(sets[_set.Name] = new JObject());
+                set[Name] = value == null ? JValue.CreateNull() : JToken.FromObject(value);
+                _document.Dirty = true;
             }
         }
     }

@@ -7,8 +7,7 @@ Imports Inventor
 
 Namespace Prj_Inventor_Tools
     ''' <summary>
-    ''' Button for the bolt maker. No constructor is declared, so only the implicit parameterless
-    ''' one exists and _AddInSite stays Nothing until the property is set.
+    ''' Button for the bolt maker.
     ''' </summary>
     <AdnCommand()>
     Public Class ButtonCmdPartBolt
@@ -16,6 +15,10 @@ Namespace Prj_Inventor_Tools
         Dim _userInputEvents As UserInputEvents
 
         Private _AddInSite As ApplicationAddInSite
+        Public Sub New(ByVal addInSite As ApplicationAddInSite)
+            MyBase.New(addInSite.Application)
+            _AddInSite = addInSite
+        End Sub
         Public Property AddInSite As ApplicationAddInSite
             Get
                 Return _AddInSite
