@@ -21,6 +21,9 @@ namespace Inventor
         public int Count => _items.Count;
         public IEnumerator GetEnumerator() => _items.ToList().GetEnumerator();
 
+        /// <summary>An open document by its position (from 1) or its full file name.</summary>
+        public Document this[object Index] => Index is int i ? _items[i - 1] : get_ItemByName((string)Index);
+
         /// <summary>An open document by its full file name; throws when none is open under it.</summary>
         public Document get_ItemByName(string FullDocumentName) =>
             Find(FullDocumentName) ?? throw new ArgumentException("The document is not open: " + FullDocumentName);

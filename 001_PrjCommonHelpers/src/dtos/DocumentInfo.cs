@@ -6,6 +6,7 @@ namespace Prj_Common.dtos
     public class DocumentInfo
     {
         public bool Rename { get; set; }
+        public bool EqualPartNumber { get; set; }
         public string AssemblyId { get; set; }
         public string AssemblyName { get; set; }
         public string PartId { get; set; }

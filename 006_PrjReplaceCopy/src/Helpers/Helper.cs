@@ -12,6 +12,8 @@ using System.Threading.Tasks;
 using System.Windows.Forms;
 
 using Image = System.Drawing.Image;
+using Prj_Common;
+using dtos = Prj_Common.dtos;
 
 
 

@@ -1,8 +1,15 @@
 using System;
 using System.Collections.Generic;
 using System.Drawing;
+using System.IO;
+using System.Linq;
 using System.Reflection;
+using System.Threading.Tasks;
 using System.Windows.Forms;
+using Prj_Common.dtos;
+using Prj_ReplaceCopy.Helpers;
+using AssemblyDocument = Inventor.AssemblyDocument;
+using ComponentOccurrence = Inventor.ComponentOccurrence;
 
 namespace Prj_ReplaceCopy.forms
 {
@@ -69,7 +76,10 @@ namespace Prj_ReplaceCopy.forms
         public frmRename()
         {
             InitializeComponent();
+            CreateRenameControls();
+            InitializeCumtomcontrolsRename();
             InitializeFormLayout();
+            ArrangeRenameControls();
         }
 
         private void InitializeFormLayout()
@@ -116,7 +126,7 @@ namespace Prj_ReplaceCopy.forms
                 Dock = DockStyle.Top,
                 SizeMode = PictureBoxSizeMode.Zoom,
                 Height = 100,
-                Image = Image.FromFile(@"G:\Mi unidad\Projects\TOOLS\INVENTOR\code\sln_inventor_tools-2025\Prj_ReplaceCopy\Images\spinner2.gif")
+                Image = Properties.Resources.loading2
             };
             rightTopPanel.Controls.Add(pictureBox);
 
@@ -297,6 +307,7 @@ namespace Prj_ReplaceCopy.forms
             // Add columns to the DataGridView
             dataGridView1.Columns.AddRange(
                 renameButtonColumn
+               , chk_EqualCNtoPN
                , clmnassembly_name
                , clmnNewName
                , clmnIioComponentNumber
@@ -447,7 +458,9 @@ namespace Prj_ReplaceCopy.forms
                 MaxInputLength = 30
             };
             // Add columns to the DataGridView
-            dataGridView2.Columns.AddRange( clm_partname
+            dataGridView2.Columns.AddRange(Rename_part
+                ,chk_EqualCNtoPN
+                ,clm_partname
                 ,clmn_partnewname
                 ,clmnIioComponentNumber
                 ,clmnIioParentName
@@ -961,6 +974,207 @@ namespace Prj_ReplaceCopy.forms
             panel4.PerformLayout();
             ResumeLayout(false);
             PerformLayout();
+        }
+    
+        private List<DocumentInfo> documents = new List<DocumentInfo>();
+
+        /// <summary>Creates the controls that InitializeCumtomcontrolsRename sets up.</summary>
+        private void CreateRenameControls()
+        {
+            groupBox_rename = new GroupBox(); groupBox1 = new GroupBox(); pnlprefix = new Panel(); pnlcustom = new Panel();
+            rdbNone = new RadioButton(); rdbPrefix = new RadioButton(); rdbConsecutive = new RadioButton();
+            txtprefix = new TextBox(); txtconsecutive = new TextBox(); txtRegularExpresion = new TextBox(); txtValue = new TextBox(); txtQuantity = new TextBox();
+            comboBox1 = new ComboBox(); listview_regexpre = new ListView(); btnAddregularExpression = new Button(); btnDeleteRowRegexp = new Button();
+            label1 = new Label(); label3 = new Label(); label5 = new Label(); label6 = new Label(); label7 = new Label(); label8 = new Label();
+            label9 = new Label(); label10 = new Label(); label11 = new Label(); label12 = new Label(); label13 = new Label(); lblParts = new Label();
+            Btn_rename = new Button(); btnRename_parts = new Button(); btnClose = new Button();
+            panel1 = new Panel(); panel2 = new Panel(); panel3 = new Panel(); panel4 = new Panel();
+            txtname_filter = new TextBox(); txtPartNumber_assembly_filter = new TextBox(); txtnameParent_assembly_filter = new TextBox();
+            txtfilter_by_partName = new TextBox(); txtfilter_by_partnumber = new TextBox();
+            pictureBox2 = new PictureBox(); pictureBoxLoad = new PictureBox(); statusStrip1 = new StatusStrip(); toolStripStatusLabel1 = new ToolStripStatusLabel();
+        }
+
+        /// <summary>
+        /// Puts the filters above their grids, the rename options and buttons in the control panel, and
+        /// wires the form's events.
+        /// </summary>
+        private void ArrangeRenameControls()
+        {
+            var mainLayout = (TableLayoutPanel)dataGridView1.Parent;
+            mainLayout.Controls.Add(Stack(dataGridView1, panel3, panel1), 0, 0);
+            mainLayout.Controls.Add(Stack(dataGridView2, panel4, panel2), 0, 1);
+            controlPanel.AutoScroll = true;
+            groupBox1.Location = new Point(0, 0);
+            controlPanel.Controls.Add(groupBox1);
+            btnRename_parts.Location = new Point(groupBox1.Right + 10, 20);
+            btnClose.Location = new Point(groupBox1.Right + 10, 60);
+            controlPanel.Controls.AddRange(new Control[] { btnRename_parts, btnClose });
+            Btn_rename.Visible = false;
+            pictureBox2.Visible = false;
+            pictureBoxLoad.Visible = false;
+            listview_regexpre.Columns.Add("Type", 100);
+            listview_regexpre.Columns.Add("Value", 140);
+            listview_regexpre.Columns.Add("Quantity", 80);
+            pnlprefix.Enabled = pnlcustom.Enabled = false;
+
+            dataGridView1.AutoGenerateColumns = dataGridView2.AutoGenerateColumns = false;
+            dataGridView1.AllowUserToAddRows = dataGridView2.AllowUserToAddRows = false;
+            Load += async (s, e) => await LoadData();
+            dataGridView1.SelectionChanged += (s, e) => { ShowParts(); ShowImage(dataGridView1); };
+            dataGridView2.SelectionChanged += (s, e) => ShowImage(dataGridView2);
+            dataGridView1.CellContentClick += dataGridView1_CellContentClick;
+            foreach (var grid in new[] { dataGridView1, dataGridView2 })
+                grid.CurrentCellDirtyStateChanged += (s, e) => { if (grid.CurrentCell is DataGridViewCheckBoxCell) grid.CommitEdit(DataGridViewDataErrorContexts.Commit); };
+            ((DatagridViewCheckBoxHeaderCell)dataGridView2.Columns[0].HeaderCell).OnCheckBoxClicked += state =>
+            {
+                foreach (DataGridViewRow row in dataGridView2.Rows) ((DocumentInfo)row.DataBoundItem).Rename = state;
+                dataGridView2.Refresh();
+            };
+            foreach (var filter in new[] { txtname_filter, txtPartNumber_assembly_filter, txtnameParent_assembly_filter })
+                filter.TextChanged += (s, e) => ShowAssemblies();
+            foreach (var filter in new[] { txtfilter_by_partName, txtfilter_by_partnumber })
+                filter.TextChanged += (s, e) => ShowParts();
+            foreach (var option in new[] { rdbNone, rdbPrefix, rdbConsecutive })
+                option.CheckedChanged += (s, e) => { pnlprefix.Enabled = rdbPrefix.Checked; pnlcustom.Enabled = rdbConsecutive.Checked; };
+            txtconsecutive.TextChanged += (s, e) => txtRegularExpresion.Text = BuildCustomName(StartNumber);
+            btnAddregularExpression.Click += btnAddregularExpression_Click;
+            btnDeleteRowRegexp.Click += (s, e) =>
+            {
+                foreach (ListViewItem item in listview_regexpre.SelectedItems) listview_regexpre.Items.Remove(item);
+                txtRegularExpresion.Text = BuildCustomName(StartNumber);
+            };
+            btnRename_parts.Click += btnRename_parts_Click;
+            btnClose.Click += (s, e) => Close();
+        }
+
+        /// <summary>A grid under its filters and its title bar.</summary>
+        private static Panel Stack(DataGridView grid, Panel filters, Panel title)
+        {
+            var stack = new Panel { Dock = DockStyle.Fill };
+            filters.Dock = DockStyle.Top;
+            filters.Height = 40;
+            title.Dock = DockStyle.Top;
+            stack.Controls.AddRange(new Control[] { grid, filters, title });
+            return stack;
+        }
+
+        private async Task LoadData()
+        {
+            pictureBoxLoad.Visible = true;
+            pictureBoxLoad.BringToFront();
+            documents = await Helper.GetAllDocumentsAssmbly((AssemblyDocument)Helper.Application.ActiveDocument);
+            pictureBoxLoad.Visible = false;
+            ShowAssemblies();
+        }
+
+        private static bool Matches(string value, TextBox filter) =>
+            filter.Text.Length == 0 || (value ?? "").IndexOf(filter.Text, StringComparison.OrdinalIgnoreCase) >= 0;
+
+        private void ShowAssemblies()
+        {
+            dataGridView1.DataSource = documents.Where(d => d.DocumentType == Constants.Assembly_type && Matches(d.AssemblyName, txtname_filter)
+                && Matches(d.ComponentNumber, txtPartNumber_assembly_filter) && Matches(d.ParentName, txtnameParent_assembly_filter)).ToList();
+            ShowParts();
+        }
+
+        /// <summary>The parts the selected assembly references.</summary>
+        private void ShowParts()
+        {
+            var assembly = dataGridView1.CurrentRow?.DataBoundItem as DocumentInfo;
+            dataGridView2.DataSource = documents.Where(d => d.DocumentType == Constants.Part_type && assembly != null && d.ParentId == assembly.AssemblyId
+                && Matches(d.PartName, txtfilter_by_partName) && Matches(d.ComponentNumber, txtfilter_by_partnumber)).ToList();
+        }
+
+        private void ShowImage(DataGridView grid)
+        {
+            if (grid.CurrentRow?.DataBoundItem is DocumentInfo document) pictureBox.Image = document.image;
+        }
+
+        private int StartNumber => int.TryParse(txtconsecutive.Text, out var start) ? start : 1;
+
+        private void btnAddregularExpression_Click(object sender, EventArgs e)
+        {
+            var type = comboBox1.Text;
+            if (!Enum.TryParse(type, out ReguralOptions option) || (option != ReguralOptions.Number && txtValue.Text.Length == 0)
+                || (txtQuantity.Text.Length > 0 && !int.TryParse(txtQuantity.Text, out _)))
+            {
+                MessageBox.Show("Choose a type, give a value to a string or character, and a whole number as quantity.", "Rename", MessageBoxButtons.OK, MessageBoxIcon.Warning);
+                return;
+            }
+            listview_regexpre.Items.Add(new ListViewItem(new[] { type, txtValue.Text, txtQuantity.Text.Length > 0 ? txtQuantity.Text : "1" }));
+            txtRegularExpresion.Text = BuildCustomName(StartNumber);
+        }
+
+        /// <summary>
+        /// The custom name for a number: each item in turn, a string as it is, a character repeated
+        /// quantity times, the number zero-padded to quantity digits.
+        /// </summary>
+        private string BuildCustomName(int number) => string.Concat(listview_regexpre.Items.Cast<ListViewItem>().Select(item =>
+        {
+            var quantity = int.Parse(item.SubItems[2].Text);
+            switch ((ReguralOptions)Enum.Parse(typeof(ReguralOptions), item.Text))
+            {
+                case ReguralOptions.Number: return Helper.GetConsecutive(number, quantity);
+                case ReguralOptions.Character: return new string(item.SubItems[1].Text[0], quantity);
+                default: return item.SubItems[1].Text;
+            }
+        }));
+
+        private async void btnRename_parts_Click(object sender, EventArgs e)
+        {
+            var number = StartNumber;
+            var renamed = 0;
+            foreach (var row in dataGridView2.Rows.Cast<DataGridViewRow>().Where(r => ((DocumentInfo)r.DataBoundItem).Rename).ToList())
+            {
+                var document = (DocumentInfo)row.DataBoundItem;
+                var name = rdbPrefix.Checked ? (txtprefix.Text.Length > 0 ? txtprefix.Text + Path.GetFileNameWithoutExtension(document.FullFileName) : "")
+                         : rdbConsecutive.Checked ? BuildCustomName(number++)
+                         : Convert.ToString(row.Cells["NewName"].Value)?.Trim();
+                if (!string.IsNullOrEmpty(name) && ReplaceCopy(document, name)) renamed++;
+            }
+            MessageBox.Show($"{renamed} parts renamed.", "Rename", MessageBoxButtons.OK, MessageBoxIcon.Information);
+            await LoadData();
+        }
+
+        private async void dataGridView1_CellContentClick(object sender, DataGridViewCellEventArgs e)
+        {
+            if (e.RowIndex < 0 || dataGridView1.Columns[e.ColumnIndex].Name != "btnRename") return;
+            var row = dataGridView1.Rows[e.RowIndex];
+            var name = Convert.ToString(row.Cells["NewName"].Value)?.Trim();
+            if (string.IsNullOrEmpty(name) || !ReplaceCopy((DocumentInfo)row.DataBoundItem, name)) return;
+            MessageBox.Show("1 assembly renamed.", "Rename", MessageBoxButtons.OK, MessageBoxIcon.Information);
+            await LoadData();
+        }
+
+        /// <summary>
+        /// Copies the file under the new name in its folder, gives the copy the new name as Part Number
+        /// when asked, puts the copy in the place of every occurrence of the file in its parent assembly
+        /// and saves the parent.
+        /// </summary>
+        private bool ReplaceCopy(DocumentInfo document, string newName)
+        {
+            var app = Helper.Application;
+            var newPath = Path.Combine(Path.GetDirectoryName(document.FullFileName), newName + Path.GetExtension(document.FullFileName));
+            if (File.Exists(newPath))
+            {
+                MessageBox.Show($"{newPath} already exists: {Path.GetFileName(document.FullFileName)} is not renamed.", "Rename", MessageBoxButtons.OK, MessageBoxIcon.Warning);
+                return false;
+            }
+            app.FileManager.CopyFile(document.FullFileName, newPath);
+            if (document.EqualPartNumber)
+            {
+                var copy = app.Documents.Open(newPath, false);
+                copy.PropertySets[Constants.DesignTrackingProperties][Constants.PartNumberProperty].Value = newName;
+                copy.Save();
+            }
+            if (documents.FirstOrDefault(d => d.DocumentType == Constants.Assembly_type && d.AssemblyId == document.ParentId)?.Document is AssemblyDocument parent)
+            {
+                parent.ComponentDefinition.Occurrences.Cast<ComponentOccurrence>()
+                    .FirstOrDefault(o => string.Equals(((Inventor.Document)o.Definition.Document).FullFileName, document.FullFileName, StringComparison.OrdinalIgnoreCase))
+                    ?.Replace(newPath, true);
+                parent.Save();
+            }
+            return true;
         }
     }
 }
