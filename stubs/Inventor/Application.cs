@@ -21,6 +21,7 @@ namespace Inventor
             CommandManager = new CommandManager();
             UserInterfaceManager = new UserInterfaceManager(this);
             DesignProjectManager = new DesignProjectManager();
+            ApplicationAddIns = new ApplicationAddIns(this);
             _mainWindow = new MainWindow(this);
             MainFrameHWND = (int)_mainWindow.Handle;
             _mainWindow.FormClosed += (s, e) => RaiseQuit();
@@ -40,6 +41,8 @@ namespace Inventor
         public FileManager FileManager { get; } = new FileManager();
         public FileOptions FileOptions { get; } = new FileOptions();
         public TransientGeometry TransientGeometry { get; } = new TransientGeometry();
+        public ApplicationAddIns ApplicationAddIns { get; }
+        public ContentCenter ContentCenter { get; } = new ContentCenter();
 
         /// <summary>Closes the main window, which raises OnQuit.</summary>
         public void Quit()

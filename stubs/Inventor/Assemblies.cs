@@ -1,5 +1,6 @@
 // Stand-in for the host's object model: an assembly's occurrences, kept in its "Occurrences" key as
-// [ { "Name": "Plate:1", "File": "Plate.ipt" } ] (files relative to the assembly's folder). An assembly
+// [ { "Name": "Plate:1", "File": "Plate.ipt", "Transformation": [ 4 rows of 4 ] } ] (files relative to
+// the assembly's folder; the transformation of one placed with a matrix). An assembly
 // written without that key has one occurrence of each part or assembly it references.
 using System;
 using System.Collections;
@@ -68,6 +69,8 @@ namespace Inventor
             var stem = Path.GetFileNameWithoutExtension(path);
             var number = Stored.Count(o => ((string)o["Name"]).StartsWith(stem + ":")) + 1;
             var occurrence = new JObject { ["Name"] = $"{stem}:{number}", ["File"] = Document.Relative(Path.GetDirectoryName(_assembly.FullFileName), path) };
+            if (Position != null)
+                occurrence["Transformation"] = new JArray(Enumerable.Range(0, 4).Select(row => new JArray(Enumerable.Range(0, 4).Select(column => Position.Cells[row, column]))));
             Stored.Add(occurrence);
             _assembly.Reference(path);
             _assembly.Dirty = true;
@@ -116,12 +119,55 @@ namespace Inventor
         }
     }
 
-    public class Matrix { }
+    /// <summary>A 4x4 transformation, cells from 1.</summary>
+    public class Matrix
+    {
+        internal readonly double[,] Cells = { { 1, 0, 0, 0 }, { 0, 1, 0, 0 }, { 0, 0, 1, 0 }, { 0, 0, 0, 1 } };
+        public MatrixCells Cell => new MatrixCells(this);
+
+        /// <summary>A rotation by the angle (radians) about the axis through the centre.</summary>
+        public void SetToRotation(double Angle, Vector Axis, Point Center)
+        {
+            var length = Axis.Length;
+            double x = Axis.X / length, y = Axis.Y / length, z = Axis.Z / length, c = Math.Cos(Angle), s = Math.Sin(Angle), t = 1 - c;
+            var rotation = new[,] { { t * x * x + c, t * x * y - s * z, t * x * z + s * y }, { t * x * y + s * z, t * y * y + c, t * y * z - s * x }, { t * x * z - s * y, t * y * z + s * x, t * z * z + c } };
+            var center = new[] { Center.X, Center.Y, Center.Z };
+            for (var row = 0; row < 3; row++)
+            {
+                for (var column = 0; column < 3; column++) Cells[row, column] = rotation[row, column];
+                Cells[row, 3] = center[row] - (rotation[row, 0] * center[0] + rotation[row, 1] * center[1] + rotation[row, 2] * center[2]);
+            }
+        }
+    }
+
+    public class MatrixCells
+    {
+        private readonly Matrix _matrix;
+        internal MatrixCells(Matrix matrix) { _matrix = matrix; }
+        public double this[int Row, int Column] { get => _matrix.Cells[Row - 1, Column - 1]; set => _matrix.Cells[Row - 1, Column - 1] = value; }
+    }
+
+    public class Vector
+    {
+        public double X { get; set; }
+        public double Y { get; set; }
+        public double Z { get; set; }
+        public double Length => Math.Sqrt(X * X + Y * Y + Z * Z);
+        public double DotProduct(Vector Vector) => X * Vector.X + Y * Vector.Y + Z * Vector.Z;
+
+        public void Normalize()
+        {
+            var length = Length;
+            X /= length; Y /= length; Z /= length;
+        }
+    }
 
     public class TransientGeometry
     {
         public Matrix CreateMatrix() => new Matrix();
         public Point2d CreatePoint2d(double XCoord = 0, double YCoord = 0) => new Point2d { X = XCoord, Y = YCoord };
+        public Point CreatePoint(double XCoord = 0, double YCoord = 0, double ZCoord = 0) => new Point { X = XCoord, Y = YCoord, Z = ZCoord };
+        public Vector CreateVector(double XCoord = 0, double YCoord = 0, double ZCoord = 0) => new Vector { X = XCoord, Y = YCoord, Z = ZCoord };
     }
 
     [Flags]

@@ -7,7 +7,6 @@ using System.Collections.Generic;
 using System.IO;
 using System.IO.IsolatedStorage;
 using System.Reflection;
-using System.Reflection.Metadata;
 using System.Runtime.Serialization.Formatters;
 using System.Text;
 using System.Windows.Forms;
