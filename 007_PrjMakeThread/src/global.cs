@@ -32,9 +32,9 @@ namespace Prj_Make_Thread
                 //gives the major, minor, bugfix, and build version numbers ("major.minor.bugfix.build")
                 string[] values = InventorVerion.DisplayVersion.Split('.');
                 if (Convert.ToDouble(values[0].ToString()) <= 2024)
-                    return @"C:\Users\Public\Documents\Autodesk\Inventor " + values[0].ToString() + @"\Design Data\XLS\en-US\thread.xls";
+                    return System.IO.Path.Combine(_app.FileOptions.DesignDataPath, "XLS", "en-US", "thread.xls");
                 else
-                    return @"C:\Users\Public\Documents\Autodesk\Inventor " + values[0].ToString() + @"\Design Data\XLS\en-US\thread.xlsx";
+                    return System.IO.Path.Combine(_app.FileOptions.DesignDataPath, "XLS", "en-US", "thread.xlsx");
             }
         }
     }

@@ -43,6 +43,7 @@ namespace Inventor
         public TransientGeometry TransientGeometry { get; } = new TransientGeometry();
         public ApplicationAddIns ApplicationAddIns { get; }
         public ContentCenter ContentCenter { get; } = new ContentCenter();
+        public UnitsOfMeasure UnitsOfMeasure { get; } = new UnitsOfMeasure(null);
 
         /// <summary>Closes the main window, which raises OnQuit.</summary>
         public void Quit()

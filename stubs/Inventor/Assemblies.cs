@@ -155,6 +155,11 @@ namespace Inventor
         public double Length => Math.Sqrt(X * X + Y * Y + Z * Z);
         public double DotProduct(Vector Vector) => X * Vector.X + Y * Vector.Y + Z * Vector.Z;
 
+        public void ScaleBy(double Scale)
+        {
+            X *= Scale; Y *= Scale; Z *= Scale;
+        }
+
         public void Normalize()
         {
             var length = Length;
@@ -168,6 +173,7 @@ namespace Inventor
         public Point2d CreatePoint2d(double XCoord = 0, double YCoord = 0) => new Point2d { X = XCoord, Y = YCoord };
         public Point CreatePoint(double XCoord = 0, double YCoord = 0, double ZCoord = 0) => new Point { X = XCoord, Y = YCoord, Z = ZCoord };
         public Vector CreateVector(double XCoord = 0, double YCoord = 0, double ZCoord = 0) => new Vector { X = XCoord, Y = YCoord, Z = ZCoord };
+        public Line CreateLine(Point RootPoint, Vector Direction) => new Line { RootPoint = RootPoint, Direction = Direction };
     }
 
     [Flags]

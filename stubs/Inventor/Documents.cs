@@ -137,6 +137,8 @@ namespace Inventor
         public bool Visible { get; internal set; }
         public bool Dirty { get; set; }
         public stdole.IPictureDisp Thumbnail => null;
+        public SelectSet SelectSet { get; } = new SelectSet();
+        public UnitsOfMeasure UnitsOfMeasure => new UnitsOfMeasure(this);
 
         /// <summary>The full paths this document references.</summary>
         internal IEnumerable<string> ReferencePaths =>

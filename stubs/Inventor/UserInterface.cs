@@ -167,4 +167,8 @@ namespace Inventor
     public class UserInputEvents { }
     public class RadialMarkingMenu { }
     public class ObjectsEnumerator { }
+    public class InteractionEvents { }
+    public class SelectEvents { }
+    public class MouseEvents { }
+    public class View { }
 }
