@@ -28,6 +28,7 @@ namespace Prj_Batch_Drawing_Generator
                     Inventor.Document document = oInvApp.ActiveDocument;
 
                     frm = new Frm_batch_drawing_generator(oInvApp);
+                    frm.FormClosed += frm_FormClosed;
                     InventorMainFrame ownerWindow = new InventorMainFrame(oInvApp.MainFrameHWND);
                     frm.Show(ownerWindow);
                 }

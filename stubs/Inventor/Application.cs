@@ -44,6 +44,9 @@ namespace Inventor
         public ApplicationAddIns ApplicationAddIns { get; }
         public ContentCenter ContentCenter { get; } = new ContentCenter();
         public UnitsOfMeasure UnitsOfMeasure { get; } = new UnitsOfMeasure(null);
+        public TransientObjects TransientObjects { get; } = new TransientObjects();
+        public TransactionManager TransactionManager { get; } = new TransactionManager();
+        public View ActiveView { get; } = new View();
 
         /// <summary>Closes the main window, which raises OnQuit.</summary>
         public void Quit()

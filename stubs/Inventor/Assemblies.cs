@@ -24,7 +24,9 @@ namespace Inventor
         /// <summary>The stored extents, else those of all the occurrences' models together.</summary>
         public Box RangeBox =>
             ((Document)Document).Data["RangeBox"] != null ? Box.Of(((Document)Document).Data["RangeBox"])
-            : Occurrences.Cast<ComponentOccurrence>().Select(o => ((Document)Document).Extents(o.FilePath)).DefaultIfEmpty(new Box()).Aggregate((a, b) => a.Union(b));
+            : Occurrences.Cast<ComponentOccurrence>().Select(o => o.PlacedExtents).DefaultIfEmpty(new Box()).Aggregate((a, b) => a.Union(b));
+
+        public BOM BOM => new BOM((AssemblyDocument)Document);
     }
 
     /// <summary>The definition an occurrence places: the document it stands for.</summary>
@@ -95,6 +97,22 @@ namespace Inventor
         internal string FilePath => _assembly.Resolve((string)_stored["File"]);
         public ComponentDefinition Definition => new ComponentDefinition(_application.Documents.Open(FilePath, false));
         public DocumentTypeEnum DefinitionDocumentType => Document.TypeOf(FilePath, null);
+
+        /// <summary>The extents of the occurrence's model, moved to where the occurrence stands.</summary>
+        internal Box PlacedExtents
+        {
+            get
+            {
+                var box = _assembly.Extents(FilePath);
+                if (!(_stored["Transformation"] is JArray rows)) return box;
+                double x = (double)rows[0][3], y = (double)rows[1][3], z = (double)rows[2][3];
+                return new Box
+                {
+                    MinPoint = new Point { X = box.MinPoint.X + x, Y = box.MinPoint.Y + y, Z = box.MinPoint.Z + z },
+                    MaxPoint = new Point { X = box.MaxPoint.X + x, Y = box.MaxPoint.Y + y, Z = box.MaxPoint.Z + z }
+                };
+            }
+        }
 
         // Reference equality is what callers key dictionaries on.
         public override bool Equals(object obj) => obj is ComponentOccurrence other && other._stored == _stored;

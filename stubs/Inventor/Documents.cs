@@ -78,7 +78,10 @@ namespace Inventor
         internal void Remove(Document document) => _items.Remove(document);
     }
 
-    public class Document
+    /// <summary>The base every document type derives from.</summary>
+    public class _Document { }
+
+    public class Document : _Document
     {
         protected readonly Application _application;
         internal JObject Data;
@@ -151,6 +154,7 @@ namespace Inventor
         /// </summary>
         internal string Resolve(string relative)
         {
+            if (FullFileName == "") return Normalize(relative);
             var path = Normalize(Path.Combine(Path.GetDirectoryName(FullFileName), relative));
             if (System.IO.File.Exists(path)) return path;
             var besideOriginal = _application.Documents.Cast<Document>()
@@ -183,7 +187,20 @@ namespace Inventor
         internal void Reference(string path)
         {
             var references = Data["References"] as JArray ?? (JArray)(Data["References"] = new JArray());
-            if (!ReferencePaths.Contains(path, StringComparer.OrdinalIgnoreCase)) references.Add(Relative(Path.GetDirectoryName(FullFileName), path));
+            if (!ReferencePaths.Contains(path, StringComparer.OrdinalIgnoreCase)) references.Add(ReferenceTo(path));
+        }
+
+        /// <summary>How this document names a file it references: relative to its folder, absolute while it is unsaved.</summary>
+        internal string ReferenceTo(string path) => FullFileName == "" ? Normalize(path) : Relative(Path.GetDirectoryName(FullFileName), path);
+
+        internal Application App => _application;
+
+        /// <summary>Every value that names a referenced file: the file list, occurrences, drawing views and parts list rows.</summary>
+        internal static List<JValue> ReferenceValues(JObject data)
+        {
+            var holders = new[] { data["References"] }.Concat(data.SelectTokens("Occurrences[*].File")).Concat(data.SelectTokens("Sheets[*].Views[*].Model"))
+                .Concat(data.SelectTokens("Sheets[*].PartsLists[*].Rows[*].File"));
+            return holders.OfType<JValue>().Concat(holders.OfType<JArray>().SelectMany(a => a.OfType<JValue>())).ToList();
         }
 
         /// <summary>The extents of a part or assembly, opened invisibly.</summary>
@@ -197,9 +214,8 @@ namespace Inventor
         /// <summary>Every reference to oldPath (file list, occurrences, drawing views) now names newPath.</summary>
         internal void Repoint(string oldPath, string newPath)
         {
-            var relative = Relative(Path.GetDirectoryName(FullFileName), newPath);
-            var holders = new[] { Data["References"] }.Concat(Data.SelectTokens("Occurrences[*].File")).Concat(Data.SelectTokens("Sheets[*].Views[*].Model"));
-            foreach (var value in holders.OfType<JValue>().Concat(holders.OfType<JArray>().SelectMany(a => a.OfType<JValue>())).ToList())
+            var relative = ReferenceTo(newPath);
+            foreach (var value in ReferenceValues(Data))
                 if (string.Equals(Resolve((string)value), oldPath, StringComparison.OrdinalIgnoreCase)) value.Value = relative;
             Dirty = true;
         }
@@ -225,11 +241,9 @@ namespace Inventor
         {
             var path = Normalize(FileName);
             var newFolder = Path.GetDirectoryName(path);
-            var oldFolder = FullFileName == "" ? newFolder : Path.GetDirectoryName(FullFileName);
             var saved = (JObject)Data.DeepClone();
             // References stay pointed at the same files from the new folder.
-            if (saved["References"] is JArray references)
-                saved["References"] = new JArray(references.Select(r => Relative(newFolder, Path.Combine(oldFolder, (string)r))));
+            foreach (var value in ReferenceValues(saved)) value.Value = Relative(newFolder, Resolve((string)value));
             if (SaveCopyAs) { saved["InternalName"] = Guid.NewGuid().ToString("B"); WriteData(path, saved); return; }
             Data = saved;
             FullFileName = path;

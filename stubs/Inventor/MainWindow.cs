@@ -1,5 +1,6 @@
 // Stand-in for the host's main window: one button per ribbon control (a click runs its definition)
 // and a line naming the open documents, the active one first.
+using System;
 using System.Collections.Generic;
 using System.Drawing;
 using System.Linq;
@@ -50,6 +51,8 @@ namespace Inventor
 
         public void RefreshDocuments()
         {
+            // Documents may close on a worker thread (a tool's background task); the label belongs to this one.
+            if (InvokeRequired) { BeginInvoke((Action)RefreshDocuments); return; }
             var names = _application.Documents.Cast<Document>().Where(d => d.Visible)
                 .OrderByDescending(d => d == _application.ActiveDocument).Select(d => d.DisplayName).ToList();
             _documents.Text = names.Count == 0 ? "No document open" : "Open: " + string.Join(", ", names);

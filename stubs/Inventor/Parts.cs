@@ -16,7 +16,8 @@ namespace Inventor
     {
         kExtrudeFeatureObject = 1, kRevolveFeatureObject, kHoleFeatureObject, kFilletFeatureObject, kChamferFeatureObject,
         kThreadFeatureObject, kShellFeatureObject, kRectangularPatternFeatureObject, kCircularPatternFeatureObject, kMirrorFeatureObject,
-        kCoilFeatureObject, kFaceObject, kEdgeObject
+        kCoilFeatureObject, kFaceObject, kEdgeObject, kLinearGeneralDimensionObject, kRadiusGeneralDimensionObject,
+        kDiameterGeneralDimensionObject, kAngularGeneralDimensionObject
     }
 
     /// <summary>The numbers are the stand-in's own.</summary>
@@ -35,6 +36,7 @@ namespace Inventor
 
         public dynamic Document => _part;
         public PartFeatures Features => new PartFeatures(_part);
+        public Material Material => new Material { Name = (string)_part.Data["Material"] ?? "Generic" };
         public PlanarSketches Sketches => new PlanarSketches();
         public SurfaceBodies SurfaceBodies => new SurfaceBodies(_part);
         public WorkAxes WorkAxes => new WorkAxes();
@@ -46,6 +48,11 @@ namespace Inventor
             _part.Data["RangeBox"] != null ? Box.Of(_part.Data["RangeBox"])
             : Features.Stored.Where(f => f["RangeBox"] != null && (string)f["Operation"] != nameof(PartFeatureOperationEnum.kCutOperation))
                 .Select(f => Box.Of(f["RangeBox"])).DefaultIfEmpty(new Box()).Aggregate((a, b) => a.Union(b));
+    }
+
+    public class Material
+    {
+        public string Name { get; internal set; }
     }
 
     public class PartFeatures : IEnumerable

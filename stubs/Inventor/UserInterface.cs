@@ -170,5 +170,8 @@ namespace Inventor
     public class InteractionEvents { }
     public class SelectEvents { }
     public class MouseEvents { }
-    public class View { }
+    public class View
+    {
+        public void Fit(bool Redraw = true) { }
+    }
 }

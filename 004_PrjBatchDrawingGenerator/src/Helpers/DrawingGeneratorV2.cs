@@ -119,6 +119,7 @@ namespace Prj_Batch_Drawing_Generator.Helpers
                     {
                         if (!docHandler.IsValid)
                         {
+                            LogError($"Could not open {sourcePath}");
                             continue;
                         }
 
@@ -910,7 +911,6 @@ namespace Prj_Batch_Drawing_Generator.Helpers
                 {
                     case "TopButton":
                         var topView = drawedViews.drawingViews[3];
-                        totalWidth += topView.Width;
                         totalHeight += topView.Height;
 
                         ViewWidth[3] = topView.Width;
@@ -919,7 +919,6 @@ namespace Prj_Batch_Drawing_Generator.Helpers
                     case "RightButton":
                         var rightView = drawedViews.drawingViews[2];
                         totalWidth += rightView.Width;
-                        totalHeight += rightView.Height;
 
                         ViewWidth[2] = rightView.Width;
                         ViewHeight[2] = rightView.Height;
@@ -927,14 +926,12 @@ namespace Prj_Batch_Drawing_Generator.Helpers
                     case "LeftButton":
                         var leftView = drawedViews.drawingViews[4];
                         totalWidth += leftView.Width;
-                        totalHeight += leftView.Height;
 
                         ViewWidth[4] = leftView.Width;
                         ViewHeight[4] = leftView.Height;
                         break;
                     case "BottomButton":
                         var bottomView = drawedViews.drawingViews[1];
-                        totalWidth += bottomView.Width;
                         totalHeight += bottomView.Height;
 
                         ViewWidth[1] = bottomView.Width;
@@ -982,7 +979,7 @@ namespace Prj_Batch_Drawing_Generator.Helpers
             PosX[3] = PosX[0];
 
             PosY[1] = VerticalSpacing[0] + ViewHeight[1] / 2;
-            PosY[0] = PosY[1] + ViewHeight[3] / 2 + VerticalSpacing[1] + ViewHeight[0] / 2;
+            PosY[0] = PosY[1] + ViewHeight[1] / 2 + VerticalSpacing[1] + ViewHeight[0] / 2;
             PosY[3] = PosY[0] + ViewHeight[0] / 2 + VerticalSpacing[2] + ViewHeight[3] / 2;
             PosY[4] = PosY[0];
             PosY[2] = PosY[0];
