@@ -1,4 +1,4 @@
-Module ModuleBOM
+Public Module ModuleBOM
 
     Public _InvApplication As Inventor.Application
     Public invApp As Inventor.Application
@@ -43,6 +43,7 @@ Module ModuleBOM
         ' .NET 8 offers only a few encodings by default; registering the code-page provider makes
         ' the Windows code pages available before any PDF work starts.
         System.Text.Encoding.RegisterProvider(System.Text.CodePagesEncodingProvider.Instance)
+        If PdfSharp.Fonts.GlobalFontSettings.FontResolver Is Nothing Then PdfSharp.Fonts.GlobalFontSettings.FontResolver = New SystemFontResolver()
 
         AppSettingsRead()
 
@@ -494,7 +495,6 @@ Module ModuleBOM
             Dim dwg_width As Double = item.Width
             validDwg = True
 
-            Dim dwg_size As PdfSharp.PageSize = item.Size
             Dim dwginfo As String = item.Height.Inch.ToString
             ' Sheets are matched on their height as text, so a landscape 11 x 8.5 inch sheet gives
             ' "8.5"; a height such as 8.49 matches no case and falls through to the metric check.
@@ -534,9 +534,8 @@ Module ModuleBOM
             End Select
 
             If validDwg = False Then
-                ' Fix truncates the millimetre height, so any height from 209.0 up to 209.99 mm
-                ' matches "209".
-                Select Case Fix(item.Height.Millimeter.ToString)
+                ' The millimetre height is rounded: a page stored as 419.99994 mm is an A2 sheet.
+                Select Case Math.Round(item.Height.Millimeter)
                     Case "209"
                         wm_size = My.Settings.A4WMSize
                         xoffset = My.Settings.A4XOffset
@@ -582,7 +581,7 @@ Module ModuleBOM
                 ' render.
                 Dim font_options As New PdfSharp.Drawing.XPdfFontOptions(PdfSharp.Pdf.PdfFontEncoding.Unicode)
 
-                Dim font As New PdfSharp.Drawing.XFont(My.Settings.WatermarkFont, wm_size, PdfSharp.Drawing.XFontStyle.BoldItalic, font_options)
+                Dim font As New PdfSharp.Drawing.XFont(My.Settings.WatermarkFont, wm_size, PdfSharp.Drawing.XFontStyleEx.BoldItalic, font_options)
 
                 ' Create a graphical object for the page.
                 Using gfx As PdfSharp.Drawing.XGraphics = PdfSharp.Drawing.XGraphics.FromPdfPage(item, PdfSharp.Drawing.XGraphicsPdfPageOptions.Prepend)

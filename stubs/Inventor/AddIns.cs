@@ -2,12 +2,16 @@
 // Center library is a folder tree beside the stand-in, "Content Center Files/<category>/<family>/",
 // whose member files (sorted by name) are the family's table rows. The Frame Generator add-in's
 // automation records a trim in the active assembly's "FrameTrims" key: [ { "Members": [ names ] } ].
+// The PDF translator writes a drawing as a PDF, one page per sheet at the sheet's size, each view drawn
+// as its frame and name.
 using System;
 using System.Collections;
 using System.Collections.Generic;
 using System.IO;
 using System.Linq;
 using Newtonsoft.Json.Linq;
+using PdfSharp.Drawing;
+using PdfSharp.Pdf;
 
 namespace Inventor
 {
@@ -18,7 +22,8 @@ namespace Inventor
         {
             _items = new List<ApplicationAddIn>
             {
-                new ApplicationAddIn("{AC211AE0-A7A5-4589-916D-81C529DA6D17}", "Frame Generator", new FrameGeneratorAutomation(application))
+                new ApplicationAddIn("{AC211AE0-A7A5-4589-916D-81C529DA6D17}", "Frame Generator", new FrameGeneratorAutomation(application)),
+                new TranslatorAddIn("{0AC6FD96-2F4D-42CE-8BE0-8AEA580399E4}", "Translator: PDF")
             };
         }
 
@@ -41,6 +46,54 @@ namespace Inventor
         public string DisplayName { get; }
         public bool Activated => true;
         public object Automation { get; }
+    }
+
+    public enum IOMechanismEnum { kUnspecifiedIOMechanism = 13057, kFileBrowseIOMechanism = 13059 }
+
+    public enum PrintRangeEnum { kPrintAllSheets = 14082, kPrintCurrentSheet = 14081, kPrintSheetRange = 14083 }
+
+    public class TranslationContext
+    {
+        public IOMechanismEnum Type { get; set; }
+    }
+
+    public class DataMedium
+    {
+        public string FileName { get; set; }
+    }
+
+    public class TranslatorAddIn : ApplicationAddIn
+    {
+        internal TranslatorAddIn(string clientId, string displayName) : base(clientId, displayName, null) { }
+
+        public bool HasSaveCopyAsOptions(object SourceObject, TranslationContext Context, NameValueMap Options) => true;
+
+        /// <summary>Writes the drawing as a PDF: a page per sheet (cm to points), each view's frame and name.</summary>
+        public void SaveCopyAs(object SourceObject, TranslationContext Context, NameValueMap Options, DataMedium TargetData)
+        {
+            var drawing = (DrawingDocument)SourceObject;
+            using (var pdf = new PdfDocument())
+            {
+                foreach (Sheet sheet in drawing.Sheets)
+                {
+                    var page = pdf.AddPage();
+                    page.Width = XUnit.FromCentimeter(sheet.Width);
+                    page.Height = XUnit.FromCentimeter(sheet.Height);
+                    using (var graphics = XGraphics.FromPdfPage(page))
+                    {
+                        var font = new XFont("Arial", 10);
+                        foreach (DrawingView view in sheet.DrawingViews)
+                        {
+                            var frame = new XRect(XUnit.FromCentimeter(view.Position.X - view.Width / 2).Point, XUnit.FromCentimeter(sheet.Height - view.Position.Y - view.Height / 2).Point,
+                                                  XUnit.FromCentimeter(view.Width).Point, XUnit.FromCentimeter(view.Height).Point);
+                            graphics.DrawRectangle(XPens.Black, frame);
+                            graphics.DrawString(view.Name, font, XBrushes.Black, frame.BottomLeft + new XVector(0, 12));
+                        }
+                    }
+                }
+                pdf.Save(Document.Normalize(TargetData.FileName));
+            }
+        }
     }
 
     /// <summary>Trims the frame members of the active assembly: the occurrences of Content Center members.</summary>

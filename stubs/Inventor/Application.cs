@@ -4,6 +4,7 @@ using System;
 using System.Collections;
 using System.Collections.Generic;
 using System.IO;
+using System.Linq;
 using System.Windows.Forms;
 
 namespace Inventor
@@ -47,6 +48,9 @@ namespace Inventor
         public TransientObjects TransientObjects { get; } = new TransientObjects();
         public TransactionManager TransactionManager { get; } = new TransactionManager();
         public View ActiveView { get; } = new View();
+
+        /// <summary>Lets library documents be changed; the stand-in keeps no library apart.</summary>
+        public bool _LibraryDocumentModifiable { get; set; }
 
         /// <summary>Closes the main window, which raises OnQuit.</summary>
         public void Quit()
@@ -139,6 +143,13 @@ namespace Inventor
         private readonly List<KeyValuePair<string, object>> _items = new List<KeyValuePair<string, object>>();
         public int Count => _items.Count;
         public void Add(string Name, object Value) => _items.Add(new KeyValuePair<string, object>(Name, Value));
+
+        [System.Runtime.CompilerServices.IndexerName("Value")]
+        public object this[string Name]
+        {
+            get => _items.Find(i => i.Key == Name).Value;
+            set { _items.RemoveAll(i => i.Key == Name); Add(Name, value); }
+        }
         public IEnumerator GetEnumerator() => _items.GetEnumerator();
     }
 
@@ -148,6 +159,15 @@ namespace Inventor
         /// <summary>Until a project is activated: a default one whose workspace is the current folder.</summary>
         public DesignProject ActiveDesignProject { get; internal set; } = new DesignProject { WorkspacePath = Environment.CurrentDirectory };
         public DesignProjects DesignProjects { get; }
+
+        /// <summary>The file in the source folder, else anywhere under the active project's workspace; "" when none.</summary>
+        public string ResolveFile(string SourcePath, string DestinationFileName)
+        {
+            var beside = Path.Combine(Document.Normalize(SourcePath), DestinationFileName);
+            if (System.IO.File.Exists(beside)) return beside;
+            var workspace = ActiveDesignProject.WorkspacePath;
+            return Directory.Exists(workspace) ? Directory.EnumerateFiles(workspace, DestinationFileName, SearchOption.AllDirectories).FirstOrDefault() ?? "" : "";
+        }
     }
 
     public class DesignProjects : IEnumerable

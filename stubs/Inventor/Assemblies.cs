@@ -27,13 +27,16 @@ namespace Inventor
             : Occurrences.Cast<ComponentOccurrence>().Select(o => o.PlacedExtents).DefaultIfEmpty(new Box()).Aggregate((a, b) => a.Union(b));
 
         public BOM BOM => new BOM((AssemblyDocument)Document);
+        public RepresentationsManager RepresentationsManager => new RepresentationsManager();
     }
 
     /// <summary>The definition an occurrence places: the document it stands for.</summary>
+    /// <summary>The definition an occurrence places: the document it stands for, one object per document.</summary>
     public class ComponentDefinition
     {
         internal ComponentDefinition(Document document) { Document = document; }
         public dynamic Document { get; }
+        public BOM BOM => (Document as AssemblyDocument)?.ComponentDefinition.BOM;
     }
 
     public class ComponentOccurrences : IEnumerable
@@ -62,6 +65,18 @@ namespace Inventor
 
         public int Count => Stored.Count;
         public IEnumerator GetEnumerator() => Stored.Cast<JObject>().Select(o => new ComponentOccurrence(_application, _assembly, o)).ToList().GetEnumerator();
+
+        /// <summary>Every occurrence of the document at any depth of the assembly.</summary>
+        public ComponentOccurrencesEnumerator AllReferencedOccurrences(object Object)
+        {
+            IEnumerable<ComponentOccurrence> Within(ComponentOccurrences occurrences) => occurrences.Cast<ComponentOccurrence>().SelectMany(o =>
+            {
+                var definition = (Document)o.Definition.Document;
+                var below = definition is AssemblyDocument sub ? Within(sub.ComponentDefinition.Occurrences) : Enumerable.Empty<ComponentOccurrence>();
+                return definition == Object ? new[] { o }.Concat(below) : below;
+            });
+            return new ComponentOccurrencesEnumerator(Within(this).ToList());
+        }
 
         /// <summary>Places the file in the assembly once more.</summary>
         public ComponentOccurrence Add(string FullDocumentName, Matrix Position)
@@ -95,7 +110,7 @@ namespace Inventor
 
         public string Name => (string)_stored["Name"];
         internal string FilePath => _assembly.Resolve((string)_stored["File"]);
-        public ComponentDefinition Definition => new ComponentDefinition(_application.Documents.Open(FilePath, false));
+        public ComponentDefinition Definition => _application.Documents.Open(FilePath, false).OccurrenceDefinition;
         public DocumentTypeEnum DefinitionDocumentType => Document.TypeOf(FilePath, null);
 
         /// <summary>The extents of the occurrence's model, moved to where the occurrence stands.</summary>
@@ -135,6 +150,31 @@ namespace Inventor
             _assembly.Reference(newPath);
             _assembly.Dirty = true;
         }
+    }
+
+    public class ComponentOccurrencesEnumerator : IEnumerable
+    {
+        private readonly List<ComponentOccurrence> _items;
+        internal ComponentOccurrencesEnumerator(List<ComponentOccurrence> items) { _items = items; }
+        public int Count => _items.Count;
+        public IEnumerator GetEnumerator() => _items.GetEnumerator();
+    }
+
+    /// <summary>Levels of detail: only the full assembly, "Master", is kept.</summary>
+    public class RepresentationsManager
+    {
+        public LevelOfDetailRepresentations LevelOfDetailRepresentations => new LevelOfDetailRepresentations();
+    }
+
+    public class LevelOfDetailRepresentations
+    {
+        public LevelOfDetailRepresentation this[object Index] =>
+            Index is int || (string)Index == "Master" ? new LevelOfDetailRepresentation() : throw new ArgumentException("No level of detail " + Index);
+    }
+
+    public class LevelOfDetailRepresentation
+    {
+        public void Activate(bool SkipDocumentSave = false) { }
     }
 
     /// <summary>A 4x4 transformation, cells from 1.</summary>

@@ -79,7 +79,14 @@ namespace Inventor
     }
 
     /// <summary>The base every document type derives from.</summary>
-    public class _Document { }
+    public class _Document
+    {
+        public string FullFileName { get; protected internal set; }
+
+        /// <summary>A part's or assembly's definition, for callers that hold a plain document.</summary>
+        public dynamic ComponentDefinition =>
+            this is AssemblyDocument assembly ? assembly.ComponentDefinition : this is PartDocument part ? (object)part.ComponentDefinition : null;
+    }
 
     public class Document : _Document
     {
@@ -130,7 +137,6 @@ namespace Inventor
             }
         }
 
-        public string FullFileName { get; private set; }
         internal string NewName;
         public string DisplayName => FullFileName == "" ? NewName : Path.GetFileName(FullFileName);
         public string InternalName => (string)Data["InternalName"];
@@ -194,6 +200,9 @@ namespace Inventor
         internal string ReferenceTo(string path) => FullFileName == "" ? Normalize(path) : Relative(Path.GetDirectoryName(FullFileName), path);
 
         internal Application App => _application;
+
+        private ComponentDefinition _occurrenceDefinition;
+        internal ComponentDefinition OccurrenceDefinition => _occurrenceDefinition ?? (_occurrenceDefinition = new ComponentDefinition(this));
 
         /// <summary>Every value that names a referenced file: the file list, occurrences, drawing views and parts list rows.</summary>
         internal static List<JValue> ReferenceValues(JObject data)
@@ -280,13 +289,13 @@ namespace Inventor
     public class PartDocument : Document
     {
         internal PartDocument(Application application, string path, JObject data) : base(application, path, data) { }
-        public PartComponentDefinition ComponentDefinition => new PartComponentDefinition(this);
+        public new PartComponentDefinition ComponentDefinition => new PartComponentDefinition(this);
     }
 
     public class AssemblyDocument : Document
     {
         internal AssemblyDocument(Application application, string path, JObject data) : base(application, path, data) { }
-        public AssemblyComponentDefinition ComponentDefinition => new AssemblyComponentDefinition(_application, this);
+        public new AssemblyComponentDefinition ComponentDefinition => new AssemblyComponentDefinition(_application, this);
     }
 
     public class DocumentsEnumerator : IEnumerable

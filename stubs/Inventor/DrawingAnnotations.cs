@@ -240,6 +240,9 @@ namespace Inventor
     public class TransientObjects
     {
         public ObjectCollection CreateObjectCollection(object Collection = null) => new ObjectCollection();
+        public TranslationContext CreateTranslationContext() => new TranslationContext();
+        public NameValueMap CreateNameValueMap() => new NameValueMap();
+        public DataMedium CreateDataMedium() => new DataMedium();
     }
 
     public class TransactionManager

@@ -73,6 +73,14 @@ namespace Inventor
         }
 
         public IEnumerator GetEnumerator() => Names.Select(n => new Property(_document, this, n)).ToList().GetEnumerator();
+
+        /// <summary>A new property of the set with its first value.</summary>
+        public Property Add(object PropValue, string Name = "", object PropId = null)
+        {
+            if (Names.Contains(Name)) throw new ArgumentException("The property exists: " + Name);
+            var property = new Property(_document, this, Name) { Value = PropValue };
+            return property;
+        }
     }
 
     public class Property

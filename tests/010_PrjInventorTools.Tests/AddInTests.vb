@@ -28,12 +28,12 @@ Public Class AddInTests
 
     <Fact>
     Public Sub ToolButtonIsRefusedWithoutLicence()
-        For Each button In {"ButtonCmdAutoSave", "ButtonCmdTest", "ButtonCmdCopyPart", "ButtonCmdCopyAssembly", "ButtonCmdCopyDesign", "ButtonCmdSetProject", "ButtonCmdTest2", "ButtonCmdFeatureStatistics", "ButtonCmdScanViews", "ButtonCmdCopyDesignDrawing", "ButtonCmdPartBolt", "ButtonCmdQrCodeGenerator", "ButtonCmdReplaceCopy", "ButtonCmdFrameGenerator", "ButtonCmdMakeThread", "ButtonCmdDrawingGenerator"}
+        For Each button In {"ButtonCmdAutoSave", "ButtonCmdTest", "ButtonCmdCopyPart", "ButtonCmdCopyAssembly", "ButtonCmdCopyDesign", "ButtonCmdSetProject", "ButtonCmdTest2", "ButtonCmdFeatureStatistics", "ButtonCmdScanViews", "ButtonCmdCopyDesignDrawing", "ButtonCmdPartBolt", "ButtonCmdQrCodeGenerator", "ButtonCmdReplaceCopy", "ButtonCmdFrameGenerator", "ButtonCmdMakeThread", "ButtonCmdDrawingGenerator", "ButtonCmdBOMtoPDF"}
             Dim texts = Click(button)
             Assert.Contains("license is invalid or expired", Assert.Single(texts), StringComparison.OrdinalIgnoreCase)
         Next
         Assert.Empty(System.Windows.Forms.Application.OpenForms.Cast(Of Form)().Where(
-                     Function(f) TypeOf f Is GarvaVel.FrmConfig OrElse TypeOf f Is Prj_Copy_Part.frmCopy OrElse TypeOf f Is Prj_CopyAssembly.forms.frmCopyAssembly OrElse TypeOf f Is Prj_Setup_Project.frm_file_management OrElse TypeOf f Is Prj_CopyDesign.forms.frmCopyDesign OrElse TypeOf f Is Prj_Bolt_Maker.forms.frmBolt OrElse TypeOf f Is Prj_QRCodeGenerator.forms.frmQrCode OrElse TypeOf f Is Prj_ReplaceCopy.forms.frmRename OrElse TypeOf f Is Prj_FrameGenerator.forms.frmFrameGenerator OrElse TypeOf f Is Prj_Make_Thread.forms.frmThread OrElse TypeOf f Is Prj_Batch_Drawing_Generator.Frm_batch_drawing_generator))
+                     Function(f) TypeOf f Is GarvaVel.FrmConfig OrElse TypeOf f Is Prj_Copy_Part.frmCopy OrElse TypeOf f Is Prj_CopyAssembly.forms.frmCopyAssembly OrElse TypeOf f Is Prj_Setup_Project.frm_file_management OrElse TypeOf f Is Prj_CopyDesign.forms.frmCopyDesign OrElse TypeOf f Is Prj_Bolt_Maker.forms.frmBolt OrElse TypeOf f Is Prj_QRCodeGenerator.forms.frmQrCode OrElse TypeOf f Is Prj_ReplaceCopy.forms.frmRename OrElse TypeOf f Is Prj_FrameGenerator.forms.frmFrameGenerator OrElse TypeOf f Is Prj_Make_Thread.forms.frmThread OrElse TypeOf f Is Prj_Batch_Drawing_Generator.Frm_batch_drawing_generator OrElse TypeOf f Is Prj_BOM_to_PDF.Form1))
     End Sub
 
     <Fact>
