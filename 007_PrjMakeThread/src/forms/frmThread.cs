@@ -19,6 +19,8 @@ namespace Prj_Make_Thread.forms
         private readonly Data data;
         private FaceData faceData;
         private string tableUnit;
+        // The table's record that fits the face, for the chosen type.
+        private WorkSheet match;
 
         public frmThread(Inventor.Application app)
         {
@@ -73,13 +75,12 @@ namespace Prj_Make_Thread.forms
         {
             data.getData_from_type(cmbType.Text);
             tableUnit = data.getMesure_from_type(cmbType.Text)[0];
-            var match = data.record_Match_diameter(InventorHelper.converDistance(faceData.diameter, tableUnit));
+            match = data.record_Match_diameter(InventorHelper.converDistance(faceData.diameter, tableUnit));
             Fill(cmbSize, data.getSizes(), match?.size);
         }
 
         private void cmbSize_SelectedIndexChanged(object sender, EventArgs e)
         {
-            var match = data.record_Match_diameter(InventorHelper.converDistance(faceData.diameter, tableUnit));
             Fill(cmbDesignation, data.getDesignations(cmbSize.Text), match?.designation);
         }
 
