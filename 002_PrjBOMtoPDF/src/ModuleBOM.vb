@@ -534,9 +534,10 @@ Public Module ModuleBOM
             End Select
 
             If validDwg = False Then
-                ' The millimetre height is rounded: a page stored as 419.99994 mm is an A2 sheet.
+                ' The millimetre height is rounded: a page stored as 419.99994 mm is an A2 sheet and
+                ' a 210 mm page an A4 sheet.
                 Select Case Math.Round(item.Height.Millimeter)
-                    Case "209"
+                    Case "210"
                         wm_size = My.Settings.A4WMSize
                         xoffset = My.Settings.A4XOffset
                         yoffset = My.Settings.A4YOffset

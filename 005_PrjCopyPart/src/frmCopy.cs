@@ -248,7 +248,7 @@ namespace Prj_Copy_Part
                 dataGridView1.Rows[e.RowIndex].Selected = true;
                 var senderGrid = (DataGridView)sender;
                 DataGridViewRow row = senderGrid.Rows[e.RowIndex];
-                Image image = (Image)row.Cells["image"].Value;
+                Image image = row.Cells["image"].Value as Image;
                 showImage(image);
 
                 string IdAssembly = row.Cells["AssemblyId"].Value.ToString();
@@ -379,7 +379,7 @@ namespace Prj_Copy_Part
             {
                 DGV_Parts.Rows[e.RowIndex].Selected = true;
                 var senderGrid = (DataGridView)sender;
-                Image image = (Image)senderGrid.Rows[e.RowIndex].Cells["image"].Value;
+                Image image = senderGrid.Rows[e.RowIndex].Cells["image"].Value as Image;
                 showImage(image);
             }
 
@@ -445,7 +445,7 @@ namespace Prj_Copy_Part
         {
             if (dataGridView1.SelectedRows.Count > 0)
             {
-                Image image = (Image)dataGridView1.SelectedRows[0].Cells["image"].Value;
+                Image image = dataGridView1.SelectedRows[0].Cells["image"].Value as Image;
                 showImage(image);
             }
         }

@@ -41,8 +41,9 @@ Public Class BOMtoPDFTests
     End Sub
 
     Private Shared Function Drawing(model As String, sizes As String()) As String
-        Dim sheets = sizes.Select(Function(size, i) $"{{ ""Name"": ""Sheet:{i + 1}"", ""Size"": ""k{size}DrawingSheetSize"", ""Width"": {If(size = "A2", 59.4, 42)}, " &
-                                                   $"""Height"": {If(size = "A2", 42, 29.7)}, ""Views"": [ {{ ""Name"": ""VIEW{i + 1}"", ""Model"": ""{model}"", ""X"": 10, ""Y"": 10 }} ] }}")
+        Dim heights As New Dictionary(Of String, Double) From {{"A4", 21}, {"A3", 29.7}, {"A2", 42}}
+        Dim sheets = sizes.Select(Function(size, i) $"{{ ""Name"": ""Sheet:{i + 1}"", ""Size"": ""k{size}DrawingSheetSize"", ""Width"": {heights(size) * Math.Sqrt(2)}, " &
+                                                   $"""Height"": {heights(size)}, ""Views"": [ {{ ""Name"": ""VIEW{i + 1}"", ""Model"": ""{model}"", ""X"": 10, ""Y"": 10 }} ] }}")
         Return $"{{ ""References"": [ ""{model}"" ], ""Sheets"": [ {String.Join(", ", sheets)} ] }}"
     End Function
 
@@ -106,12 +107,17 @@ Public Class BOMtoPDFTests
 
     <Fact>
     Public Sub PlacesTheWatermarkByThePageSize()
+        Write("Plate.idw", Drawing("Plate.ipt", {"A3", "A4"}))
         Run("P-100")
-        ' Bottom left: the A3 sizes put it 21 pt from the left edge at 22 pt, the A2 sizes 26 pt at 27 pt.
-        Dim a3 = Watermarks(Path.Combine(PdfFolder, "Plate.pdf")).Single()
+        ' Bottom left: the A3 sizes put it 21 pt from the left edge at 22 pt, the A4 sizes 16 pt at 17 pt,
+        ' the A2 sizes 26 pt at 27 pt.
+        Dim plate = Watermarks(Path.Combine(PdfFolder, "Plate.pdf"))
+        Dim a3 = plate(0)
         Assert.Equal(21, a3.X, 0)
         Assert.Equal(22, a3.Size, 0)
         Assert.InRange(a3.Y, 21, 21 + 22)
+        Assert.Equal(16, plate(1).X, 0)
+        Assert.Equal(17, plate(1).Size, 0)
         Dim a2 = Watermarks(Path.Combine(PdfFolder, "Frame.pdf")).Single()
         Assert.Equal(26, a2.X, 0)
         Assert.Equal(27, a2.Size, 0)

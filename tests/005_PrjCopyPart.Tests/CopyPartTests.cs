@@ -37,6 +37,16 @@ namespace Prj_Copy_Part.Tests
 
         private DataGridViewRow Part(string name) => Grid("DGV_Parts").Rows.Cast<DataGridViewRow>().Single(r => (string)r.Cells["PartName"].Value == name);
 
+        /// <summary>Clicks a cell with the mouse, as the user does.</summary>
+        private static void Click(DataGridViewCell cell)
+        {
+            var grid = cell.DataGridView;
+            var box = grid.GetCellDisplayRectangle(cell.ColumnIndex, cell.RowIndex, false);
+            var at = new MouseEventArgs(MouseButtons.Left, 1, box.X + box.Width / 2, box.Y + box.Height / 2, 0);
+            foreach (var handler in new[] { "OnMouseDown", "OnMouseClick", "OnMouseUp" })
+                typeof(DataGridView).GetMethod(handler, System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).Invoke(grid, new object[] { at });
+        }
+
         private static string[] Occurrences(string assembly) =>
             JObject.Parse(File.ReadAllText(assembly))["Occurrences"]?.Select(o => (string)o["File"]).ToArray() ?? new string[0];
 
@@ -46,7 +56,9 @@ namespace Prj_Copy_Part.Tests
             Assert.Equal(new[] { "Top.iam", "Sub.iam" }, Grid("dataGridView1").Rows.Cast<DataGridViewRow>().Select(r => (string)r.Cells["AssemblyName"].Value));
             var plate = Part("Plate.ipt");
             Assert.Equal("PN-Plate", plate.Cells["ComponentNumber"].Value);
-            plate.Cells[0].Value = true;
+            Click(plate.Cells[0]);
+            Click(plate.Cells["NewName"]);
+            Assert.Equal(true, plate.Cells[0].Value);
             plate.Cells["NewName"].Value = "Plate";
             plate.Cells["NumberCopy"].Value = "2";
 
