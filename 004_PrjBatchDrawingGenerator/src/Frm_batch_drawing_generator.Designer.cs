@@ -83,7 +83,7 @@ namespace Prj_Batch_Drawing_Generator
             // label2
             this.label2.Location = new System.Drawing.Point(12, 156);
             this.label2.Name = "label2";
-            this.label2.Size = new System.Drawing.Size(120, 20);
+            this.label2.Size = new System.Drawing.Size(115, 20);
             this.label2.Text = "Template";
             // txtTemplate
             this.txtTemplate.Location = new System.Drawing.Point(130, 153);
@@ -98,7 +98,7 @@ namespace Prj_Batch_Drawing_Generator
             // label3
             this.label3.Location = new System.Drawing.Point(12, 186);
             this.label3.Name = "label3";
-            this.label3.Size = new System.Drawing.Size(120, 20);
+            this.label3.Size = new System.Drawing.Size(115, 20);
             this.label3.Text = "Output folder";
             // txtOutput
             this.txtOutput.Location = new System.Drawing.Point(130, 183);
@@ -113,7 +113,7 @@ namespace Prj_Batch_Drawing_Generator
             // label4
             this.label4.Location = new System.Drawing.Point(12, 220);
             this.label4.Name = "label4";
-            this.label4.Size = new System.Drawing.Size(120, 20);
+            this.label4.Size = new System.Drawing.Size(115, 20);
             this.label4.Text = "Sheet size";
             // cmbSheetSize
             this.cmbSheetSize.Location = new System.Drawing.Point(130, 217);
@@ -123,7 +123,7 @@ namespace Prj_Batch_Drawing_Generator
             // label5
             this.label5.Location = new System.Drawing.Point(330, 220);
             this.label5.Name = "label5";
-            this.label5.Size = new System.Drawing.Size(120, 20);
+            this.label5.Size = new System.Drawing.Size(95, 20);
             this.label5.Text = "Orientation";
             // cmbPageOrientation
             this.cmbPageOrientation.Location = new System.Drawing.Point(430, 217);
@@ -133,7 +133,7 @@ namespace Prj_Batch_Drawing_Generator
             // label6
             this.label6.Location = new System.Drawing.Point(12, 250);
             this.label6.Name = "label6";
-            this.label6.Size = new System.Drawing.Size(120, 20);
+            this.label6.Size = new System.Drawing.Size(115, 20);
             this.label6.Text = "View orientation";
             // cmbViewOrientation
             this.cmbViewOrientation.Location = new System.Drawing.Point(130, 247);
@@ -143,7 +143,7 @@ namespace Prj_Batch_Drawing_Generator
             // label7
             this.label7.Location = new System.Drawing.Point(330, 250);
             this.label7.Name = "label7";
-            this.label7.Size = new System.Drawing.Size(120, 20);
+            this.label7.Size = new System.Drawing.Size(95, 20);
             this.label7.Text = "View style";
             // cmbViewStyle
             this.cmbViewStyle.Location = new System.Drawing.Point(430, 247);
@@ -153,7 +153,7 @@ namespace Prj_Batch_Drawing_Generator
             // label8
             this.label8.Location = new System.Drawing.Point(12, 280);
             this.label8.Name = "label8";
-            this.label8.Size = new System.Drawing.Size(120, 20);
+            this.label8.Size = new System.Drawing.Size(115, 20);
             this.label8.Text = "Model view";
             // txtModelView
             this.txtModelView.Location = new System.Drawing.Point(130, 277);
@@ -162,7 +162,7 @@ namespace Prj_Batch_Drawing_Generator
             // label9
             this.label9.Location = new System.Drawing.Point(330, 280);
             this.label9.Name = "label9";
-            this.label9.Size = new System.Drawing.Size(120, 20);
+            this.label9.Size = new System.Drawing.Size(95, 20);
             this.label9.Text = "Scale";
             // txtScale
             this.txtScale.Location = new System.Drawing.Point(430, 277);
@@ -176,7 +176,7 @@ namespace Prj_Batch_Drawing_Generator
             // label10
             this.label10.Location = new System.Drawing.Point(12, 312);
             this.label10.Name = "label10";
-            this.label10.Size = new System.Drawing.Size(120, 20);
+            this.label10.Size = new System.Drawing.Size(115, 20);
             this.label10.Text = "Projected views";
             // TopButton
             this.TopButton.Location = new System.Drawing.Point(130, 308);

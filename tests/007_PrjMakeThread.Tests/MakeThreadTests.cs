@@ -96,6 +96,13 @@ namespace Prj_Make_Thread.Tests
         }
 
         [Fact]
+        public void InAMetrePartShowsTheDiameterInMetres()
+        {
+            var (form, _) = Run(Open("kMeterLengthUnits"), 1, 1);
+            Assert.Equal("0.01 m", Shown(form, "txtDiameter"));
+        }
+
+        [Fact]
         public void RefusesOneEntityOrAFlatFace()
         {
             var part = Open();

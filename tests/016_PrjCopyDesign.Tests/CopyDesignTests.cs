@@ -9,7 +9,8 @@ using Xunit;
 
 namespace Prj_CopyDesign.Tests
 {
-    /// <summary>Copy Design v2 on a drawing of an assembly with a sub-assembly, two parts and a presentation.</summary>
+    /// <summary>Copy Design v2 on a drawing of an assembly with a sub-assembly, two parts and a presentation in
+    /// another folder than its assembly.</summary>
     public class CopyDesignTests : IDisposable
     {
         private static readonly Inventor.Application App = new Inventor.Application();
@@ -22,9 +23,9 @@ namespace Prj_CopyDesign.Tests
             Directory.CreateDirectory(Source(Path.Combine("asm", "sub")));
             Directory.CreateDirectory(Source("parts"));
             Directory.CreateDirectory(Target(""));
-            File.WriteAllText(Source("Top.idw"), @"{ ""References"": [ ""asm/Top.iam"", ""asm/Top.ipn"" ],
+            File.WriteAllText(Source("Top.idw"), @"{ ""References"": [ ""asm/Top.iam"", ""Top.ipn"" ],
                 ""Sheets"": [ { ""Name"": ""Sheet:1"", ""Views"": [ { ""Name"": ""VIEW1"", ""Model"": ""asm/Top.iam"" } ] } ] }");
-            File.WriteAllText(Source("asm/Top.ipn"), @"{ ""References"": [ ""Top.iam"" ] }");
+            File.WriteAllText(Source("Top.ipn"), @"{ ""References"": [ ""asm/Top.iam"" ] }");
             File.WriteAllText(Source("asm/Top.iam"), @"{ ""References"": [ ""sub/Sub.iam"", ""../parts/Plate.ipt"" ] }");
             File.WriteAllText(Source("asm/sub/Sub.iam"), @"{ ""References"": [ ""../../parts/Pin.ipt"" ] }");
             File.WriteAllText(Source("parts/Plate.ipt"), "{}");
@@ -63,8 +64,9 @@ namespace Prj_CopyDesign.Tests
             Assert.Equal(new[] { Target("Top.iam"), Target("Top.ipn") }, References(Target("Top.idw")));
             Assert.Equal(new[] { Target("Sub.iam"), Target("Plate.ipt") }, References(Target("Top.iam")));
             Assert.Equal(new[] { Target("Pin.ipt") }, References(Target("Sub.iam")));
+            Assert.Equal(new[] { Target("Top.iam") }, References(Target("Top.ipn")));
             Assert.True(File.Exists(Target("Plate.ipt")) && File.Exists(Target("Pin.ipt")));
-            Assert.Equal(new[] { Source("asm/Top.iam"), Source("asm/Top.ipn") }.Select(Path.GetFullPath), References(Source("Top.idw")));
+            Assert.Equal(new[] { Source("asm/Top.iam"), Source("Top.ipn") }.Select(Path.GetFullPath), References(Source("Top.idw")));
 
             Assert.Contains("already exist", Assert.Single(Dialogs.Answer(Dialogs.Find<Button>(form, "btnCopy").PerformClick)));
         }

@@ -981,17 +981,50 @@ namespace Prj_ReplaceCopy.forms
         /// <summary>Creates the controls that InitializeCumtomcontrolsRename sets up.</summary>
         private void CreateRenameControls()
         {
-            groupBox_rename = new GroupBox(); groupBox1 = new GroupBox(); pnlprefix = new Panel(); pnlcustom = new Panel();
-            rdbNone = new RadioButton(); rdbPrefix = new RadioButton(); rdbConsecutive = new RadioButton();
-            txtprefix = new TextBox(); txtconsecutive = new TextBox(); txtRegularExpresion = new TextBox(); txtValue = new TextBox(); txtQuantity = new TextBox();
-            comboBox1 = new ComboBox(); listview_regexpre = new ListView(); btnAddregularExpression = new Button(); btnDeleteRowRegexp = new Button();
-            label1 = new Label(); label3 = new Label(); label5 = new Label(); label6 = new Label(); label7 = new Label(); label8 = new Label();
-            label9 = new Label(); label10 = new Label(); label11 = new Label(); label12 = new Label(); label13 = new Label(); lblParts = new Label();
-            Btn_rename = new Button(); btnRename_parts = new Button(); btnClose = new Button();
-            panel1 = new Panel(); panel2 = new Panel(); panel3 = new Panel(); panel4 = new Panel();
-            txtname_filter = new TextBox(); txtPartNumber_assembly_filter = new TextBox(); txtnameParent_assembly_filter = new TextBox();
-            txtfilter_by_partName = new TextBox(); txtfilter_by_partnumber = new TextBox();
-            pictureBox2 = new PictureBox(); pictureBoxLoad = new PictureBox(); statusStrip1 = new StatusStrip(); toolStripStatusLabel1 = new ToolStripStatusLabel();
+            groupBox_rename = new GroupBox();
+            groupBox1 = new GroupBox();
+            pnlprefix = new Panel();
+            pnlcustom = new Panel();
+            rdbNone = new RadioButton();
+            rdbPrefix = new RadioButton();
+            rdbConsecutive = new RadioButton();
+            txtprefix = new TextBox();
+            txtconsecutive = new TextBox();
+            txtRegularExpresion = new TextBox();
+            txtValue = new TextBox();
+            txtQuantity = new TextBox();
+            comboBox1 = new ComboBox();
+            listview_regexpre = new ListView();
+            btnAddregularExpression = new Button();
+            btnDeleteRowRegexp = new Button();
+            label1 = new Label();
+            label3 = new Label();
+            label5 = new Label();
+            label6 = new Label();
+            label7 = new Label();
+            label8 = new Label();
+            label9 = new Label();
+            label10 = new Label();
+            label11 = new Label();
+            label12 = new Label();
+            label13 = new Label();
+            lblParts = new Label();
+            Btn_rename = new Button();
+            btnRename_parts = new Button();
+            btnClose = new Button();
+            panel1 = new Panel();
+            panel2 = new Panel();
+            panel3 = new Panel();
+            panel4 = new Panel();
+            txtname_filter = new TextBox();
+            txtPartNumber_assembly_filter = new TextBox();
+            txtnameParent_assembly_filter = new TextBox();
+            txtfilter_by_partName = new TextBox();
+            txtfilter_by_partnumber = new TextBox();
+            pictureBox2 = new PictureBox();
+            pictureBoxLoad = new PictureBox();
+            statusStrip1 = new StatusStrip();
+            toolStripStatusLabel1 = new ToolStripStatusLabel();
         }
 
         /// <summary>

@@ -198,7 +198,7 @@ namespace Prj_Make_Thread.helpers
                     tipoUnidad = "mm";
                     break;
                 case UnitsTypeEnum.kMeterLengthUnits:
-                    tipoUnidad = "mt";
+                    tipoUnidad = "m";
                     break;
                 case UnitsTypeEnum.kKilometerLengthUnits:
                     tipoUnidad = "mi";

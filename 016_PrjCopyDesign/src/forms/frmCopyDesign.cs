@@ -69,7 +69,7 @@ namespace Prj_CopyDesign.forms
             {
                 foreach (var copy in copies)
                     application.FileManager.CopyFile(copy.Key, copy.Value);
-                foreach (var info in lst_documentInfo.Where(d => d.DocumentType is "Drawing" or "Assembly").GroupBy(d => d.FullFileName).Select(g => g.First()))
+                foreach (var info in lst_documentInfo.Where(d => d.DocumentType is "Drawing" or "Assembly" or "Presentation").GroupBy(d => d.FullFileName).Select(g => g.First()))
                     Repoint(copies[info.FullFileName], copies);
                 MessageBox.Show($"The drawing and its {copies.Count - 1} referenced files were copied to {folder}.", "Copy Design", MessageBoxButtons.OK, MessageBoxIcon.Information);
             }
@@ -79,7 +79,7 @@ namespace Prj_CopyDesign.forms
             }
         }
 
-        /// <summary>Points a copied drawing or assembly at the copies of the files it references, and saves it.</summary>
+        /// <summary>Points a copied drawing, assembly or presentation at the copies of the files it references, and saves it.</summary>
         private void Repoint(string copy, Dictionary<string, string> copies)
         {
             var document = application.Documents.Open(copy, false);
