@@ -152,12 +152,9 @@ namespace Inventor
         }
     }
 
-    public class ComponentOccurrencesEnumerator : IEnumerable
+    public class ComponentOccurrencesEnumerator : ObjectList<ComponentOccurrence>
     {
-        private readonly List<ComponentOccurrence> _items;
-        internal ComponentOccurrencesEnumerator(List<ComponentOccurrence> items) { _items = items; }
-        public int Count => _items.Count;
-        public IEnumerator GetEnumerator() => _items.GetEnumerator();
+        internal ComponentOccurrencesEnumerator(List<ComponentOccurrence> items) : base(items) { }
     }
 
     /// <summary>Levels of detail: only the full assembly, "Master", is kept.</summary>

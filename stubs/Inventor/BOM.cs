@@ -114,8 +114,8 @@ namespace Inventor
             if (PrimaryColumnTitle != "Item") throw new ArgumentException("Unknown column " + PrimaryColumnTitle);
             BOMRowsEnumerator Sorted(BOMRowsEnumerator rows)
             {
-                foreach (var row in rows.Rows.Where(r => r.ChildRows != null)) row.ChildRows = Sorted(row.ChildRows);
-                var ordered = rows.Rows.OrderBy(r => r.ItemNumber, Comparer<string>.Create(CompareItems)).ToList();
+                foreach (var row in rows.Items.Where(r => r.ChildRows != null)) row.ChildRows = Sorted(row.ChildRows);
+                var ordered = rows.Items.OrderBy(r => r.ItemNumber, Comparer<string>.Create(CompareItems)).ToList();
                 if (!PrimaryColumnAscending) ordered.Reverse();
                 return new BOMRowsEnumerator(ordered);
             }
@@ -138,7 +138,7 @@ namespace Inventor
         public void Export(string FileName, FileFormatEnum FileFormat, object Options = null)
         {
             var columns = _bom.Columns;
-            IEnumerable<BOMRow> All(BOMRowsEnumerator rows) => rows.Rows.SelectMany(r => new[] { r }.Concat(r.ChildRows == null ? new BOMRow[0] : All(r.ChildRows)));
+            IEnumerable<BOMRow> All(BOMRowsEnumerator rows) => rows.Items.SelectMany(r => new[] { r }.Concat(r.ChildRows == null ? new BOMRow[0] : All(r.ChildRows)));
             var lines = All(BOMRows).Select(r => columns.Select(r.Value).ToArray()).ToList();
             var path = Document.Normalize(FileName);
             if (FileFormat == FileFormatEnum.kMicrosoftExcelFormat)
@@ -161,13 +161,10 @@ namespace Inventor
         }
     }
 
-    public class BOMRowsEnumerator : IEnumerable
+    public class BOMRowsEnumerator : ObjectList<BOMRow>
     {
-        internal readonly List<BOMRow> Rows;
-        internal BOMRowsEnumerator(List<BOMRow> rows) { Rows = rows; }
-        public int Count => Rows.Count;
-        public BOMRow this[int Index] => Rows[Index - 1];
-        public IEnumerator GetEnumerator() => Rows.GetEnumerator();
+        internal BOMRowsEnumerator(List<BOMRow> rows) : base(rows) { }
+        public BOMRow this[int Index] => Items[Index - 1];
     }
 
     public class BOMRow

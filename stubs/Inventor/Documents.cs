@@ -298,12 +298,18 @@ namespace Inventor
         public new AssemblyComponentDefinition ComponentDefinition => new AssemblyComponentDefinition(_application, this);
     }
 
-    public class DocumentsEnumerator : IEnumerable
+    /// <summary>The objects a collection or enumerator of the object model hands out, in order.</summary>
+    public abstract class ObjectList<T> : IEnumerable
     {
-        private readonly List<Document> _items;
-        internal DocumentsEnumerator(List<Document> items) { _items = items; }
-        public int Count => _items.Count;
-        public IEnumerator GetEnumerator() => _items.GetEnumerator();
+        internal readonly List<T> Items;
+        internal ObjectList(List<T> items) { Items = items; }
+        public int Count => Items.Count;
+        public IEnumerator GetEnumerator() => Items.GetEnumerator();
+    }
+
+    public class DocumentsEnumerator : ObjectList<Document>
+    {
+        internal DocumentsEnumerator(List<Document> items) : base(items) { }
     }
 
     public partial class DrawingDocument : Document
@@ -336,12 +342,9 @@ namespace Inventor
         }
     }
 
-    public class FileDescriptorsEnumerator : IEnumerable
+    public class FileDescriptorsEnumerator : ObjectList<FileDescriptor>
     {
-        private readonly List<FileDescriptor> _items;
-        internal FileDescriptorsEnumerator(List<FileDescriptor> items) { _items = items; }
-        public int Count => _items.Count;
-        public IEnumerator GetEnumerator() => _items.GetEnumerator();
+        internal FileDescriptorsEnumerator(List<FileDescriptor> items) : base(items) { }
     }
 
     public class FileDescriptor

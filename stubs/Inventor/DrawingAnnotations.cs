@@ -126,13 +126,10 @@ namespace Inventor
         internal string Occurrence;
     }
 
-    public class DrawingCurvesEnumerator : IEnumerable
+    public class DrawingCurvesEnumerator : ObjectList<DrawingCurve>
     {
-        private readonly List<DrawingCurve> _items;
-        internal DrawingCurvesEnumerator(List<DrawingCurve> items) { _items = items; }
-        public int Count => _items.Count;
-        public DrawingCurve this[int Index] => _items[Index - 1];
-        public IEnumerator GetEnumerator() => _items.GetEnumerator();
+        internal DrawingCurvesEnumerator(List<DrawingCurve> items) : base(items) { }
+        public DrawingCurve this[int Index] => Items[Index - 1];
     }
 
     public class DrawingDimensions : IEnumerable
@@ -174,12 +171,9 @@ namespace Inventor
         }
     }
 
-    public class GeneralDimensionsEnumerator : IEnumerable
+    public class GeneralDimensionsEnumerator : ObjectList<DrawingDimension>
     {
-        private readonly List<DrawingDimension> _items;
-        internal GeneralDimensionsEnumerator(List<DrawingDimension> items) { _items = items; }
-        public int Count => _items.Count;
-        public IEnumerator GetEnumerator() => _items.GetEnumerator();
+        internal GeneralDimensionsEnumerator(List<DrawingDimension> items) : base(items) { }
     }
 
     public class DrawingDimension

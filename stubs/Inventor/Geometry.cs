@@ -65,22 +65,16 @@ namespace Inventor
         public Edges Edges => new Edges((_part.Data["Edges"] as JArray ?? new JArray()).Cast<JObject>().Select(e => new Edge(e)).ToList());
     }
 
-    public class Faces : IEnumerable
+    public class Faces : ObjectList<Face>
     {
-        private readonly List<Face> _items;
-        internal Faces(List<Face> items) { _items = items; }
-        public int Count => _items.Count;
-        public Face this[int Index] => _items[Index - 1];
-        public IEnumerator GetEnumerator() => _items.GetEnumerator();
+        internal Faces(List<Face> items) : base(items) { }
+        public Face this[int Index] => Items[Index - 1];
     }
 
-    public class Edges : IEnumerable
+    public class Edges : ObjectList<Edge>
     {
-        private readonly List<Edge> _items;
-        internal Edges(List<Edge> items) { _items = items; }
-        public int Count => _items.Count;
-        public Edge this[int Index] => _items[Index - 1];
-        public IEnumerator GetEnumerator() => _items.GetEnumerator();
+        internal Edges(List<Edge> items) : base(items) { }
+        public Edge this[int Index] => Items[Index - 1];
     }
 
     public class Face
