@@ -135,6 +135,31 @@ namespace Prj_Batch_Drawing_Generator.Tests
         }
 
         [Fact]
+        public void OneDrawingWithNoModelToDrawWritesNothing()
+        {
+            Assert.Contains("0 drawings written", Generate(form =>
+            {
+                Dialogs.Find<CheckBox>(form, "chkOneDrawing").Checked = true;
+                Dialogs.Find<CheckBox>(form, "chkIncludeParts").Checked = false;
+                Dialogs.Find<ListBox>(form, "lstSources").Items[0] = Path.Combine(Models, "Plate.ipt");
+            }));
+            Assert.False(Directory.Exists(Output) && Directory.GetFiles(Output).Any());
+        }
+
+        [Fact]
+        public void FirstVersionFitsBothViewsToTheSheetsWidthAndHeightInInches()
+        {
+            // 40 x 6 x 40 cm: the front view fits the A3 sheet's 14.5 in width at 0.75 (its height would allow 3),
+            // the top view is 40 cm high and fits its 9.7 in height at 0.5.
+            System.IO.File.WriteAllText(Path.Combine(Models, "Wide.ipt"), @"{ ""RangeBox"": { ""MinPoint"": [ 0, 0, 0 ], ""MaxPoint"": [ 40, 6, 40 ] } }");
+            var template = App.FileManager.GetTemplateFile(DocumentTypeEnum.kDrawingDocumentObject);
+            Task.Run(() => new DrawingGenerator(App).GenerateDrawingsBatchAsync(new[] { Path.Combine(Models, "Wide.ipt") }, template, Output, new DrawingConfiguration()))
+                .GetAwaiter().GetResult();
+            var views = Assert.Single(Sheets(Path.Combine(Output, "Wide.idw"))).DrawingViews.Cast<DrawingView>().ToList();
+            Assert.Equal(new[] { 0.75, 0.5 }, views.Select(v => v.Scale));
+        }
+
+        [Fact]
         public void FirstVersionCopiesTheModelsIPropertiesIntoItsDrawings()
         {
             var template = App.FileManager.GetTemplateFile(DocumentTypeEnum.kDrawingDocumentObject);

@@ -462,7 +462,7 @@ namespace Prj_Batch_Drawing_Generator.Helpers
             catch (Exception ex)
             {
 
-                MessageBox.Show("Failed to add projected view: " + ex.Message);
+                LogError("Failed to add projected view: " + ex.Message);
             }
         }
 
@@ -1045,7 +1045,7 @@ namespace Prj_Batch_Drawing_Generator.Helpers
                 IsFit = false;
                 for (int i = dblScale.Length - 1; i >= 0; i--)
                 {
-                    if ((dblScale[i] * viewWidth) < (widthCm) / 2.54)
+                    if ((dblScale[i] * viewWidth) < widthCm)
                     {
                         strStartScale = dblScale[i].ToString();
                         IsFit = true;
@@ -1055,7 +1055,7 @@ namespace Prj_Batch_Drawing_Generator.Helpers
 
                 if (IsFit == false)
                 {
-                    int iRate = (int)(viewWidth / ((widthCm) / 2.54) + 1);
+                    int iRate = (int)(viewWidth / widthCm + 1);
                     strStartScale = "1/" + iRate.ToString();
                 }
             }
@@ -1068,9 +1068,10 @@ namespace Prj_Batch_Drawing_Generator.Helpers
                 IsFit = false;
                 for (int i = dblScale.Length - 1; i >= 0; i--)
                 {
-                    if ((dblScale[i] * viewHeight) < (heightCm) / 2.54)
+                    if ((dblScale[i] * viewHeight) < heightCm)
                     {
-                        strStartScale = dblScale[i].ToString();
+                        // keep the width's scale where it is the smaller
+                        if (dblScale[i] < view.Scale) strStartScale = dblScale[i].ToString();
                         IsFit = true;
                         break;
                     }
@@ -1078,8 +1079,8 @@ namespace Prj_Batch_Drawing_Generator.Helpers
 
                 if (IsFit == false)
                 {
-                    int iRate = (int)(viewHeight / ((heightCm) / 2.54) + 1);
-                    strStartScale = "1/" + iRate.ToString();
+                    int iRate = (int)(viewHeight / heightCm + 1);
+                    if (1.0 / iRate < view.Scale) strStartScale = "1/" + iRate.ToString();
                 }
             }
 
@@ -1123,22 +1124,24 @@ namespace Prj_Batch_Drawing_Generator.Helpers
             heightInch = sheet.Height * dbl2Cm - 2*sheetMargin;
             widthInch = sheet.Width * dbl2Cm - 2 * sheetMargin;
 
+            // the width's scale, which the height's may only lower
+            double widthScale = double.MaxValue;
             if (widthInch > 0)
             {
                 viewWidth = view.Width / view.Scale / 2.54;
-                for (int i = dblScale.Length - 1; i >= 0; i--)
+                for (int i = dblScale.Length - 1; i >= 0 && widthScale == double.MaxValue; i--)
                 {
-                    if (dblScale[i] * viewWidth < (widthInch) / 2.54)
-                        return dblScale[i];
+                    if (dblScale[i] * viewWidth < widthInch)
+                        widthScale = dblScale[i];
                 }
 
 
-                int iRate = (int)(viewWidth / ((widthInch) / 2.54) + 1);
-                if (iRate > 0)
+                int iRate = (int)(viewWidth / widthInch + 1);
+                if (widthScale == double.MaxValue && iRate > 0)
                 {
                     string strStartScale = "1/" + iRate.ToString();
                     double scaleVal = ConvertScaleToDecimal(strStartScale);
-                    return scaleVal;
+                    widthScale = scaleVal;
                 }
             }
             if (heightInch > 0)
@@ -1146,20 +1149,20 @@ namespace Prj_Batch_Drawing_Generator.Helpers
                 viewHeight = view.Height / view.Scale / 2.54;
                 for (int i = dblScale.Length - 1; i >= 0; i--)
                 {
-                    if (dblScale[i] * viewHeight < (heightInch) / 2.54)
-                        return dblScale[i];
+                    if (dblScale[i] * viewHeight < heightInch)
+                        return Math.Min(dblScale[i], widthScale);
                 }
 
 
-                int iRate = (int)(viewHeight / (heightInch / 2.54) + 1);
+                int iRate = (int)(viewHeight / heightInch + 1);
                 if (iRate > 0)
                 {
                     string strStartScale = "1/" + iRate.ToString();
                     double scaleVal = ConvertScaleToDecimal(strStartScale);
-                    return scaleVal;
+                    return Math.Min(scaleVal, widthScale);
                 }
             }
-            return thisScale;
+            return widthScale == double.MaxValue ? thisScale : widthScale;
         }
 
         public static double ConvertScaleToDecimal(string scaleText)

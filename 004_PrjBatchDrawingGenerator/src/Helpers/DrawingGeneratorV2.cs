@@ -186,9 +186,10 @@ namespace Prj_Batch_Drawing_Generator.Helpers
             // Finalize single-doc mode
             if (config.oneDrawing && oneDrawingDoc != null)
             {
-                oneDrawingDoc.SaveAs(oneDocOutputPath, true);
+                // with no model processed there is no path and nothing to save
+                if (oneDocOutputPath != string.Empty) oneDrawingDoc.SaveAs(oneDocOutputPath, true);
                 oneDrawingDoc.Close();
-                generatedFiles.Add(oneDocOutputPath);
+                if (oneDocOutputPath != string.Empty) generatedFiles.Add(oneDocOutputPath);
             }
 
             // Final progress report
@@ -301,7 +302,7 @@ namespace Prj_Batch_Drawing_Generator.Helpers
                         finalScale,
                         config.ViewOrientation,
                         config.ViewStyle,
-                        config.modelView,
+                        config.modelView == "Primary" ? "" : config.modelView,
                         Type.Missing,
                         Type.Missing
                     );
@@ -631,7 +632,7 @@ namespace Prj_Batch_Drawing_Generator.Helpers
                 for (int i = standard_scales.Length - 1; i >= 0; i--)
                 {
                     // Compare values; if below threshold, assign the scale
-                    if (standard_scales[i] * widthView_Inch < usefulWidth / 2.54)
+                    if (standard_scales[i] * widthView_Inch < usefulWidth)
                     {
                         strStartScale = standard_scales[i].ToString();
                         scaleFound = true;
@@ -641,7 +642,7 @@ namespace Prj_Batch_Drawing_Generator.Helpers
 
                 if (!scaleFound)
                 {
-                    int scale2 = (int)((widthView_Inch / (usefulWidth / 2.54)) + 1);
+                    int scale2 = (int)((widthView_Inch / usefulWidth) + 1);
                     strStartScale = "1/" + scale2.ToString();
                 }
             }
@@ -658,9 +659,10 @@ namespace Prj_Batch_Drawing_Generator.Helpers
 
                 for (int i = standard_scales.Length - 1; i >= 0; i--)
                 {
-                    if (standard_scales[i] * heightView_Inch < usefulHeight / 2.54)
+                    if (standard_scales[i] * heightView_Inch < usefulHeight)
                     {
-                        strStartScale = standard_scales[i].ToString();
+                        // keep the width's scale where it is the smaller
+                        if (standard_scales[i] < view.Scale) strStartScale = standard_scales[i].ToString();
                         scaleFound = true;
                         break;
                     }
@@ -668,8 +670,8 @@ namespace Prj_Batch_Drawing_Generator.Helpers
 
                 if (!scaleFound)
                 {
-                    int scale2 = (int)((heightView_Inch / (usefulHeight / 2.54)) + 1);
-                    strStartScale = "1/" + scale2.ToString();
+                    int scale2 = (int)((heightView_Inch / usefulHeight) + 1);
+                    if (1.0 / scale2 < view.Scale) strStartScale = "1/" + scale2.ToString();
                 }
             }
 

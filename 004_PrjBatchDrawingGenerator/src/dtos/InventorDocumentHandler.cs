@@ -68,9 +68,9 @@ namespace Prj_Batch_Drawing_Generator.dtos
                 if (_abiertoPorNosotros)
                 {
                     if (Doc.Dirty)
-                        Doc.Close(true);
-                    else
                         Doc.Close(false);
+                    else
+                        Doc.Close(true);
                 }
             }
             catch { }
