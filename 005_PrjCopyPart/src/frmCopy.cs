@@ -337,13 +337,12 @@ namespace Prj_Copy_Part
             {
                 return;
             }
-            string nameWithoutExtension = Path.GetFileNameWithoutExtension(oPath);
             try
             {
                 for (int i = 0; i < NumberCopies; i++)
                 {
                     //get the new name and path
-                    string newFilePath = oPath.Replace(nameWithoutExtension, $"{NewName}-{i}");
+                    string newFilePath = Path.Combine(Path.GetDirectoryName(oPath), $"{NewName}-{i}" + Path.GetExtension(oPath));
 
                     //verify if already exist a file with the new name and path
                     if (System.IO.File.Exists(newFilePath))

@@ -12,7 +12,8 @@ namespace Prj_Copy_Part.Tests
     public class CopyPartTests : IDisposable
     {
         private static readonly Inventor.Application App = new Inventor.Application();
-        private readonly string _folder = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "copypart-" + Guid.NewGuid().ToString("N"))).FullName;
+        // The folder's name holds a part's name: a copy changes only the file's name.
+        private readonly string _folder = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "Plate-" + Guid.NewGuid().ToString("N"))).FullName;
         private readonly frmCopy _form;
 
         public CopyPartTests()
