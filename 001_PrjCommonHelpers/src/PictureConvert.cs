@@ -71,11 +71,11 @@ namespace Prj_Common
                             BboxRight = (short)width,
                             BboxBottom = (short)height
                         };
-                        return (Image)new Metafile(handle, header, false).Clone();
+                        using (var metafile = new Metafile(handle, header, false)) return (Image)metafile.Clone();
                     case NativeMethods.PICTYPE_ICON:
                         return (Image)Icon.FromHandle(handle).ToBitmap();
                     case NativeMethods.PICTYPE_ENHMETAFILE:
-                        return (Image)new Metafile(handle, false).Clone();
+                        using (var metafile = new Metafile(handle, false)) return (Image)metafile.Clone();
                     default:
                         throw new ArgumentException("AXUnknownImage", nameof(type));
                 }

@@ -235,12 +235,12 @@ namespace Prj_ReplaceCopy.Helpers
 
                 // Encontrar la propiedad específica en un PropertySet
                 PropertySet? designTrackingProperties = document.PropertySets.OfType<PropertySet>()
-                  .FirstOrDefault(ps => ps.DisplayName == "Design Tracking Properties");
+                  .FirstOrDefault(ps => ps.Name == "Design Tracking Properties");
 
 
                 var properties = designTrackingProperties.OfType<Property>();
 
-                Property? property = properties.FirstOrDefault(pro => pro.DisplayName == "Part Number");
+                Property? property = properties.FirstOrDefault(pro => pro.Name == "Part Number");
 
 
                     var image = await PictureConvert.GetPictureFromIPicture(document.Thumbnail);
