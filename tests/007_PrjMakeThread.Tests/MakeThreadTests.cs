@@ -103,6 +103,26 @@ namespace Prj_Make_Thread.Tests
         }
 
         [Fact]
+        public void ATaperTableTakesItsDesignationFromTheSecondColumnAndHasNoClasses()
+        {
+            var table = Path.Combine(_folder, "taper.xlsx");
+            using (var workbook = new ClosedXML.Excel.XLWorkbook())
+            {
+                var sheet = workbook.AddWorksheet("NPT");
+                sheet.Cell(1, 1).Value = "in T";
+                foreach (var (column, value) in new[] { (1, "1/8"), (2, "1/8-27 NPT"), (3, "NPT 1/8"), (5, "0.037"), (6, "0.75"), (7, "0.405") })
+                    sheet.Cell(4, column).Value = value;
+                sheet.Cell(4, 20).Value = "";
+                workbook.SaveAs(table);
+            }
+            var data = new Prj_Make_Thread.data.Data(new Prj_Make_Thread.helpers.Read_From_ExcelDataReader(table));
+            data.getData_from_type("NPT");
+            Assert.Equal(new[] { "1/8-27 NPT" }, data.getDesignations("1/8"));
+            Assert.Equal(new[] { "" }, data.getClass("1/8-27 NPT", "1/8", false));
+            Assert.Equal(0.405, data.record_Match_diameter(0.3).mayor_dia_ex_max);
+        }
+
+        [Fact]
         public void RefusesOneEntityOrAFlatFace()
         {
             var part = Open();

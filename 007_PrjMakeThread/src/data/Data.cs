@@ -33,7 +33,7 @@ namespace Prj_Make_Thread.data
         {            
             if (getMesure_from_type(type)[1] == "T")
             {
-                lst_data = _excel_reader.Read_file_not_taper(type);
+                lst_data = _excel_reader.Read_types_taper(type);
             }
             else
             {

@@ -201,7 +201,7 @@ namespace Prj_Make_Thread.helpers
                     tipoUnidad = "m";
                     break;
                 case UnitsTypeEnum.kKilometerLengthUnits:
-                    tipoUnidad = "mi";
+                    tipoUnidad = "km";
                     break;
                 case UnitsTypeEnum.kInchLengthUnits:
                     tipoUnidad = "in";
@@ -210,7 +210,7 @@ namespace Prj_Make_Thread.helpers
                     tipoUnidad = "ft";
                     break;
                 case UnitsTypeEnum.kYardLengthUnits:
-                    tipoUnidad = "yr";
+                    tipoUnidad = "yd";
                     break;
                 case UnitsTypeEnum.kMileLengthUnits:
                     tipoUnidad = "mi";
@@ -242,8 +242,11 @@ namespace Prj_Make_Thread.helpers
                 case "ft":
                     return Global.app.UnitsOfMeasure.ConvertUnits(distance, "cm", "ft");
 
-                case "yr":
-                    return Global.app.UnitsOfMeasure.ConvertUnits(distance, "cm", "yr");
+                case "yd":
+                    return Global.app.UnitsOfMeasure.ConvertUnits(distance, "cm", "yd");
+
+                case "km":
+                    return Global.app.UnitsOfMeasure.ConvertUnits(distance, "cm", "km");
 
                 default:
                     return distance;

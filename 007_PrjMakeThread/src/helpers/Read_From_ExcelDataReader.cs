@@ -125,6 +125,32 @@ namespace Prj_Make_Thread.helpers
             }
         }
 
+        /// <summary>A taper sheet: the designation in the second column, and no classes.</summary>
+        public List<WorkSheet> Read_types_taper(string sheetName)
+        {
+            using (var stream = File.Open(_pathExcelFile, FileMode.Open, FileAccess.Read))
+            using (var reader = ExcelReaderFactory.CreateReader(stream))
+            {
+                var sheet = reader.AsDataSet().Tables[sheetName] ?? throw new ArgumentException($"Sheet '{sheetName}' not found in the workbook.");
+                return sheet.Rows.Cast<DataRow>().Skip(3).Select(row => new WorkSheet
+                {
+                    size = row[0]?.ToString(),
+                    designation = row[1]?.ToString(),
+                    pitch = ConvertToDouble(row[4]),
+                    class_e = "",
+                    mayor_dia_ex_max = ConvertToDouble(row[6]),
+                    mayor_dia_ex_min = ConvertToDouble(row[7]),
+                    minor_dia_ex_max = ConvertToDouble(row[10]),
+                    minor_dia_ex_min = ConvertToDouble(row[11]),
+                    class_i = "",
+                    minor_dia_int_max = ConvertToDouble(row[14]),
+                    minor_dia_int_min = ConvertToDouble(row[15]),
+                    mayor_dia_int_max = ConvertToDouble(row[18]),
+                    mayor_dia_int_min = ConvertToDouble(row[19])
+                }).ToList();
+            }
+        }
+
         private double ConvertToDouble(object cellValue)
         {
             // Comprueba si el valor puede convertirse a double
