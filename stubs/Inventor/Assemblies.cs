@@ -209,6 +209,7 @@ namespace Inventor
         public double Z { get; set; }
         public double Length => Math.Sqrt(X * X + Y * Y + Z * Z);
         public double DotProduct(Vector Vector) => X * Vector.X + Y * Vector.Y + Z * Vector.Z;
+        public Vector CrossProduct(Vector Vector) => new Vector { X = Y * Vector.Z - Z * Vector.Y, Y = Z * Vector.X - X * Vector.Z, Z = X * Vector.Y - Y * Vector.X };
 
         public void ScaleBy(double Scale)
         {

@@ -80,10 +80,11 @@ namespace Prj_FrameGenerator.Tests
             return (loaded, generated);
         }
 
-        // Each placed occurrence: its file's name and where it stands.
+        // Each placed occurrence: its file's name, where it stands and where its profile's length axis (Z) points.
         private string[] Placed() =>
             JObject.Parse(File.ReadAllText(Path.Combine(_folder, "Frame.iam")))["Occurrences"]
-                .Select(o => $"{Path.GetFileName((string)o["File"])} at {o["Transformation"][0][3]},{o["Transformation"][1][3]},{o["Transformation"][2][3]}").ToArray();
+                .Select(o => $"{Path.GetFileName((string)o["File"])} at {o["Transformation"][0][3]},{o["Transformation"][1][3]},{o["Transformation"][2][3]}"
+                             + $" along {string.Join(",", Enumerable.Range(0, 3).Select(r => Math.Round((double)o["Transformation"][r][2], 6)))}").ToArray();
 
         private string[] Trimmed() =>
             JObject.Parse(File.ReadAllText(Path.Combine(_folder, "Frame.iam")))["FrameTrims"].Single()["Members"].Select(m => (string)m).ToArray();
@@ -94,7 +95,7 @@ namespace Prj_FrameGenerator.Tests
             var (loaded, generated) = Generate(Excel(Lines.Concat(new[] { new object[] { "x", 0, 0, 1, 1, 1, "EN", "Angle Sections", "L50x50x5" } })));
             Assert.Contains("Error reading row 5", Assert.Single(loaded));
             Assert.Contains("3 of 3 members placed", Assert.Single(generated));
-            Assert.Equal(new[] { "L50x50x5.ipt at 0,0,0", "L40x40x4.ipt at 0,50,0", "SHS40x40x3.ipt at 0,0,10" }, Placed());
+            Assert.Equal(new[] { "L50x50x5.ipt at 0,0,0 along 1,0,0", "L40x40x4.ipt at 0,50,0 along 1,0,0", "SHS40x40x3.ipt at 0,0,10 along 0,1,0" }, Placed());
             Assert.Equal(new[] { "L50x50x5:1", "L40x40x4:1", "SHS40x40x3:1" }, Trimmed());
         }
 
@@ -104,7 +105,7 @@ namespace Prj_FrameGenerator.Tests
             var (loaded, generated) = Generate(Json(Lines));
             Assert.Empty(loaded);
             Assert.Contains("3 of 3 members placed", Assert.Single(generated));
-            Assert.Equal(new[] { "L50x50x5.ipt at 0,0,0", "L40x40x4.ipt at 0,50,0", "SHS40x40x3.ipt at 0,0,10" }, Placed());
+            Assert.Equal(new[] { "L50x50x5.ipt at 0,0,0 along 1,0,0", "L40x40x4.ipt at 0,50,0 along 1,0,0", "SHS40x40x3.ipt at 0,0,10 along 0,1,0" }, Placed());
         }
 
         [Fact]

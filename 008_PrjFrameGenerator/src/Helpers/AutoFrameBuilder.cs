@@ -92,9 +92,12 @@ namespace Prj_FrameGenerator.Helpers
 
             if (family == null) return null;
 
-            // Compute rotation angle
+            // Compute rotation angle from the profile's length axis (Z) to the member's direction
             direction.Normalize();
-            var angle = Math.Acos(direction.DotProduct(direction));
+            var profileAxis = _invApp.TransientGeometry.CreateVector(0, 0, 1);
+            var angle = Math.Acos(profileAxis.DotProduct(direction));
+            var rotationAxis = profileAxis.CrossProduct(direction);
+            if (rotationAxis.Length == 0) rotationAxis = _invApp.TransientGeometry.CreateVector(1, 0, 0); // along Z: no turn or a half turn
             Inventor.ContentTableRow frame;
 
             frame = family.TableRows[1]; // Use the first size row
@@ -102,7 +105,7 @@ namespace Prj_FrameGenerator.Helpers
             // Create transformation matrix to position frame
             var matrix = _invApp.TransientGeometry.CreateMatrix();
             direction.Normalize();
-            matrix.SetToRotation(angle, direction, _invApp.TransientGeometry.CreatePoint(0, 0, 0));
+            matrix.SetToRotation(angle, rotationAxis, _invApp.TransientGeometry.CreatePoint(0, 0, 0));
             matrix.Cell[1, 4] = start.X;
             matrix.Cell[2, 4] = start.Y;
             matrix.Cell[3, 4] = start.Z;
@@ -135,7 +138,7 @@ namespace Prj_FrameGenerator.Helpers
         public List<FrameMember> LoadFromExcel(string path)
         {
             var members = new List<FrameMember>();
-            var workbook = new XLWorkbook(path);
+            using var workbook = new XLWorkbook(path);
             var sheet = workbook.Worksheet(1);
 
             int row = 2;
