@@ -120,6 +120,10 @@ namespace GarvaVel
                         _autosaveLongTime = AutoSaveServiceLongTime.GetInstance();
                         _autosaveLongTime.Start(longTimeMilliseconds, fileManagerLongTime);
                     }
+                    else if (AutoSaveServiceLongTime.GetInstance().Timer != null)
+                    {
+                        AutoSaveServiceLongTime.GetInstance().Stop();
+                    }
                 }
                 else
                 {

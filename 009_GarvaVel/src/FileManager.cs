@@ -1,6 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.IO;
+using System.Threading.Tasks;
 using Inventor;
 using GarvaVel.Helpers;
 using File = System.IO.File;
@@ -61,7 +62,7 @@ namespace GarvaVel
                     //Config versions
                     if (_config.keepVersion)
                     {
-                       deleteFilesBynumber(await Helper.getlistFilesOfDocumentAsync(_document, _config.DocLocation, _config.Location), _config.VerToKeep, _document);
+                       await deleteFilesBynumber(await Helper.getlistFilesOfDocumentAsync(_document, _config.DocLocation, _config.Location), _config.VerToKeep, _document);
                     }
 
                     //Config REmove Files
@@ -95,7 +96,7 @@ namespace GarvaVel
         /// <param name="files">Files of the document</param>
         /// <param name="desired">Number of files to keep</param>
         /// <param name="_document">Document whose files are checked</param>
-        public async void deleteFilesBynumber(string[] files, int desired, Document _document)
+        public async Task deleteFilesBynumber(string[] files, int desired, Document _document)
         {
             if (files != null)
             {
@@ -108,7 +109,7 @@ namespace GarvaVel
 
                 string[] filesListToRemove = await Helper.getlistFilesOfDocumentAsync(_document, _config.DocLocation, _config.Location);
                 // Volver a llamar a la función para verificar si se necesita más eliminación
-                deleteFilesBynumber(filesListToRemove, desired,_document);
+                await deleteFilesBynumber(filesListToRemove, desired,_document);
             }
         }
 

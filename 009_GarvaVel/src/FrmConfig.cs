@@ -116,7 +116,6 @@ namespace GarvaVel
                 {
                     transactionScope.Dispose();
                     MessageBox.Show("An error has ocurred: " + ex.Message, "An error has ocurred", MessageBoxButtons.OK, MessageBoxIcon.Error);
-                    throw ex;
                 }
             }
 
@@ -262,12 +261,12 @@ namespace GarvaVel
 
         private void btn_browse_Click(object sender, EventArgs e)
         {
-            txt_path_location_short.Text = SelectFolder();
+            txt_path_location_short.Text = SelectFolder() ?? txt_path_location_short.Text;
         }
 
         private void btn_browse_long_Click(object sender, EventArgs e)
         {
-            txt_path_location_long.Text = SelectFolder();
+            txt_path_location_long.Text = SelectFolder() ?? txt_path_location_long.Text;
         }
 
 

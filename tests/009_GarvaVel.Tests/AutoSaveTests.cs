@@ -98,6 +98,13 @@ namespace GarvaVel.Tests
             Assert.True(AutoSaveService.GetInstance().Timer.Enabled);
             Assert.Equal(3600000, AutoSaveServiceLongTime.GetInstance().Timer.Interval);
 
+            // Long-time saving off while autosave stays on stops only its timer.
+            config.EnableLongTime = false;
+            System.IO.File.WriteAllText(Global.PathJsonConfig, JsonConvert.SerializeObject(config));
+            AutoSave.launch_autoSave();
+            Assert.True(AutoSaveService.GetInstance().Timer.Enabled);
+            Assert.False(AutoSaveServiceLongTime.GetInstance().Timer.Enabled);
+
             config.EnableAutosave = false;
             System.IO.File.WriteAllText(Global.PathJsonConfig, JsonConvert.SerializeObject(config));
             AutoSave.launch_autoSave();
@@ -108,6 +115,9 @@ namespace GarvaVel.Tests
         private string[] SaveWithOlderCopies(Configuration rule)
         {
             foreach (var file in Directory.GetFiles(_backups)) System.IO.File.Delete(file);
+            // The oldest copy belongs to another part whose name ends in Pin.
+            System.IO.File.WriteAllText(Path.Combine(_backups, "KingPin_2019-01-01T120000.ipt"), "{}");
+            System.IO.File.SetLastWriteTime(Path.Combine(_backups, "KingPin_2019-01-01T120000.ipt"), DateTime.Now.AddHours(-10));
             for (int hour = 1; hour <= 3; hour++)
             {
                 var old = Path.Combine(_backups, $"Pin_2020-01-0{hour}T120000.ipt");
@@ -130,6 +140,7 @@ namespace GarvaVel.Tests
             var kept = SaveWithOlderCopies(new Configuration { keepVersion = true, VerToKeep = 2 });
             Assert.Equal(2, kept.Length);
             Assert.Equal("Pin_2020-01-01T120000.ipt", kept[0]);
+            Assert.True(System.IO.File.Exists(Path.Combine(_backups, "KingPin_2019-01-01T120000.ipt")));
 
             kept = SaveWithOlderCopies(new Configuration { RemoveFiles = true, VerToKeep = 1, RemOldThan = new RemOldThan { Value = 3, Unit = "Hours" } });
             Assert.Equal(2, kept.Length);

@@ -117,7 +117,7 @@ namespace GarvaVel.Helpers
             if (Directory.Exists(path))
             {
                 var files = Directory.GetFiles(path);
-                string versionPattern = Regex.Escape(nameFile) + "\\.\\d{4}\\.ipt$";
+                string versionPattern = "^" + Regex.Escape(nameFile) + (DocLocation ? "\\.\\d{4}" : "_\\d{4}-\\d{2}-\\d{2}T\\d{6}") + Regex.Escape(Path.GetExtension(doc.FullFileName)) + "$";
 
                 result = files.Count(file => Regex.IsMatch(Path.GetFileName(file), versionPattern));
                 return result;
@@ -147,7 +147,7 @@ namespace GarvaVel.Helpers
             if (Directory.Exists(path))
             {
                 var files = Directory.GetFiles(path);
-                string versionPattern = Regex.Escape(nameFile) + "\\.\\d{4}\\.ipt$";
+                string versionPattern = "^" + Regex.Escape(nameFile) + (DocLocation ? "\\.\\d{4}" : "_\\d{4}-\\d{2}-\\d{2}T\\d{6}") + Regex.Escape(Path.GetExtension(doc.FullFileName)) + "$";
                 result = files.Where(file => Regex.IsMatch(Path.GetFileName(file), versionPattern)).ToArray();
             }
             return result;
@@ -166,12 +166,12 @@ namespace GarvaVel.Helpers
                     string[] result = null;
                     if (DocLocation)
                     {
-                        versionPattern = fileName + "\\.\\d{4}" + fileExtension;
+                        versionPattern = "^" + fileName + "\\.\\d{4}" + fileExtension + "$";
                         path = Path.GetDirectoryName(doc.FullFileName) + "\\OldVersions";
                     }
                     else
                     {
-                        versionPattern = fileName + "_\\d{4}-\\d{2}-\\d{2}T\\d{6}" + fileExtension;
+                        versionPattern = "^" + fileName + "_\\d{4}-\\d{2}-\\d{2}T\\d{6}" + fileExtension + "$";
                         path = location;
                     }
 
