@@ -38,7 +38,8 @@ Module GlobalVariables
 
     ReadOnly Property PathJsonConfig() As String
         Get
-            Return "G:\Mi unidad\Projects\TOOLS\INVENTOR\code\sln_inventor_tools\GarvaVel\Resource\Config.json"
+            ' Auto Save's config, shipped beside GarvaVel.dll.
+            Return GarvaVel.[Global].PathJsonConfig
         End Get
     End Property
 

@@ -40,10 +40,10 @@ Public Module InfomartionUserMachine
         Dim activeUser As System.IntPtr = System.IntPtr.Zero
         Dim activeUserLength As Integer = 0
 
-        If WTSQuerySessionInformation(System.IntPtr.Zero, sessionid, WTS_INFO_CLASS.WTSUserName, activeUser, activeUserLength) AndAlso activeUserLength > 1 Then
+        If WTSQuerySessionInformation(System.IntPtr.Zero, sessionid, WTS_INFO_CLASS.WTSUserName, activeUser, activeUserLength) Then
             Dim user_name = Marshal.PtrToStringAnsi(activeUser)
             WTSFreeMemory(activeUser)
-            Return user_name
+            If activeUserLength > 1 Then Return user_name
         End If
 
         Return "No Active User Found"

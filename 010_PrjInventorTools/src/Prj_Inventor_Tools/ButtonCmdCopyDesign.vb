@@ -23,7 +23,7 @@ Public Class ButtonCmdCopyDesign
     End Property
     Public Overrides ReadOnly Property DisplayName As String
         Get
-            Return "Copy" + vbCrLf + "Assembly"
+            Return "Copy" + vbCrLf + "Design"
         End Get
     End Property
 

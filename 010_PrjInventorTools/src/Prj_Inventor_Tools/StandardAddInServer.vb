@@ -239,6 +239,7 @@ Namespace Prj_Inventor_Tools
             ' This method is called when the add-in is being deactivated.
 
             MyBase.Deactivate()
+            If _updateTimer IsNot Nothing Then _updateTimer.Dispose()
             ' Assigning Nothing to a WithEvents field detaches its OnQuit handler.
             _applicationEvents = Nothing
             Globals.g_inventorApplication = Nothing
@@ -306,7 +307,7 @@ Namespace Prj_Inventor_Tools
 
         Public ReadOnly Property PathCongigAutoSave As String
             Get
-                Return "Prj_Inventor_Tools.ribbons.xml"
+                Return GlobalVariables.PathJsonConfig
             End Get
 
         End Property
