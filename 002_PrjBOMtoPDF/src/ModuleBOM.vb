@@ -57,7 +57,7 @@ Public Module ModuleBOM
         aDoc = invApp.ActiveDocument
 
         ' Only an assembly opens the form.
-        If aDoc.DocumentType = Inventor.DocumentTypeEnum.kAssemblyDocumentObject Then
+        If aDoc IsNot Nothing AndAlso aDoc.DocumentType = Inventor.DocumentTypeEnum.kAssemblyDocumentObject Then
             oForm.ShowDialog()
         Else
             MsgBox("You must have a valid Assembly document open before using this code!")
@@ -186,6 +186,8 @@ Public Module ModuleBOM
         If askCreatePDF Then
             Dim DwgPresence As String = FindDrawingFile(oAsmDoc)
             If DwgPresence <> "" Then
+                ' The top-level assembly is one of itself.
+                activeCompQty = 1
                 If My.Settings.StructuringFolders Then
                     ' The top-level assembly's value is used without the allow-list check, so any
                     ' value, even "[Not Set]", becomes a subfolder.
@@ -410,10 +412,11 @@ Public Module ModuleBOM
 
         oDataMedium.FileName = PDFFName
 
+        ' A failed translation stops the run, after the drawing is closed.
         Try
             PDFAddIn.SaveCopyAs(oDoc, oContext, oOptions, oDataMedium)
+        Finally
             oDoc.Close(False)
-        Catch
         End Try
         PDFWatermark(PDFFName, "123", "2")
     End Sub
@@ -436,7 +439,8 @@ Public Module ModuleBOM
         Dim oPDFDoc As String = assyName
         ' GetFiles is not recursive, so PDFs in subfolders are left out of this merge and are
         ' merged separately per subfolder.
-        Dim MergeFile() As String = System.IO.Directory.GetFiles(oMergeSource, "*.pdf")
+        ' The merged file of an earlier run is left out.
+        Dim MergeFile() As String = System.IO.Directory.GetFiles(oMergeSource, "*.pdf").Where(Function(f) Not String.Equals(f.Replace("\", "/"), (oPDFDoc & ".pdf").Replace("\", "/"), StringComparison.OrdinalIgnoreCase)).ToArray()
 
         If MergeFile.Count > 0 Then
             ' Merge
@@ -526,9 +530,9 @@ Public Module ModuleBOM
                     xoffset = My.Settings.FSizeXOffset
                     yoffset = My.Settings.FSizeYOffset
                 Case My.Settings.CustomSizeInchHeight
-                    wm_size = wm_size * 0.75
-                    xoffset = xoffset * 0.9
-                    yoffset = yoffset * 0.9
+                    wm_size = My.Settings.CustomSizeInchWMSize
+                    xoffset = My.Settings.CustomSizeInchXOffset
+                    yoffset = My.Settings.CustomSizeInchYOffset
                 Case Else
                     validDwg = False
             End Select

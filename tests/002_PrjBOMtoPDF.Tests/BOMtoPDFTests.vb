@@ -41,7 +41,7 @@ Public Class BOMtoPDFTests
     End Sub
 
     Private Shared Function Drawing(model As String, sizes As String()) As String
-        Dim heights As New Dictionary(Of String, Double) From {{"A4", 21}, {"A3", 29.7}, {"A2", 42}}
+        Dim heights As New Dictionary(Of String, Double) From {{"A4", 21}, {"A3", 29.7}, {"A2", 42}, {"Custom", 76.2}}
         Dim sheets = sizes.Select(Function(size, i) $"{{ ""Name"": ""Sheet:{i + 1}"", ""Size"": ""k{size}DrawingSheetSize"", ""Width"": {heights(size) * Math.Sqrt(2)}, " &
                                                    $"""Height"": {heights(size)}, ""Views"": [ {{ ""Name"": ""VIEW{i + 1}"", ""Model"": ""{model}"", ""X"": 10, ""Y"": 10 }} ] }}")
         Return $"{{ ""References"": [ ""{model}"" ], ""Sheets"": [ {String.Join(", ", sheets)} ] }}"
@@ -98,6 +98,8 @@ Public Class BOMtoPDFTests
         Assert.All(Text(Path.Combine(PdfFolder, "Pin.pdf")), Sub(page) Assert.Contains("Project: P-100 - Project Qty: 2", page))
         Assert.Contains("Project: P-100 - Project Qty: 1", Text(Path.Combine(PdfFolder, "Plate.pdf")).Single())
         Assert.Equal(4, Text(Path.Combine(PdfFolder, "Frame Complete.pdf")).Length)
+        ' The assembly's own drawing counts the assembly once.
+        Assert.Contains("Project: P-100 - Project Qty: 1", Text(Path.Combine(PdfFolder, "Frame.pdf")).Single())
 
         Using workbook As New ClosedXML.Excel.XLWorkbook(Path.Combine(PdfFolder, "Frame.xlsx"))
             Dim rows = workbook.Worksheet(1).RowsUsed().Select(Function(r) r.Cell(1).GetString() & " " & r.Cell(2).GetString() & " " & r.Cell(3).GetString()).ToList()
@@ -107,7 +109,7 @@ Public Class BOMtoPDFTests
 
     <Fact>
     Public Sub PlacesTheWatermarkByThePageSize()
-        Write("Plate.idw", Drawing("Plate.ipt", {"A3", "A4"}))
+        Write("Plate.idw", Drawing("Plate.ipt", {"A3", "A4", "Custom"}))
         Run("P-100")
         ' Bottom left: the A3 sizes put it 21 pt from the left edge at 22 pt, the A4 sizes 16 pt at 17 pt,
         ' the A2 sizes 26 pt at 27 pt.
@@ -118,6 +120,9 @@ Public Class BOMtoPDFTests
         Assert.InRange(a3.Y, 21, 21 + 22)
         Assert.Equal(16, plate(1).X, 0)
         Assert.Equal(17, plate(1).Size, 0)
+        ' A 30 inch sheet is the custom inch size: its own size and offset of 35.
+        Assert.Equal(35, plate(2).X, 0)
+        Assert.Equal(35, plate(2).Size, 0)
         Dim a2 = Watermarks(Path.Combine(PdfFolder, "Frame.pdf")).Single()
         Assert.Equal(26, a2.X, 0)
         Assert.Equal(27, a2.Size, 0)
@@ -132,6 +137,26 @@ Public Class BOMtoPDFTests
         Assert.Equal({"Acme_complete.pdf", "Plate.pdf"}, Directory.GetFiles(Path.Combine(PdfFolder, "Acme"), "*.pdf").Select(AddressOf Path.GetFileName).OrderBy(Function(f) f))
         Assert.Single(Text(Path.Combine(PdfFolder, "Acme", "Acme_complete.pdf")))
         Assert.Equal("1", Saved("Pin.ipt", "Inventor User Defined Properties", "HasDWG"))
+    End Sub
+
+    <Fact>
+    Public Sub ARunAgainMergesOnlyTheDrawingsAndAFailedPdfStopsIt()
+        Run("P-100")
+        Assert.Contains("completed successfully", Run("P-100").Last())
+        Assert.Equal(4, Text(Path.Combine(PdfFolder, "Frame Complete.pdf")).Length)
+
+        ' The plate's drawing now shows a model that is gone: its PDF cannot be made.
+        Write("Plate.idw", Drawing("Gone.ipt", {"A3"}))
+        Assert.Contains("An error has ocurred", Run("P-100").Last())
+        Assert.DoesNotContain(App.Documents.Cast(Of Inventor.Document)(), Function(d) d.FullFileName.EndsWith("Plate.idw"))
+    End Sub
+
+    <Fact>
+    Public Sub WithoutADocumentAsksForAnAssembly()
+        For Each document As Inventor.Document In App.Documents
+            document.Close(True)
+        Next
+        Assert.Contains("valid Assembly document", Dialogs.Answer(Sub() ModuleBOM.Main(App)).Single())
     End Sub
 
     <Fact>
