@@ -39,7 +39,7 @@ namespace Prj_CopyAssembly
 
         protected override void OnPaint(PaintEventArgs e)
         {
-            RectangleF rect = new RectangleF(0, 0, (float)(this.Width * (this.Value - Minimum) / Maximum), this.Height);
+            RectangleF rect = new RectangleF(0, 0, (float)(Maximum == Minimum ? 0 : this.Width * (this.Value - Minimum) / (Maximum - Minimum)), this.Height);
             using (SolidBrush brush = new SolidBrush(this.ForeColor))
             {
                 e.Graphics.FillRectangle(brush, rect);

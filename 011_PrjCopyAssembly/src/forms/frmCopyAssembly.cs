@@ -340,9 +340,10 @@ namespace Prj_CopyAssembly.forms
                 await CopyReferencesAsync(prog, progressInfo, sourceAssemblyDoc as Document, destinationFolderAssembly, destinationFolderSubAssemblies
                     , destinationFolderParts, filePathMap, true);
             }
-            catch (Exception ex)
+            catch (Exception)
             {
-                MessageBox.Show("An error have ocurred: " + ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error);
+                // the caller reports it, instead of a success
+                throw;
             }
         }
 
@@ -393,7 +394,7 @@ namespace Prj_CopyAssembly.forms
                 // Copy the file if it doesn't already exist
                 if (!File.Exists(destinationFilePath))
                 {
-                    using (var sourceStream = File.Open(sourceFilePath, FileMode.Open))
+                    using (var sourceStream = File.Open(sourceFilePath, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
                     using (var destinationStream = File.Create(destinationFilePath))
                     {
                         await sourceStream.CopyToAsync(destinationStream);
@@ -426,7 +427,7 @@ namespace Prj_CopyAssembly.forms
                         // Copy the file if it doesn't already exist
                         if (!File.Exists(destinationFilePathChildren))
                         {
-                            using (var sourceStream = File.Open(sourceFilePathChildren, FileMode.Open))
+                            using (var sourceStream = File.Open(sourceFilePathChildren, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
                             using (var destinationStream = File.Create(destinationFilePathChildren))
                             {
                                 await sourceStream.CopyToAsync(destinationStream);
@@ -449,7 +450,7 @@ namespace Prj_CopyAssembly.forms
                         // Copy the file if it doesn't already exist
                         if (!File.Exists(destinationFilePathChildren))
                         {
-                            using (var sourceStream = File.Open(sourceFilePathChildren, FileMode.Open))
+                            using (var sourceStream = File.Open(sourceFilePathChildren, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
                             using (var destinationStream = File.Create(destinationFilePathChildren))
                             {
                                 await sourceStream.CopyToAsync(destinationStream);
