@@ -69,6 +69,12 @@ namespace Prj_Setup_Project
                     return;
                 }
 
+                if (rdb_no.Checked && new[] { "tem", "dd", "pre", "cc" }.Any(key => FindNodeByKey(trv_others_folders.Nodes, key) == null))
+                {
+                    MessageBox.Show("The structure must keep the Template, Design Data, Presets and Content Center folders.", "Information", MessageBoxButtons.OK, MessageBoxIcon.Information);
+                    return;
+                }
+
                 string projectRootPath = txt_project_location.Text;
 
                 foreach (TreeNode rootNode in trv_others_folders.Nodes)
@@ -211,7 +217,7 @@ namespace Prj_Setup_Project
 
         private void btn_project_location_Click(object sender, EventArgs e)
         {
-            txt_project_location.Text = SelectFolder();
+            txt_project_location.Text = SelectFolder() ?? txt_project_location.Text;
         }
 
         public string? SelectFolder()
@@ -232,22 +238,22 @@ namespace Prj_Setup_Project
 
         private void btn_templates_location_Click(object sender, EventArgs e)
         {
-            txt_templates_location.Text = SelectFolder();
+            txt_templates_location.Text = SelectFolder() ?? txt_templates_location.Text;
         }
 
         private void btn_desing_data_location_Click(object sender, EventArgs e)
         {
-            txt_desing_data_location.Text = SelectFolder();
+            txt_desing_data_location.Text = SelectFolder() ?? txt_desing_data_location.Text;
         }
 
         private void btn_presets_location_Click(object sender, EventArgs e)
         {
-            txt_presets_location.Text = SelectFolder();
+            txt_presets_location.Text = SelectFolder() ?? txt_presets_location.Text;
         }
 
         private void btn_content_center_location_Click(object sender, EventArgs e)
         {
-            txt_content_center_location.Text = SelectFolder();
+            txt_content_center_location.Text = SelectFolder() ?? txt_content_center_location.Text;
         }
 
         private void btn_remove_folder_Click(object sender, EventArgs e)
@@ -363,6 +369,7 @@ namespace Prj_Setup_Project
 
             if (nodeModels == null || nodeModels.Count == 0)
             {
+                trv_others_folders.Nodes.Clear();
                 if (rdb_no.Checked)
                 {
                     trv_others_folders.Nodes.Add(addNode("tem", "Template", "folder", "folder"));

@@ -6,7 +6,7 @@ namespace Prj_Setup_Project.Helpers
     {
         public static string ShowDialog(string text, string caption)
         {
-            Form prompt = new Form()
+            using Form prompt = new Form()
             {
                 Width = 300,
                 Height = 180,
