@@ -445,8 +445,8 @@ namespace Prj_Common.Helpers
 
 
                 Inventor.Document doc = Application.Documents.get_ItemByName(oFD.FullFileName);
-                var propSets=doc.PropertySets.OfType<PropertySet>().FirstOrDefault(ps => ps.Name == "Design Tracking Properties");
-                var props = propSets.OfType<Inventor.Property>();
+                var propSet=doc.PropertySets.OfType<PropertySet>().FirstOrDefault(ps => ps.Name == "Design Tracking Properties");
+                var props = propSet.OfType<Inventor.Property>();
                 var prop = props.FirstOrDefault(pro => pro.Name == "Part Number");
 
                 System.Drawing.Image image = await PictureConvert.GetPictureFromIPicture(doc.Thumbnail);
