@@ -29,7 +29,7 @@ namespace Prj_Setup_Project
             Controls.Add(buttons);
             AcceptButton = btnOk;
             CancelButton = btnCancel;
-            lst_structures.DataSource = FolderManagement.get_struecture_files(Global.PathJson);
+            lst_structures.DataSource = FolderManagement.get_structure_files(Global.PathJson);
         }
 
         public string SelectedFileName { get; private set; }

@@ -103,7 +103,7 @@ namespace Prj_Setup_Project
                 else if (rdb_no.Checked)
                 {
                     if (string.IsNullOrWhiteSpace(txt_templates_location.Text) ||
-                    string.IsNullOrWhiteSpace(txt_desing_data_location.Text) ||
+                    string.IsNullOrWhiteSpace(txt_design_data_location.Text) ||
                     string.IsNullOrWhiteSpace(txt_presets_location.Text) ||
                     string.IsNullOrWhiteSpace(txt_content_center_location.Text))
                     {
@@ -115,7 +115,7 @@ namespace Prj_Setup_Project
                     }
 
                     source_template_location = txt_templates_location.Text;
-                    source_design_data_location = txt_desing_data_location.Text;
+                    source_design_data_location = txt_design_data_location.Text;
                     source_presets_location = txt_presets_location.Text;
                     source_content_center_location = txt_content_center_location.Text;
 
@@ -181,12 +181,12 @@ namespace Prj_Setup_Project
             txt_project_location.ReadOnly = true;
             txt_project_location.TabStop = false;
 
-            txt_desing_data_location.Enabled = !rdb_yes.Checked;
+            txt_design_data_location.Enabled = !rdb_yes.Checked;
             txt_content_center_location.Enabled = !rdb_yes.Checked;
             txt_presets_location.Enabled = !rdb_yes.Checked;
             txt_templates_location.Enabled = !rdb_yes.Checked;
 
-            btn_desing_data_location.Enabled = !rdb_yes.Checked;
+            btn_design_data_location.Enabled = !rdb_yes.Checked;
             btn_content_center_location.Enabled = !rdb_yes.Checked;
             btn_presets_location.Enabled = !rdb_yes.Checked;
             btn_templates_location.Enabled = !rdb_yes.Checked;
@@ -241,9 +241,9 @@ namespace Prj_Setup_Project
             txt_templates_location.Text = SelectFolder() ?? txt_templates_location.Text;
         }
 
-        private void btn_desing_data_location_Click(object sender, EventArgs e)
+        private void btn_design_data_location_Click(object sender, EventArgs e)
         {
-            txt_desing_data_location.Text = SelectFolder() ?? txt_desing_data_location.Text;
+            txt_design_data_location.Text = SelectFolder() ?? txt_design_data_location.Text;
         }
 
         private void btn_presets_location_Click(object sender, EventArgs e)
@@ -326,7 +326,7 @@ namespace Prj_Setup_Project
 
             return model;
         }
-        private void button1_Click(object sender, EventArgs e)
+        private void btn_save_structure_Click(object sender, EventArgs e)
         {
             try
             {
@@ -433,12 +433,12 @@ namespace Prj_Setup_Project
 
         private void rdb_yes_CheckedChanged(object sender, EventArgs e)
         {
-            txt_desing_data_location.Enabled = !rdb_yes.Checked;
+            txt_design_data_location.Enabled = !rdb_yes.Checked;
             txt_content_center_location.Enabled = !rdb_yes.Checked;
             txt_presets_location.Enabled = !rdb_yes.Checked;
             txt_templates_location.Enabled = !rdb_yes.Checked;
 
-            btn_desing_data_location.Enabled = !rdb_yes.Checked;
+            btn_design_data_location.Enabled = !rdb_yes.Checked;
             btn_content_center_location.Enabled = !rdb_yes.Checked;
             btn_presets_location.Enabled = !rdb_yes.Checked;
             btn_templates_location.Enabled = !rdb_yes.Checked;
@@ -459,12 +459,12 @@ namespace Prj_Setup_Project
         {
 
             txt_content_center_location.Enabled = rdb_no.Checked;
-            txt_desing_data_location.Enabled = rdb_no.Checked;
+            txt_design_data_location.Enabled = rdb_no.Checked;
             txt_presets_location.Enabled = rdb_no.Checked;
             txt_templates_location.Enabled = rdb_no.Checked;
 
             btn_content_center_location.Enabled = rdb_no.Checked;
-            btn_desing_data_location.Enabled = rdb_no.Checked;
+            btn_design_data_location.Enabled = rdb_no.Checked;
             btn_presets_location.Enabled = rdb_no.Checked;
             btn_templates_location.Enabled = rdb_no.Checked;
 
@@ -496,13 +496,13 @@ namespace Prj_Setup_Project
             }
         }
 
-        private void button2_Click(object sender, EventArgs e)
+        private void btn_load_structure_Click(object sender, EventArgs e)
         {
-            using (frm_structures formh = new frm_structures())
+            using (frm_structures frmStructures = new frm_structures())
             {
-                if (formh.ShowDialog() == DialogResult.OK)
+                if (frmStructures.ShowDialog() == DialogResult.OK)
                 {
-                    string selectedFile = formh.SelectedFileName;
+                    string selectedFile = frmStructures.SelectedFileName;
                     txt_structure_name.Text = selectedFile;
 
                     String nombre = "str_" + selectedFile + ".json";

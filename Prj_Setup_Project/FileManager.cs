@@ -19,13 +19,11 @@ namespace Prj_Setup_Project
             {
                 if (frm == null || frm.IsDisposed)
                 {
-                   var obj = Marshal2.GetActiveObject("Inventor.Application") as Inventor.Application;
-
-                    var doc = obj.ActiveDocument;
+                   var invApp = Marshal2.GetActiveObject("Inventor.Application") as Inventor.Application;
 
                     frm = new frm_file_management();
 
-                    frm.Show(new InventorMainFrame(obj.MainFrameHWND));
+                    frm.Show(new InventorMainFrame(invApp.MainFrameHWND));
                 }
 
                 else

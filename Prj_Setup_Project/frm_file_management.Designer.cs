@@ -17,13 +17,13 @@ namespace Prj_Setup_Project
         {
             System.ComponentModel.ComponentResourceManager resources = new System.ComponentModel.ComponentResourceManager(typeof(frm_file_management));
             grp_general = new System.Windows.Forms.GroupBox();
-            button2 = new System.Windows.Forms.Button();
+            btn_load_structure = new System.Windows.Forms.Button();
             txt_structure_name = new System.Windows.Forms.TextBox();
-            label2 = new System.Windows.Forms.Label();
+            lbl_structure_name = new System.Windows.Forms.Label();
             btn_save_structure_as = new System.Windows.Forms.Button();
             btn_close = new System.Windows.Forms.Button();
-            label1 = new System.Windows.Forms.Label();
-            button1 = new System.Windows.Forms.Button();
+            lbl_project_folders_structure = new System.Windows.Forms.Label();
+            btn_save_structure = new System.Windows.Forms.Button();
             btn_remove_folder = new System.Windows.Forms.Button();
             btnAddChild = new System.Windows.Forms.Button();
             btnAddRoot = new System.Windows.Forms.Button();
@@ -37,9 +37,9 @@ namespace Prj_Setup_Project
             btn_presets_location = new System.Windows.Forms.Button();
             txt_presets_location = new System.Windows.Forms.TextBox();
             lbl_presets_location = new System.Windows.Forms.Label();
-            btn_desing_data_location = new System.Windows.Forms.Button();
-            txt_desing_data_location = new System.Windows.Forms.TextBox();
-            lbl_desing_data_location = new System.Windows.Forms.Label();
+            btn_design_data_location = new System.Windows.Forms.Button();
+            txt_design_data_location = new System.Windows.Forms.TextBox();
+            lbl_design_data_location = new System.Windows.Forms.Label();
             btn_templates_location = new System.Windows.Forms.Button();
             txt_templates_location = new System.Windows.Forms.TextBox();
             lbl_template_location = new System.Windows.Forms.Label();
@@ -54,13 +54,13 @@ namespace Prj_Setup_Project
             // 
             // grp_general
             // 
-            grp_general.Controls.Add(button2);
+            grp_general.Controls.Add(btn_load_structure);
             grp_general.Controls.Add(txt_structure_name);
-            grp_general.Controls.Add(label2);
+            grp_general.Controls.Add(lbl_structure_name);
             grp_general.Controls.Add(btn_save_structure_as);
             grp_general.Controls.Add(btn_close);
-            grp_general.Controls.Add(label1);
-            grp_general.Controls.Add(button1);
+            grp_general.Controls.Add(lbl_project_folders_structure);
+            grp_general.Controls.Add(btn_save_structure);
             grp_general.Controls.Add(btn_remove_folder);
             grp_general.Controls.Add(btnAddChild);
             grp_general.Controls.Add(btnAddRoot);
@@ -74,9 +74,9 @@ namespace Prj_Setup_Project
             grp_general.Controls.Add(btn_presets_location);
             grp_general.Controls.Add(txt_presets_location);
             grp_general.Controls.Add(lbl_presets_location);
-            grp_general.Controls.Add(btn_desing_data_location);
-            grp_general.Controls.Add(txt_desing_data_location);
-            grp_general.Controls.Add(lbl_desing_data_location);
+            grp_general.Controls.Add(btn_design_data_location);
+            grp_general.Controls.Add(txt_design_data_location);
+            grp_general.Controls.Add(lbl_design_data_location);
             grp_general.Controls.Add(btn_templates_location);
             grp_general.Controls.Add(txt_templates_location);
             grp_general.Controls.Add(lbl_template_location);
@@ -92,15 +92,15 @@ namespace Prj_Setup_Project
             grp_general.TabIndex = 0;
             grp_general.TabStop = false;
             // 
-            // button2
+            // btn_load_structure
             // 
-            button2.Location = new System.Drawing.Point(324, 275);
-            button2.Name = "button2";
-            button2.Size = new System.Drawing.Size(173, 29);
-            button2.TabIndex = 41;
-            button2.Text = "Load Structure";
-            button2.UseVisualStyleBackColor = true;
-            button2.Click += button2_Click;
+            btn_load_structure.Location = new System.Drawing.Point(324, 275);
+            btn_load_structure.Name = "btn_load_structure";
+            btn_load_structure.Size = new System.Drawing.Size(173, 29);
+            btn_load_structure.TabIndex = 41;
+            btn_load_structure.Text = "Load Structure";
+            btn_load_structure.UseVisualStyleBackColor = true;
+            btn_load_structure.Click += btn_load_structure_Click;
             // 
             // txt_structure_name
             // 
@@ -111,15 +111,15 @@ namespace Prj_Setup_Project
             txt_structure_name.Size = new System.Drawing.Size(194, 27);
             txt_structure_name.TabIndex = 40;
             // 
-            // label2
+            // lbl_structure_name
             // 
-            label2.AutoSize = true;
-            label2.Font = new System.Drawing.Font("Microsoft Sans Serif", 7.8F, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, 0);
-            label2.Location = new System.Drawing.Point(15, 280);
-            label2.Name = "label2";
-            label2.Size = new System.Drawing.Size(96, 16);
-            label2.TabIndex = 39;
-            label2.Text = "Structure name";
+            lbl_structure_name.AutoSize = true;
+            lbl_structure_name.Font = new System.Drawing.Font("Microsoft Sans Serif", 7.8F, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, 0);
+            lbl_structure_name.Location = new System.Drawing.Point(15, 280);
+            lbl_structure_name.Name = "lbl_structure_name";
+            lbl_structure_name.Size = new System.Drawing.Size(96, 16);
+            lbl_structure_name.TabIndex = 39;
+            lbl_structure_name.Text = "Structure name";
             // 
             // btn_save_structure_as
             // 
@@ -142,25 +142,25 @@ namespace Prj_Setup_Project
             btn_close.UseVisualStyleBackColor = true;
             btn_close.Click += btn_close_Click;
             // 
-            // label1
+            // lbl_project_folders_structure
             // 
-            label1.AutoSize = true;
-            label1.Font = new System.Drawing.Font("Microsoft Sans Serif", 7.8F, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, 0);
-            label1.Location = new System.Drawing.Point(15, 307);
-            label1.Name = "label1";
-            label1.Size = new System.Drawing.Size(146, 16);
-            label1.TabIndex = 37;
-            label1.Text = "Project folders structure";
+            lbl_project_folders_structure.AutoSize = true;
+            lbl_project_folders_structure.Font = new System.Drawing.Font("Microsoft Sans Serif", 7.8F, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, 0);
+            lbl_project_folders_structure.Location = new System.Drawing.Point(15, 307);
+            lbl_project_folders_structure.Name = "lbl_project_folders_structure";
+            lbl_project_folders_structure.Size = new System.Drawing.Size(146, 16);
+            lbl_project_folders_structure.TabIndex = 37;
+            lbl_project_folders_structure.Text = "Project folders structure";
             // 
-            // button1
+            // btn_save_structure
             // 
-            button1.Location = new System.Drawing.Point(324, 490);
-            button1.Name = "button1";
-            button1.Size = new System.Drawing.Size(173, 43);
-            button1.TabIndex = 36;
-            button1.Text = "Save Structure";
-            button1.UseVisualStyleBackColor = true;
-            button1.Click += button1_Click;
+            btn_save_structure.Location = new System.Drawing.Point(324, 490);
+            btn_save_structure.Name = "btn_save_structure";
+            btn_save_structure.Size = new System.Drawing.Size(173, 43);
+            btn_save_structure.TabIndex = 36;
+            btn_save_structure.Text = "Save Structure";
+            btn_save_structure.UseVisualStyleBackColor = true;
+            btn_save_structure.Click += btn_save_structure_Click;
             // 
             // btn_remove_folder
             // 
@@ -292,33 +292,33 @@ namespace Prj_Setup_Project
             lbl_presets_location.TabIndex = 23;
             lbl_presets_location.Text = "Presets";
             // 
-            // btn_desing_data_location
+            // btn_design_data_location
             // 
-            btn_desing_data_location.Location = new System.Drawing.Point(438, 172);
-            btn_desing_data_location.Name = "btn_desing_data_location";
-            btn_desing_data_location.Size = new System.Drawing.Size(59, 29);
-            btn_desing_data_location.TabIndex = 22;
-            btn_desing_data_location.Text = "...";
-            btn_desing_data_location.UseVisualStyleBackColor = true;
-            btn_desing_data_location.Click += btn_desing_data_location_Click;
+            btn_design_data_location.Location = new System.Drawing.Point(438, 172);
+            btn_design_data_location.Name = "btn_design_data_location";
+            btn_design_data_location.Size = new System.Drawing.Size(59, 29);
+            btn_design_data_location.TabIndex = 22;
+            btn_design_data_location.Text = "...";
+            btn_design_data_location.UseVisualStyleBackColor = true;
+            btn_design_data_location.Click += btn_design_data_location_Click;
             // 
-            // txt_desing_data_location
+            // txt_design_data_location
             // 
-            txt_desing_data_location.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle;
-            txt_desing_data_location.Location = new System.Drawing.Point(124, 174);
-            txt_desing_data_location.Name = "txt_desing_data_location";
-            txt_desing_data_location.Size = new System.Drawing.Size(308, 27);
-            txt_desing_data_location.TabIndex = 21;
+            txt_design_data_location.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle;
+            txt_design_data_location.Location = new System.Drawing.Point(124, 174);
+            txt_design_data_location.Name = "txt_design_data_location";
+            txt_design_data_location.Size = new System.Drawing.Size(308, 27);
+            txt_design_data_location.TabIndex = 21;
             // 
-            // lbl_desing_data_location
+            // lbl_design_data_location
             // 
-            lbl_desing_data_location.AutoSize = true;
-            lbl_desing_data_location.Font = new System.Drawing.Font("Microsoft Sans Serif", 7.8F, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, 0);
-            lbl_desing_data_location.Location = new System.Drawing.Point(15, 178);
-            lbl_desing_data_location.Name = "lbl_desing_data_location";
-            lbl_desing_data_location.Size = new System.Drawing.Size(82, 16);
-            lbl_desing_data_location.TabIndex = 20;
-            lbl_desing_data_location.Text = "Design Data";
+            lbl_design_data_location.AutoSize = true;
+            lbl_design_data_location.Font = new System.Drawing.Font("Microsoft Sans Serif", 7.8F, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, 0);
+            lbl_design_data_location.Location = new System.Drawing.Point(15, 178);
+            lbl_design_data_location.Name = "lbl_design_data_location";
+            lbl_design_data_location.Size = new System.Drawing.Size(82, 16);
+            lbl_design_data_location.TabIndex = 20;
+            lbl_design_data_location.Text = "Design Data";
             // 
             // btn_templates_location
             // 
@@ -443,9 +443,9 @@ namespace Prj_Setup_Project
         private System.Windows.Forms.Button btn_presets_location;
         private System.Windows.Forms.TextBox txt_presets_location;
         private System.Windows.Forms.Label lbl_presets_location;
-        private System.Windows.Forms.Button btn_desing_data_location;
-        private System.Windows.Forms.TextBox txt_desing_data_location;
-        private System.Windows.Forms.Label lbl_desing_data_location;
+        private System.Windows.Forms.Button btn_design_data_location;
+        private System.Windows.Forms.TextBox txt_design_data_location;
+        private System.Windows.Forms.Label lbl_design_data_location;
         private System.Windows.Forms.TreeView trv_others_folders;
         private System.Windows.Forms.Button btn_close;
         private System.Windows.Forms.Button btn_generate;
@@ -454,11 +454,11 @@ namespace Prj_Setup_Project
         private System.Windows.Forms.Button btnAddChild;
         private System.Windows.Forms.Button btnAddRoot;
         private System.Windows.Forms.Button btn_remove_folder;
-        private System.Windows.Forms.Button button1;
-        private System.Windows.Forms.Label label1;
+        private System.Windows.Forms.Button btn_save_structure;
+        private System.Windows.Forms.Label lbl_project_folders_structure;
         private System.Windows.Forms.Button btn_save_structure_as;
         private System.Windows.Forms.TextBox txt_structure_name;
-        private System.Windows.Forms.Label label2;
-        private System.Windows.Forms.Button button2;
+        private System.Windows.Forms.Label lbl_structure_name;
+        private System.Windows.Forms.Button btn_load_structure;
     }
 }

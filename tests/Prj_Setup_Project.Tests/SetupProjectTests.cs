@@ -71,7 +71,7 @@ namespace Prj_Setup_Project.Tests
         public void CopiesOwnLibraryFoldersIntoTheKeyedFolders()
         {
             Find<RadioButton>("rdb_no").Checked = true;
-            foreach (var (box, folder) in new[] { ("txt_templates_location", "T"), ("txt_desing_data_location", "D"), ("txt_presets_location", "P"), ("txt_content_center_location", "C") })
+            foreach (var (box, folder) in new[] { ("txt_templates_location", "T"), ("txt_design_data_location", "D"), ("txt_presets_location", "P"), ("txt_content_center_location", "C") })
             {
                 var source = Directory.CreateDirectory(Path.Combine(_root, "sources", folder)).FullName;
                 File.WriteAllText(Path.Combine(source, folder + ".txt"), folder);
@@ -90,9 +90,9 @@ namespace Prj_Setup_Project.Tests
         {
             AddFolders();
             var name = "test" + Guid.NewGuid().ToString("N").Substring(0, 6);
-            Assert.Contains("saved successfully", Dialogs.Answer(Find<Button>("button1").PerformClick, Type(name))[1]);
+            Assert.Contains("saved successfully", Dialogs.Answer(Find<Button>("btn_save_structure").PerformClick, Type(name))[1]);
             Tree.Nodes.Clear();
-            var texts = Dialogs.Answer(Find<Button>("button2").PerformClick, list =>
+            var texts = Dialogs.Answer(Find<Button>("btn_load_structure").PerformClick, list =>
             {
                 Dialogs.Find<ListBox>(list, "lst_structures").SelectedItem = name;
                 Dialogs.Press(list, "Load");

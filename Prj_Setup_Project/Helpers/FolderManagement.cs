@@ -74,7 +74,7 @@ namespace Prj_Setup_Project.Helpers
         /// <param name="folderPath">the path of the folder</param>
         /// <returns></returns>
         /// <exception cref="DirectoryNotFoundException"></exception>
-        public static List<string> get_struecture_files(string folderPath)
+        public static List<string> get_structure_files(string folderPath)
         {
             if (!Directory.Exists(folderPath))
                 throw new DirectoryNotFoundException($"The directory '{folderPath}' does not exist.");
