@@ -25,8 +25,6 @@ namespace Prj_Batch_Drawing_Generator
                 {
                     Inventor.Application oInvApp = Marshal2.GetActiveObject("Inventor.Application") as Inventor.Application;
 
-                    Inventor.Document document = oInvApp.ActiveDocument;
-
                     frm = new Frm_batch_drawing_generator(oInvApp);
                     frm.FormClosed += frm_FormClosed;
                     InventorMainFrame ownerWindow = new InventorMainFrame(oInvApp.MainFrameHWND);

@@ -110,7 +110,7 @@ namespace Prj_Batch_Drawing_Generator
             };
             var log = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "BatchDrawingGenerator.log");
             var generator = new DrawingGeneratorV2(application, log);
-            var written = generator.GenerateDrawingsBatchAsync(lstSources.Items.Cast<string>(), txtTemplate.Text, txtOutput.Text, config, this);
+            var written = generator.GenerateDrawingsBatch(lstSources.Items.Cast<string>(), txtTemplate.Text, txtOutput.Text, config, this);
             MessageBox.Show($"{written.Count} drawings written:\n{string.Join("\n", written)}\n\nLog: {log}", Text, MessageBoxButtons.OK, MessageBoxIcon.Information);
         }
 

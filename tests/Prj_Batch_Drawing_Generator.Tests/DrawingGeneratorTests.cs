@@ -122,7 +122,7 @@ namespace Prj_Batch_Drawing_Generator.Tests
             var config = new DrawingConfiguration { sheetSize = DrawingSheetSizeEnum.kA3DrawingSheetSize, includeParts = true, CreateBOM = false,
                 ViewPositionButtons = new List<Button> { new Button { Name = "TopButton" }, new Button { Name = "RightButton" } } };
             var template = App.FileManager.GetTemplateFile(DocumentTypeEnum.kDrawingDocumentObject);
-            new DrawingGeneratorV2(App).GenerateDrawingsBatchAsync(new[] { Path.Combine(Models, "Plate.ipt") }, template, Output, config);
+            new DrawingGeneratorV2(App).GenerateDrawingsBatch(new[] { Path.Combine(Models, "Plate.ipt") }, template, Output, config);
             var fitted = Assert.Single(Sheets(Path.Combine(Output, "Plate.idw")));
             // Views 350 cm wide and 210 cm high in a 38 x 25.7 cm area fit at 0.109: the standard scale below it is 1/10.
             Assert.Equal("1:10", fitted.DrawingViews[1].ScaleString);
@@ -130,7 +130,7 @@ namespace Prj_Batch_Drawing_Generator.Tests
 
             config.AutoFitScale = false;
             config.ViewScale = 0.05;
-            new DrawingGeneratorV2(App).GenerateDrawingsBatchAsync(new[] { Path.Combine(Models, "Plate.ipt") }, template, Output, config);
+            new DrawingGeneratorV2(App).GenerateDrawingsBatch(new[] { Path.Combine(Models, "Plate.ipt") }, template, Output, config);
             Assert.Equal("1:20", Sheets(Path.Combine(Output, "Plate.idw")).Single().DrawingViews[1].ScaleString);
         }
 

@@ -37,7 +37,7 @@ namespace Prj_Batch_Drawing_Generator.Helpers
             IProgress<BatchProgress> progress = null)
         {
             var generated = new List<string>();
-            var t = Task.Run(() =>
+            await Task.Run(() =>
             {
                 var inputFiles = ResolveInputFiles(sourcePaths).ToList();
                 int total = inputFiles.Count;
@@ -71,7 +71,6 @@ namespace Prj_Batch_Drawing_Generator.Helpers
 
                 progress?.Report(new BatchProgress(total, total, "Batch complete"));
             });
-            await t;
 
             return generated;
         }

@@ -46,7 +46,7 @@ namespace Prj_Batch_Drawing_Generator.Helpers
         /// <summary>
         /// Main method to generate drawings for multiple CAD files
         /// </summary>
-        public List<string> GenerateDrawingsBatchAsync(
+        public List<string> GenerateDrawingsBatch(
             IEnumerable<string> sourcePaths,
             string templatePath,
             string outputDirectory,
