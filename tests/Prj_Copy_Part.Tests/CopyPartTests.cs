@@ -54,7 +54,7 @@ namespace Prj_Copy_Part.Tests
         [Fact]
         public void CopiesTickedPartsBesideTheOriginalAndPlacesThemInTheAssembly()
         {
-            Assert.Equal(new[] { "Top.iam", "Sub.iam" }, Grid("dataGridView1").Rows.Cast<DataGridViewRow>().Select(r => (string)r.Cells["AssemblyName"].Value));
+            Assert.Equal(new[] { "Top.iam", "Sub.iam" }, Grid("DGV_Assemblies").Rows.Cast<DataGridViewRow>().Select(r => (string)r.Cells["AssemblyName"].Value));
             var plate = Part("Plate.ipt");
             Assert.Equal("PN-Plate", plate.Cells["ComponentNumber"].Value);
             Click(plate.Cells[0]);
@@ -96,7 +96,7 @@ namespace Prj_Copy_Part.Tests
         [Fact]
         public void FiltersNarrowThePartsBySubAssemblyNameAndNumber()
         {
-            var assemblies = Grid("dataGridView1");
+            var assemblies = Grid("DGV_Assemblies");
             Dialogs.Answer(() => assemblies.GetType().GetMethod("OnCellClick", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance)
                 .Invoke(assemblies, new object[] { new DataGridViewCellEventArgs(0, 1) }));
             Assert.Equal(2, Grid("DGV_Parts").Rows.Count);

@@ -17,7 +17,6 @@ namespace Prj_Copy_Part
                 if (frm == null || frm.IsDisposed)
                 {
                     Global.app = app;
-                    var doc = Global.app.ActiveDocument;
                     frm = new frmCopy(app);
                     frm.Show(new InventorMainFrame(app.MainFrameHWND));
                 }

@@ -31,7 +31,7 @@ namespace Prj_Copy_Part
             label11 = new System.Windows.Forms.Label();
             txtfilter_by_partName = new System.Windows.Forms.TextBox();
             pictureBox2 = new System.Windows.Forms.PictureBox();
-            dataGridView1 = new System.Windows.Forms.DataGridView();
+            DGV_Assemblies = new System.Windows.Forms.DataGridView();
             tableLayoutPanel1 = new System.Windows.Forms.TableLayoutPanel();
             panel2 = new System.Windows.Forms.Panel();
             panel3 = new System.Windows.Forms.Panel();
@@ -45,7 +45,7 @@ namespace Prj_Copy_Part
             label1 = new System.Windows.Forms.Label();
             ((System.ComponentModel.ISupportInitialize)DGV_Parts).BeginInit();
             ((System.ComponentModel.ISupportInitialize)pictureBox2).BeginInit();
-            ((System.ComponentModel.ISupportInitialize)dataGridView1).BeginInit();
+            ((System.ComponentModel.ISupportInitialize)DGV_Assemblies).BeginInit();
             tableLayoutPanel1.SuspendLayout();
             panel2.SuspendLayout();
             panel3.SuspendLayout();
@@ -165,13 +165,13 @@ namespace Prj_Copy_Part
             pictureBox2.TabIndex = 15;
             pictureBox2.TabStop = false;
             // 
-            // dataGridView1
+            // DGV_Assemblies
             // 
             dataGridViewCellStyle2.BackColor = System.Drawing.Color.White;
             dataGridViewCellStyle2.ForeColor = System.Drawing.SystemColors.ControlText;
             dataGridViewCellStyle2.SelectionBackColor = System.Drawing.Color.LightBlue;
             dataGridViewCellStyle2.SelectionForeColor = System.Drawing.Color.Black;
-            dataGridView1.AlternatingRowsDefaultCellStyle = dataGridViewCellStyle2;
+            DGV_Assemblies.AlternatingRowsDefaultCellStyle = dataGridViewCellStyle2;
             dataGridViewCellStyle3.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft;
             dataGridViewCellStyle3.BackColor = System.Drawing.Color.White;
             dataGridViewCellStyle3.Font = new System.Drawing.Font("Microsoft Sans Serif", 7.8F, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, 0);
@@ -179,8 +179,8 @@ namespace Prj_Copy_Part
             dataGridViewCellStyle3.SelectionBackColor = System.Drawing.Color.White;
             dataGridViewCellStyle3.SelectionForeColor = System.Drawing.Color.Black;
             dataGridViewCellStyle3.WrapMode = System.Windows.Forms.DataGridViewTriState.True;
-            dataGridView1.ColumnHeadersDefaultCellStyle = dataGridViewCellStyle3;
-            dataGridView1.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize;
+            DGV_Assemblies.ColumnHeadersDefaultCellStyle = dataGridViewCellStyle3;
+            DGV_Assemblies.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize;
             dataGridViewCellStyle4.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft;
             dataGridViewCellStyle4.BackColor = System.Drawing.Color.White;
             dataGridViewCellStyle4.Font = new System.Drawing.Font("Microsoft Sans Serif", 7.8F, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, 0);
@@ -188,13 +188,13 @@ namespace Prj_Copy_Part
             dataGridViewCellStyle4.SelectionBackColor = System.Drawing.Color.White;
             dataGridViewCellStyle4.SelectionForeColor = System.Drawing.Color.Black;
             dataGridViewCellStyle4.WrapMode = System.Windows.Forms.DataGridViewTriState.False;
-            dataGridView1.DefaultCellStyle = dataGridViewCellStyle4;
-            dataGridView1.Dock = System.Windows.Forms.DockStyle.Top;
-            dataGridView1.EnableHeadersVisualStyles = false;
-            dataGridView1.Location = new System.Drawing.Point(0, 30);
-            dataGridView1.Margin = new System.Windows.Forms.Padding(3, 4, 3, 4);
-            dataGridView1.MultiSelect = false;
-            dataGridView1.Name = "dataGridView1";
+            DGV_Assemblies.DefaultCellStyle = dataGridViewCellStyle4;
+            DGV_Assemblies.Dock = System.Windows.Forms.DockStyle.Top;
+            DGV_Assemblies.EnableHeadersVisualStyles = false;
+            DGV_Assemblies.Location = new System.Drawing.Point(0, 30);
+            DGV_Assemblies.Margin = new System.Windows.Forms.Padding(3, 4, 3, 4);
+            DGV_Assemblies.MultiSelect = false;
+            DGV_Assemblies.Name = "DGV_Assemblies";
             dataGridViewCellStyle5.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft;
             dataGridViewCellStyle5.BackColor = System.Drawing.Color.White;
             dataGridViewCellStyle5.Font = new System.Drawing.Font("Microsoft Sans Serif", 7.8F, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, 0);
@@ -202,16 +202,16 @@ namespace Prj_Copy_Part
             dataGridViewCellStyle5.SelectionBackColor = System.Drawing.Color.LightBlue;
             dataGridViewCellStyle5.SelectionForeColor = System.Drawing.Color.Black;
             dataGridViewCellStyle5.WrapMode = System.Windows.Forms.DataGridViewTriState.True;
-            dataGridView1.RowHeadersDefaultCellStyle = dataGridViewCellStyle5;
-            dataGridView1.RowHeadersWidth = 51;
+            DGV_Assemblies.RowHeadersDefaultCellStyle = dataGridViewCellStyle5;
+            DGV_Assemblies.RowHeadersWidth = 51;
             dataGridViewCellStyle6.SelectionBackColor = System.Drawing.Color.LightBlue;
             dataGridViewCellStyle6.SelectionForeColor = System.Drawing.SystemColors.ControlText;
-            dataGridView1.RowsDefaultCellStyle = dataGridViewCellStyle6;
-            dataGridView1.RowTemplate.Height = 24;
-            dataGridView1.Size = new System.Drawing.Size(690, 195);
-            dataGridView1.TabIndex = 13;
-            dataGridView1.CellClick += dataGridView1_CellClick;
-            dataGridView1.SelectionChanged += dataGridView1_SelectionChanged;
+            DGV_Assemblies.RowsDefaultCellStyle = dataGridViewCellStyle6;
+            DGV_Assemblies.RowTemplate.Height = 24;
+            DGV_Assemblies.Size = new System.Drawing.Size(690, 195);
+            DGV_Assemblies.TabIndex = 13;
+            DGV_Assemblies.CellClick += dataGridView1_CellClick;
+            DGV_Assemblies.SelectionChanged += dataGridView1_SelectionChanged;
             // 
             // tableLayoutPanel1
             // 
@@ -303,7 +303,7 @@ namespace Prj_Copy_Part
             // panel1
             // 
             panel1.Controls.Add(pictureBoxLoad);
-            panel1.Controls.Add(dataGridView1);
+            panel1.Controls.Add(DGV_Assemblies);
             panel1.Controls.Add(panel5);
             panel1.Dock = System.Windows.Forms.DockStyle.Fill;
             panel1.Location = new System.Drawing.Point(3, 3);
@@ -360,7 +360,7 @@ namespace Prj_Copy_Part
             Load += frmCopy_Load;
             ((System.ComponentModel.ISupportInitialize)DGV_Parts).EndInit();
             ((System.ComponentModel.ISupportInitialize)pictureBox2).EndInit();
-            ((System.ComponentModel.ISupportInitialize)dataGridView1).EndInit();
+            ((System.ComponentModel.ISupportInitialize)DGV_Assemblies).EndInit();
             tableLayoutPanel1.ResumeLayout(false);
             panel2.ResumeLayout(false);
             panel3.ResumeLayout(false);
@@ -384,7 +384,7 @@ namespace Prj_Copy_Part
         private System.Windows.Forms.TextBox txtfilter_by_partnumber;
         private System.Windows.Forms.Label label11;
         private System.Windows.Forms.TextBox txtfilter_by_partName;
-        private System.Windows.Forms.DataGridView dataGridView1;
+        private System.Windows.Forms.DataGridView DGV_Assemblies;
         private System.Windows.Forms.PictureBox pictureBox2;
         private System.Windows.Forms.TableLayoutPanel tableLayoutPanel1;
         private System.Windows.Forms.Panel panel2;

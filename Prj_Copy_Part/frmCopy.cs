@@ -53,14 +53,14 @@ namespace Prj_Copy_Part
 
             bindingSource = new BindingSource();
             bindingSource.DataSource = lst_documentInfo.FindAll(doc => doc.DocumentType == "Assembly");
-            dataGridView1.DataSource = bindingSource;
+            DGV_Assemblies.DataSource = bindingSource;
 
             // Load first row
             PartBindingSource = new BindingSource();
-            if (dataGridView1.Rows.Count > 0)
+            if (DGV_Assemblies.Rows.Count > 0)
             {
-                dataGridView1.Rows[0].Selected = true;
-                string IdAssembly = dataGridView1.Rows[0].Cells["AssemblyId"].Value.ToString();
+                DGV_Assemblies.Rows[0].Selected = true;
+                string IdAssembly = DGV_Assemblies.Rows[0].Cells["AssemblyId"].Value.ToString();
 
                 var dt = Common.ConvertToDataTable<DocumentInfo>(lst_documentInfo.FindAll(doc => doc.DocumentType == "Part" && doc.ParentId == IdAssembly));
                 PartBindingSource.DataSource = dt.DefaultView;
@@ -73,37 +73,37 @@ namespace Prj_Copy_Part
         }
         private void DefineAssemblyGridview()
         {
-            dataGridView1.AutoGenerateColumns = false;
-            dataGridView1.AllowUserToAddRows = false;
-            dataGridView1.EnableHeadersVisualStyles = false;
-            dataGridView1.ColumnHeadersDefaultCellStyle.BackColor = Color.FromArgb(45, 66, 91);
-            dataGridView1.ColumnHeadersDefaultCellStyle.ForeColor = Color.White;
-            dataGridView1.Columns.Add(new DataGridViewTextBoxColumn
+            DGV_Assemblies.AutoGenerateColumns = false;
+            DGV_Assemblies.AllowUserToAddRows = false;
+            DGV_Assemblies.EnableHeadersVisualStyles = false;
+            DGV_Assemblies.ColumnHeadersDefaultCellStyle.BackColor = Color.FromArgb(45, 66, 91);
+            DGV_Assemblies.ColumnHeadersDefaultCellStyle.ForeColor = Color.White;
+            DGV_Assemblies.Columns.Add(new DataGridViewTextBoxColumn
             {
                 HeaderText = "Assembly",
                 DataPropertyName = "AssemblyName",
                 Name = "AssemblyName",
-                Width = (int)(dataGridView1.Width * 0.3),
+                Width = (int)(DGV_Assemblies.Width * 0.3),
                 ReadOnly = true,
             });
-            dataGridView1.Columns.Add(new DataGridViewTextBoxColumn
+            DGV_Assemblies.Columns.Add(new DataGridViewTextBoxColumn
             {
                 HeaderText = "Part Number",
                 DataPropertyName = "ComponentNumber",
                 Name = "ComponentNumber",
-                Width = (int)(dataGridView1.Width * 0.3),
+                Width = (int)(DGV_Assemblies.Width * 0.3),
                 ReadOnly = true,
             });
-            dataGridView1.Columns.Add(new DataGridViewTextBoxColumn
+            DGV_Assemblies.Columns.Add(new DataGridViewTextBoxColumn
             {
                 HeaderText = "Parent",
                 DataPropertyName = "ParentName",
                 Name = "ParentName",
                 Visible = true,
-                Width = (int)(dataGridView1.Width * 0.3),
+                Width = (int)(DGV_Assemblies.Width * 0.3),
                 ReadOnly = true,
             });
-            dataGridView1.Columns.Add(new DataGridViewTextBoxColumn
+            DGV_Assemblies.Columns.Add(new DataGridViewTextBoxColumn
             {
                 HeaderText = "AssemblyId",
                 DataPropertyName = "AssemblyId",
@@ -111,7 +111,7 @@ namespace Prj_Copy_Part
                 Visible = false,
                 ReadOnly = true,
             });
-            dataGridView1.Columns.Add(new DataGridViewTextBoxColumn
+            DGV_Assemblies.Columns.Add(new DataGridViewTextBoxColumn
             {
                 HeaderText = "Image",
                 DataPropertyName = "image",
@@ -119,7 +119,7 @@ namespace Prj_Copy_Part
                 Visible = false
             });
 
-            dataGridView1.Columns.Add(new DataGridViewTextBoxColumn
+            DGV_Assemblies.Columns.Add(new DataGridViewTextBoxColumn
             {
                 HeaderText = "ParentId",
                 DataPropertyName = "ParentId",
@@ -146,22 +146,22 @@ namespace Prj_Copy_Part
                 DataPropertyName = "Rename"
             };
 
-            DataGridViewTextBoxColumn NewNameName = new DataGridViewTextBoxColumn()
+            DataGridViewTextBoxColumn NewNameColumn = new DataGridViewTextBoxColumn()
             {
                 HeaderText = "Copy Name",
                 Name = "NewName",
                 Visible = true,
-                Width = (int)(dataGridView1.Width * 0.2),
+                Width = (int)(DGV_Assemblies.Width * 0.2),
                 ReadOnly = false,
                 MaxInputLength = 30,
 
             };
-            DataGridViewTextBoxColumn automcopis = new DataGridViewTextBoxColumn()
+            DataGridViewTextBoxColumn NumberCopyColumn = new DataGridViewTextBoxColumn()
             {
                 HeaderText = "Number of copies",
                 Name = "NumberCopy",
                 Visible = true,
-                Width = (int)(dataGridView1.Width * 0.2),
+                Width = (int)(DGV_Assemblies.Width * 0.2),
                 ReadOnly = false,
                 MaxInputLength = 2
             };
@@ -172,7 +172,7 @@ namespace Prj_Copy_Part
                 HeaderText = "Part",
                 DataPropertyName = "PartName",
                 Name = "PartName",
-                Width = (int)(dataGridView1.Width * 0.2),
+                Width = (int)(DGV_Assemblies.Width * 0.2),
                 ReadOnly = true,
             });
             DGV_Parts.Columns.Add(new DataGridViewTextBoxColumn
@@ -183,8 +183,8 @@ namespace Prj_Copy_Part
                 Width = (int)(DGV_Parts.Width * 0.1),
                 ReadOnly = true,
             });
-            DGV_Parts.Columns.Add(NewNameName);
-            DGV_Parts.Columns.Add(automcopis);
+            DGV_Parts.Columns.Add(NewNameColumn);
+            DGV_Parts.Columns.Add(NumberCopyColumn);
             DGV_Parts.Columns.Add(new DataGridViewTextBoxColumn
             {
                 HeaderText = "Part Number",
@@ -245,7 +245,7 @@ namespace Prj_Copy_Part
         {
             if (e.RowIndex >= 0)
             {
-                dataGridView1.Rows[e.RowIndex].Selected = true;
+                DGV_Assemblies.Rows[e.RowIndex].Selected = true;
                 var senderGrid = (DataGridView)sender;
                 DataGridViewRow row = senderGrid.Rows[e.RowIndex];
                 Image image = row.Cells["image"].Value as Image;
@@ -396,8 +396,8 @@ namespace Prj_Copy_Part
                 var textBox = e.Control as TextBox;
                 if (textBox != null)
                 {
-                    textBox.KeyPress -= new KeyPressEventHandler(TextBox_KeyPress2);
-                    textBox.KeyPress += new KeyPressEventHandler(TextBox_KeyPress);
+                    textBox.KeyPress -= new KeyPressEventHandler(NewName_KeyPress);
+                    textBox.KeyPress += new KeyPressEventHandler(NumberCopy_KeyPress);
                 }
             }
             if (DGV_Parts.CurrentCell.ColumnIndex == DGV_Parts.Columns["NewName"].Index)
@@ -405,13 +405,13 @@ namespace Prj_Copy_Part
                 var textBox = e.Control as TextBox;
                 if (textBox != null)
                 {
-                    textBox.KeyPress -= new KeyPressEventHandler(TextBox_KeyPress);
-                    textBox.KeyPress += new KeyPressEventHandler(TextBox_KeyPress2);
+                    textBox.KeyPress -= new KeyPressEventHandler(NumberCopy_KeyPress);
+                    textBox.KeyPress += new KeyPressEventHandler(NewName_KeyPress);
                 }
             }
         }
 
-        private void TextBox_KeyPress(object sender, KeyPressEventArgs e)
+        private void NumberCopy_KeyPress(object sender, KeyPressEventArgs e)
         {
             if (!char.IsControl(e.KeyChar) && !char.IsDigit(e.KeyChar))
             {
@@ -419,7 +419,7 @@ namespace Prj_Copy_Part
             }
 
         }
-        private void TextBox_KeyPress2(object sender, KeyPressEventArgs e)
+        private void NewName_KeyPress(object sender, KeyPressEventArgs e)
         {
             if (Array.Exists(this.invalidFileNameChars, element => element == e.KeyChar))
             {
@@ -442,9 +442,9 @@ namespace Prj_Copy_Part
 
         private void dataGridView1_SelectionChanged(object sender, EventArgs e)
         {
-            if (dataGridView1.SelectedRows.Count > 0)
+            if (DGV_Assemblies.SelectedRows.Count > 0)
             {
-                Image image = dataGridView1.SelectedRows[0].Cells["image"].Value as Image;
+                Image image = DGV_Assemblies.SelectedRows[0].Cells["image"].Value as Image;
                 showImage(image);
             }
         }
