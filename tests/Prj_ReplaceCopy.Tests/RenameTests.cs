@@ -89,7 +89,7 @@ namespace Prj_ReplaceCopy.Tests
             Dialogs.Find<RadioButton>(_form, "rdbConsecutive").Checked = true;
             foreach (var (type, value, quantity) in new[] { ("String", "P", ""), ("Character", "-", "2"), ("Number", "", "3") })
             {
-                Dialogs.Find<ComboBox>(_form, "comboBox1").Text = type;
+                Dialogs.Find<ComboBox>(_form, "cmbExpressionType").Text = type;
                 Dialogs.Find<TextBox>(_form, "txtValue").Text = value;
                 Dialogs.Find<TextBox>(_form, "txtQuantity").Text = quantity;
                 Dialogs.Find<Button>(_form, "btnAddregularExpression").PerformClick();

@@ -195,16 +195,16 @@ namespace Prj_ReplaceCopy.Helpers
             lst_chilDto = new List<dtos.ClildDto>();
             lst_parentDto = new List<dtos.ParentDto>();
             data = new dtos.Data();
-            FileDescriptorsEnumerator ReferenceFileDescriptorsEnme = assembly.File.ReferencedFileDescriptors;
+            FileDescriptorsEnumerator referencedFileDescriptors = assembly.File.ReferencedFileDescriptors;
 
    
 
-            if (ReferenceFileDescriptorsEnme == null || ReferenceFileDescriptorsEnme.Count == 0)
+            if (referencedFileDescriptors == null || referencedFileDescriptors.Count == 0)
             {
                 return data;
             }
             
-            await RecursiveFileDescriptors(ReferenceFileDescriptorsEnme, assembly, string.Empty ,string.Empty, ProcessFileDescriptor_v2);
+            await RecursiveFileDescriptors(referencedFileDescriptors, assembly, string.Empty ,string.Empty, ProcessFileDescriptor_v2);
 
             data.lst_childrens = lst_chilDto;
             data.lst_parents = lst_parentDto;

@@ -20,8 +20,8 @@ namespace Prj_ReplaceCopy.forms
     /// </summary>
     public partial class frmRename : Form
     {
-        private DataGridView dataGridView1;
-        private DataGridView dataGridView2;
+        private DataGridView dgvAssemblies;
+        private DataGridView dgvParts;
         private PictureBox pictureBox;
         private Button actionButton;
         private Panel controlPanel;
@@ -37,27 +37,27 @@ namespace Prj_ReplaceCopy.forms
         private GroupBox groupBox1;
         private Button btnClose;
         private Button btnRename_parts;
-        private Panel panel1;
+        private Panel pnlAssembliesTitle;
         private Label label5;
-        private Panel panel2;
+        private Panel pnlPartsTitle;
         private Label lblParts;
         private PictureBox pictureBoxLoad;
         private StatusStrip statusStrip1;
         private ToolStripStatusLabel toolStripStatusLabel1;
-        private Panel panel3;
+        private Panel pnlAssembliesFilters;
         private Label label6;
         private TextBox txtname_filter;
         private Label label8;
         private TextBox txtnameParent_assembly_filter;
         private Label label7;
         private TextBox txtPartNumber_assembly_filter;
-        private Panel panel4;
+        private Panel pnlPartsFilters;
         private Label label10;
         private TextBox txtfilter_by_partnumber;
         private Label label11;
         private TextBox txtfilter_by_partName;
         private TextBox txtRegularExpresion;
-        private ComboBox comboBox1;
+        private ComboBox cmbExpressionType;
         private TextBox txtValue;
         private Button btnAddregularExpression;
         private TextBox txtQuantity;
@@ -77,7 +77,7 @@ namespace Prj_ReplaceCopy.forms
         {
             InitializeComponent();
             CreateRenameControls();
-            InitializeCumtomcontrolsRename();
+            InitializeCustomcontrolsRename();
             InitializeFormLayout();
             ArrangeRenameControls();
         }
@@ -108,10 +108,10 @@ namespace Prj_ReplaceCopy.forms
             mainLayout.RowStyles.Add(new RowStyle(SizeType.Percent, 50));       // Lower row takes 50% height
             this.Controls.Add(mainLayout); // Add the TableLayoutPanel to the form
 
-            InitializeCustomDataGridView1(); // Initialize the first DataGridView
+            InitializeAssembliesDataGridView(); // Initialize the first DataGridView
 
             // Add the first DataGridView to the main layout
-            mainLayout.Controls.Add(dataGridView1, 0, 0);
+            mainLayout.Controls.Add(dgvAssemblies, 0, 0);
 
             // Create a panel for the image and button on the right side
             Panel rightTopPanel = new Panel
@@ -151,8 +151,8 @@ namespace Prj_ReplaceCopy.forms
 
             mainLayout.Controls.Add(rightTopPanel, 1, 0); // Add the right top panel to the main layout
 
-            InitializeCustomDataGridView2(); // Initialize the second DataGridView
-            mainLayout.Controls.Add(dataGridView2, 0, 1); // Add the second DataGridView to the main layout
+            InitializePartsDataGridView(); // Initialize the second DataGridView
+            mainLayout.Controls.Add(dgvParts, 0, 1); // Add the second DataGridView to the main layout
 
             // Create a control panel for the right bottom
             controlPanel = new Panel
@@ -168,9 +168,9 @@ namespace Prj_ReplaceCopy.forms
         /// Creates a custom DataGridView object 
         /// that contains several type elements as columns. 
         /// </summary>
-        private void InitializeCustomDataGridView1()
+        private void InitializeAssembliesDataGridView()
         {
-            dataGridView1 = new DataGridView
+            dgvAssemblies = new DataGridView
             {
                 Dock = DockStyle.Fill,
                 ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.DisableResizing,
@@ -183,7 +183,7 @@ namespace Prj_ReplaceCopy.forms
             };
 
             // Header style
-            dataGridView1.ColumnHeadersDefaultCellStyle = new DataGridViewCellStyle
+            dgvAssemblies.ColumnHeadersDefaultCellStyle = new DataGridViewCellStyle
             {
                 BackColor = Color.FromArgb(210, 210, 210),
                 ForeColor = Color.Black,
@@ -192,7 +192,7 @@ namespace Prj_ReplaceCopy.forms
             };
 
             // Cell style
-            dataGridView1.DefaultCellStyle = new DataGridViewCellStyle
+            dgvAssemblies.DefaultCellStyle = new DataGridViewCellStyle
             {
                 BackColor = Color.White,
                 ForeColor = Color.Black,
@@ -214,7 +214,7 @@ namespace Prj_ReplaceCopy.forms
             DataGridViewCheckBoxColumn chk_EqualCNtoPN = new DataGridViewCheckBoxColumn
             {
                 HeaderText = "Rename part Number as assembly name",
-                Width = (int)(dataGridView1.Width * 0.1), // 10% of the total width
+                Width = (int)(dgvAssemblies.Width * 0.1), // 10% of the total width
                 Name = "EqualCNtoPN",
                 DataPropertyName = "EqualPartNumber"
             };
@@ -225,7 +225,7 @@ namespace Prj_ReplaceCopy.forms
                 Name = "AssemblyName",
                 DataPropertyName = "AssemblyName",
                 Visible = true,
-                Width = (int)(dataGridView1.Width * 0.15),
+                Width = (int)(dgvAssemblies.Width * 0.15),
                 ReadOnly = true,
                 MaxInputLength = 30
             };
@@ -236,46 +236,46 @@ namespace Prj_ReplaceCopy.forms
                 HeaderText = "New Name",
                 Name = "NewName",
                 Visible = true,
-                Width = (int)(dataGridView1.Width * 0.2),
+                Width = (int)(dgvAssemblies.Width * 0.2),
                 ReadOnly = false,
                 MaxInputLength = 30
             };
 
-            DataGridViewTextBoxColumn clmnIioComponentNumber = new DataGridViewTextBoxColumn
+            DataGridViewTextBoxColumn clmnComponentNumber = new DataGridViewTextBoxColumn
             {
                 HeaderText = "Part Number",
                 Name = "ComponentNumber",
                 DataPropertyName = "ComponentNumber",
                 Visible = true,
-                Width = (int)(dataGridView1.Width * 0.15),
+                Width = (int)(dgvAssemblies.Width * 0.15),
                 ReadOnly = true,
                 MaxInputLength = 30
             };
 
 
-            DataGridViewTextBoxColumn clmnIioParentName = new DataGridViewTextBoxColumn
+            DataGridViewTextBoxColumn clmnParentName = new DataGridViewTextBoxColumn
             {
                 HeaderText = "Parent",
                 Name = "ParentName",
                 DataPropertyName = "ParentName",
                 Visible = true,
-                Width = (int)(dataGridView1.Width * 0.15),
+                Width = (int)(dgvAssemblies.Width * 0.15),
                 ReadOnly = true,
                 MaxInputLength = 30
             };
 
-            DataGridViewTextBoxColumn clmnIioFullfilename = new DataGridViewTextBoxColumn
+            DataGridViewTextBoxColumn clmnFullfilename = new DataGridViewTextBoxColumn
             {
                 HeaderText = "Location",
                 Name = "FullFileName",
                 DataPropertyName = "FullFileName",
                 Visible = true,
-                Width = (int)(dataGridView1.Width * 0.2),
+                Width = (int)(dgvAssemblies.Width * 0.2),
                 ReadOnly = true,
                 MaxInputLength = 30
             };
 
-            DataGridViewTextBoxColumn clmnIioId = new DataGridViewTextBoxColumn
+            DataGridViewTextBoxColumn clmnId = new DataGridViewTextBoxColumn
             {
                 Name = "AssemblyId",
                 HeaderText = "AssemblyId",
@@ -305,15 +305,15 @@ namespace Prj_ReplaceCopy.forms
                 MaxInputLength = 30
             };
             // Add columns to the DataGridView
-            dataGridView1.Columns.AddRange(
+            dgvAssemblies.Columns.AddRange(
                 renameButtonColumn
                , chk_EqualCNtoPN
                , clmnassembly_name
                , clmnNewName
-               , clmnIioComponentNumber
-               , clmnIioParentName
-               , clmnIioFullfilename
-               , clmnIioId
+               , clmnComponentNumber
+               , clmnParentName
+               , clmnFullfilename
+               , clmnId
                , clmnimage
                , clmparentId);
         }
@@ -322,9 +322,9 @@ namespace Prj_ReplaceCopy.forms
         /// Creates a custom DataGridView object
         ///  that contains several type elements as columns. 
         /// </summary>
-        private void InitializeCustomDataGridView2()
+        private void InitializePartsDataGridView()
         {
-            dataGridView2 = new DataGridView
+            dgvParts = new DataGridView
             {
                 Dock = DockStyle.Fill,
                 ColumnHeadersHeightSizeMode = DataGridViewColumnHeadersHeightSizeMode.DisableResizing,
@@ -337,7 +337,7 @@ namespace Prj_ReplaceCopy.forms
             };
 
             // Header style
-            dataGridView2.ColumnHeadersDefaultCellStyle = new DataGridViewCellStyle
+            dgvParts.ColumnHeadersDefaultCellStyle = new DataGridViewCellStyle
             {
                 BackColor = Color.FromArgb(210, 210, 210),
                 ForeColor = Color.Black,
@@ -346,7 +346,7 @@ namespace Prj_ReplaceCopy.forms
             };
 
             // Cell style
-            dataGridView2.DefaultCellStyle = new DataGridViewCellStyle
+            dgvParts.DefaultCellStyle = new DataGridViewCellStyle
             {
                 BackColor = Color.White,
                 ForeColor = Color.Black,
@@ -358,7 +358,7 @@ namespace Prj_ReplaceCopy.forms
             DataGridViewCheckBoxColumn Rename_part = new DataGridViewCheckBoxColumn
             {
                 HeaderText = "",
-                Width = (int)(dataGridView2.Width * 0.05), // 5% of the total width
+                Width = (int)(dgvParts.Width * 0.05), // 5% of the total width
                 Name = "",
                 DataPropertyName = "Rename",
                 HeaderCell =new Helpers.DatagridViewCheckBoxHeaderCell()
@@ -367,7 +367,7 @@ namespace Prj_ReplaceCopy.forms
             DataGridViewCheckBoxColumn chk_EqualCNtoPN = new DataGridViewCheckBoxColumn
             {
                 HeaderText = "Rename part Number as part name",
-                Width = (int)(dataGridView2.Width * 0.1), // 10% of the total width
+                Width = (int)(dgvParts.Width * 0.1), // 10% of the total width
                 Name = "EqualCNtoPN",
                 DataPropertyName = "EqualPartNumber"
             };
@@ -378,7 +378,7 @@ namespace Prj_ReplaceCopy.forms
                 Name = "PartName",
                 DataPropertyName = "PartName",
                 Visible = true,
-                Width = (int)(dataGridView2.Width * 0.15), // 15% of the total width
+                Width = (int)(dgvParts.Width * 0.15), // 15% of the total width
                 ReadOnly = true,
                 MaxInputLength = 30
             };
@@ -389,46 +389,46 @@ namespace Prj_ReplaceCopy.forms
                 HeaderText = "New Name",
                 Name = "NewName",
                 Visible = true,
-                Width = (int)(dataGridView2.Width * 0.2),// 20% of the total width
+                Width = (int)(dgvParts.Width * 0.2),// 20% of the total width
                 ReadOnly = false,
                 MaxInputLength = 30
             };
 
-            DataGridViewTextBoxColumn clmnIioComponentNumber = new DataGridViewTextBoxColumn
+            DataGridViewTextBoxColumn clmnComponentNumber = new DataGridViewTextBoxColumn
             {
                 HeaderText = "Part Number",
                 Name = "ComponentNumber",
                 DataPropertyName = "ComponentNumber",
                 Visible = true,
-                Width = (int)(dataGridView2.Width * 0.15),// 15% of the total width
+                Width = (int)(dgvParts.Width * 0.15),// 15% of the total width
                 ReadOnly = true,
                 MaxInputLength = 30
             };
 
 
-            DataGridViewTextBoxColumn clmnIioParentName = new DataGridViewTextBoxColumn
+            DataGridViewTextBoxColumn clmnParentName = new DataGridViewTextBoxColumn
             {
                 HeaderText = "Parent",
                 Name = "ParentName",
                 DataPropertyName = "ParentName",
                 Visible = true,
-                Width = (int)(dataGridView2.Width * 0.15),// 15% of the total width
+                Width = (int)(dgvParts.Width * 0.15),// 15% of the total width
                 ReadOnly = true,
                 MaxInputLength = 30
             };
 
-            DataGridViewTextBoxColumn clmnIioFullfilename = new DataGridViewTextBoxColumn
+            DataGridViewTextBoxColumn clmnFullfilename = new DataGridViewTextBoxColumn
             {
                 HeaderText = "Location",
                 Name = "FullFileName",
                 DataPropertyName = "FullFileName",
                 Visible = true,
-                Width = (int)(dataGridView2.Width * 0.2),// 20% of the total width
+                Width = (int)(dgvParts.Width * 0.2),// 20% of the total width
                 ReadOnly = true,
                 MaxInputLength = 30
             };
 
-            DataGridViewTextBoxColumn clmnIioId = new DataGridViewTextBoxColumn
+            DataGridViewTextBoxColumn clmnId = new DataGridViewTextBoxColumn
             {
                 Name = "PartId",
                 HeaderText = "PartId",
@@ -458,20 +458,20 @@ namespace Prj_ReplaceCopy.forms
                 MaxInputLength = 30
             };
             // Add columns to the DataGridView
-            dataGridView2.Columns.AddRange(Rename_part
+            dgvParts.Columns.AddRange(Rename_part
                 ,chk_EqualCNtoPN
                 ,clm_partname
                 ,clmn_partnewname
-                ,clmnIioComponentNumber
-                ,clmnIioParentName
-                ,clmnIioFullfilename
-                , clmnIioId
+                ,clmnComponentNumber
+                ,clmnParentName
+                ,clmnFullfilename
+                , clmnId
                 , clmnimage
                 , clmparentId);
         }
 
 
-        private void InitializeCumtomcontrolsRename()
+        private void InitializeCustomcontrolsRename()
         {
             groupBox_rename.Controls.Add(pnlcustom);
             groupBox_rename.Controls.Add(pnlprefix);
@@ -581,7 +581,7 @@ namespace Prj_ReplaceCopy.forms
             pnlcustom.Controls.Add(btnAddregularExpression);
             pnlcustom.Controls.Add(label9);
             pnlcustom.Controls.Add(txtValue);
-            pnlcustom.Controls.Add(comboBox1);
+            pnlcustom.Controls.Add(cmbExpressionType);
             pnlcustom.Location = new Point(6, 112);
             pnlcustom.Margin = new Padding(3, 4, 3, 4);
             pnlcustom.Name = "pnlcustom";
@@ -676,15 +676,15 @@ namespace Prj_ReplaceCopy.forms
             txtValue.Size = new System.Drawing.Size(235, 27);
             txtValue.TabIndex = 27;
             // 
-            // comboBox1
+            // cmbExpressionType
             // 
-            comboBox1.FormattingEnabled = true;
-            comboBox1.Items.AddRange(new object[] { "Number", "String", "Character" });
-            comboBox1.Location = new Point(111, 40);
-            comboBox1.Margin = new Padding(3, 4, 3, 4);
-            comboBox1.Name = "comboBox1";
-            comboBox1.Size = new System.Drawing.Size(235, 28);
-            comboBox1.TabIndex = 26;
+            cmbExpressionType.FormattingEnabled = true;
+            cmbExpressionType.Items.AddRange(new object[] { "Number", "String", "Character" });
+            cmbExpressionType.Location = new Point(111, 40);
+            cmbExpressionType.Margin = new Padding(3, 4, 3, 4);
+            cmbExpressionType.Name = "cmbExpressionType";
+            cmbExpressionType.Size = new System.Drawing.Size(235, 28);
+            cmbExpressionType.TabIndex = 26;
             // 
             // pnlprefix
             // 
@@ -731,15 +731,15 @@ namespace Prj_ReplaceCopy.forms
             btnRename_parts.Text = "Rename parts";
             btnRename_parts.UseVisualStyleBackColor = false;
             // 
-            // panel1
+            // pnlAssembliesTitle
             // 
-            panel1.BackColor = Color.FromArgb(45, 66, 91);
-            panel1.Controls.Add(label5);
-            panel1.Location = new Point(12, 141);
-            panel1.Margin = new Padding(3, 4, 3, 4);
-            panel1.Name = "panel1";
-            panel1.Size = new System.Drawing.Size(945, 28);
-            panel1.TabIndex = 20;
+            pnlAssembliesTitle.BackColor = Color.FromArgb(45, 66, 91);
+            pnlAssembliesTitle.Controls.Add(label5);
+            pnlAssembliesTitle.Location = new Point(12, 141);
+            pnlAssembliesTitle.Margin = new Padding(3, 4, 3, 4);
+            pnlAssembliesTitle.Name = "pnlAssembliesTitle";
+            pnlAssembliesTitle.Size = new System.Drawing.Size(945, 28);
+            pnlAssembliesTitle.TabIndex = 20;
             // 
             // label5
             // 
@@ -753,15 +753,15 @@ namespace Prj_ReplaceCopy.forms
             label5.TabIndex = 0;
             label5.Text = "Assemblies";
             // 
-            // panel2
+            // pnlPartsTitle
             // 
-            panel2.BackColor = Color.FromArgb(45, 66, 91);
-            panel2.Controls.Add(lblParts);
-            panel2.Location = new Point(12, 484);
-            panel2.Margin = new Padding(3, 4, 3, 4);
-            panel2.Name = "panel2";
-            panel2.Size = new System.Drawing.Size(945, 28);
-            panel2.TabIndex = 21;
+            pnlPartsTitle.BackColor = Color.FromArgb(45, 66, 91);
+            pnlPartsTitle.Controls.Add(lblParts);
+            pnlPartsTitle.Location = new Point(12, 484);
+            pnlPartsTitle.Margin = new Padding(3, 4, 3, 4);
+            pnlPartsTitle.Name = "pnlPartsTitle";
+            pnlPartsTitle.Size = new System.Drawing.Size(945, 28);
+            pnlPartsTitle.TabIndex = 21;
             // 
             // lblParts
             // 
@@ -812,20 +812,20 @@ namespace Prj_ReplaceCopy.forms
             toolStripStatusLabel1.Name = "toolStripStatusLabel1";
             toolStripStatusLabel1.Size = new System.Drawing.Size(0, 16);
             // 
-            // panel3
+            // pnlAssembliesFilters
             // 
-            panel3.BorderStyle = BorderStyle.FixedSingle;
-            panel3.Controls.Add(label8);
-            panel3.Controls.Add(txtnameParent_assembly_filter);
-            panel3.Controls.Add(label7);
-            panel3.Controls.Add(txtPartNumber_assembly_filter);
-            panel3.Controls.Add(label6);
-            panel3.Controls.Add(txtname_filter);
-            panel3.Location = new Point(12, 170);
-            panel3.Margin = new Padding(3, 4, 3, 4);
-            panel3.Name = "panel3";
-            panel3.Size = new System.Drawing.Size(945, 306);
-            panel3.TabIndex = 24;
+            pnlAssembliesFilters.BorderStyle = BorderStyle.FixedSingle;
+            pnlAssembliesFilters.Controls.Add(label8);
+            pnlAssembliesFilters.Controls.Add(txtnameParent_assembly_filter);
+            pnlAssembliesFilters.Controls.Add(label7);
+            pnlAssembliesFilters.Controls.Add(txtPartNumber_assembly_filter);
+            pnlAssembliesFilters.Controls.Add(label6);
+            pnlAssembliesFilters.Controls.Add(txtname_filter);
+            pnlAssembliesFilters.Location = new Point(12, 170);
+            pnlAssembliesFilters.Margin = new Padding(3, 4, 3, 4);
+            pnlAssembliesFilters.Name = "pnlAssembliesFilters";
+            pnlAssembliesFilters.Size = new System.Drawing.Size(945, 306);
+            pnlAssembliesFilters.TabIndex = 24;
             // 
             // label8
             // 
@@ -881,18 +881,18 @@ namespace Prj_ReplaceCopy.forms
             txtname_filter.Size = new System.Drawing.Size(165, 27);
             txtname_filter.TabIndex = 0;
             // 
-            // panel4
+            // pnlPartsFilters
             // 
-            panel4.BorderStyle = BorderStyle.FixedSingle;
-            panel4.Controls.Add(label10);
-            panel4.Controls.Add(txtfilter_by_partnumber);
-            panel4.Controls.Add(label11);
-            panel4.Controls.Add(txtfilter_by_partName);
-            panel4.Location = new Point(12, 513);
-            panel4.Margin = new Padding(3, 4, 3, 4);
-            panel4.Name = "panel4";
-            panel4.Size = new System.Drawing.Size(945, 457);
-            panel4.TabIndex = 25;
+            pnlPartsFilters.BorderStyle = BorderStyle.FixedSingle;
+            pnlPartsFilters.Controls.Add(label10);
+            pnlPartsFilters.Controls.Add(txtfilter_by_partnumber);
+            pnlPartsFilters.Controls.Add(label11);
+            pnlPartsFilters.Controls.Add(txtfilter_by_partName);
+            pnlPartsFilters.Location = new Point(12, 513);
+            pnlPartsFilters.Margin = new Padding(3, 4, 3, 4);
+            pnlPartsFilters.Name = "pnlPartsFilters";
+            pnlPartsFilters.Size = new System.Drawing.Size(945, 457);
+            pnlPartsFilters.TabIndex = 25;
             // 
             // label10
             // 
@@ -938,16 +938,16 @@ namespace Prj_ReplaceCopy.forms
             ClientSize = new System.Drawing.Size(1337, 1055);
             Controls.Add(statusStrip1);
             Controls.Add(pictureBoxLoad);
-            Controls.Add(dataGridView1);
-            Controls.Add(panel2);
-            Controls.Add(panel1);
+            Controls.Add(dgvAssemblies);
+            Controls.Add(pnlPartsTitle);
+            Controls.Add(pnlAssembliesTitle);
             Controls.Add(btnRename_parts);
             Controls.Add(btnClose);
             Controls.Add(groupBox1);
             Controls.Add(pictureBox2);
             Controls.Add(Btn_rename);
-            Controls.Add(panel3);
-            Controls.Add(panel4);
+            Controls.Add(pnlAssembliesFilters);
+            Controls.Add(pnlPartsFilters);
             FormBorderStyle = FormBorderStyle.FixedSingle;
             Margin = new Padding(3, 4, 3, 4);
             MaximizeBox = false;
@@ -960,25 +960,25 @@ namespace Prj_ReplaceCopy.forms
             pnlcustom.PerformLayout();
             pnlprefix.ResumeLayout(false);
             pnlprefix.PerformLayout();
-            panel1.ResumeLayout(false);
-            panel1.PerformLayout();
-            panel2.ResumeLayout(false);
-            panel2.PerformLayout();
+            pnlAssembliesTitle.ResumeLayout(false);
+            pnlAssembliesTitle.PerformLayout();
+            pnlPartsTitle.ResumeLayout(false);
+            pnlPartsTitle.PerformLayout();
             ((System.ComponentModel.ISupportInitialize)pictureBoxLoad).EndInit();
             ((System.ComponentModel.ISupportInitialize)pictureBox2).EndInit();
             statusStrip1.ResumeLayout(false);
             statusStrip1.PerformLayout();
-            panel3.ResumeLayout(false);
-            panel3.PerformLayout();
-            panel4.ResumeLayout(false);
-            panel4.PerformLayout();
+            pnlAssembliesFilters.ResumeLayout(false);
+            pnlAssembliesFilters.PerformLayout();
+            pnlPartsFilters.ResumeLayout(false);
+            pnlPartsFilters.PerformLayout();
             ResumeLayout(false);
             PerformLayout();
         }
     
         private List<DocumentInfo> documents = new List<DocumentInfo>();
 
-        /// <summary>Creates the controls that InitializeCumtomcontrolsRename sets up.</summary>
+        /// <summary>Creates the controls that InitializeCustomcontrolsRename sets up.</summary>
         private void CreateRenameControls()
         {
             groupBox_rename = new GroupBox();
@@ -993,7 +993,7 @@ namespace Prj_ReplaceCopy.forms
             txtRegularExpresion = new TextBox();
             txtValue = new TextBox();
             txtQuantity = new TextBox();
-            comboBox1 = new ComboBox();
+            cmbExpressionType = new ComboBox();
             listview_regexpre = new ListView();
             btnAddregularExpression = new Button();
             btnDeleteRowRegexp = new Button();
@@ -1012,10 +1012,10 @@ namespace Prj_ReplaceCopy.forms
             Btn_rename = new Button();
             btnRename_parts = new Button();
             btnClose = new Button();
-            panel1 = new Panel();
-            panel2 = new Panel();
-            panel3 = new Panel();
-            panel4 = new Panel();
+            pnlAssembliesTitle = new Panel();
+            pnlPartsTitle = new Panel();
+            pnlAssembliesFilters = new Panel();
+            pnlPartsFilters = new Panel();
             txtname_filter = new TextBox();
             txtPartNumber_assembly_filter = new TextBox();
             txtnameParent_assembly_filter = new TextBox();
@@ -1033,9 +1033,9 @@ namespace Prj_ReplaceCopy.forms
         /// </summary>
         private void ArrangeRenameControls()
         {
-            var mainLayout = (TableLayoutPanel)dataGridView1.Parent;
-            mainLayout.Controls.Add(Stack(dataGridView1, panel3, panel1), 0, 0);
-            mainLayout.Controls.Add(Stack(dataGridView2, panel4, panel2), 0, 1);
+            var mainLayout = (TableLayoutPanel)dgvAssemblies.Parent;
+            mainLayout.Controls.Add(Stack(dgvAssemblies, pnlAssembliesFilters, pnlAssembliesTitle), 0, 0);
+            mainLayout.Controls.Add(Stack(dgvParts, pnlPartsFilters, pnlPartsTitle), 0, 1);
             controlPanel.AutoScroll = true;
             groupBox1.Location = new Point(0, 0);
             controlPanel.Controls.Add(groupBox1);
@@ -1050,18 +1050,18 @@ namespace Prj_ReplaceCopy.forms
             listview_regexpre.Columns.Add("Quantity", 80);
             pnlprefix.Enabled = pnlcustom.Enabled = false;
 
-            dataGridView1.AutoGenerateColumns = dataGridView2.AutoGenerateColumns = false;
-            dataGridView1.AllowUserToAddRows = dataGridView2.AllowUserToAddRows = false;
+            dgvAssemblies.AutoGenerateColumns = dgvParts.AutoGenerateColumns = false;
+            dgvAssemblies.AllowUserToAddRows = dgvParts.AllowUserToAddRows = false;
             Load += async (s, e) => await LoadData();
-            dataGridView1.SelectionChanged += (s, e) => { ShowParts(); ShowImage(dataGridView1); };
-            dataGridView2.SelectionChanged += (s, e) => ShowImage(dataGridView2);
-            dataGridView1.CellContentClick += dataGridView1_CellContentClick;
-            foreach (var grid in new[] { dataGridView1, dataGridView2 })
+            dgvAssemblies.SelectionChanged += (s, e) => { ShowParts(); ShowImage(dgvAssemblies); };
+            dgvParts.SelectionChanged += (s, e) => ShowImage(dgvParts);
+            dgvAssemblies.CellContentClick += dgvAssemblies_CellContentClick;
+            foreach (var grid in new[] { dgvAssemblies, dgvParts })
                 grid.CurrentCellDirtyStateChanged += (s, e) => { if (grid.CurrentCell is DataGridViewCheckBoxCell) grid.CommitEdit(DataGridViewDataErrorContexts.Commit); };
-            ((DatagridViewCheckBoxHeaderCell)dataGridView2.Columns[0].HeaderCell).OnCheckBoxClicked += state =>
+            ((DatagridViewCheckBoxHeaderCell)dgvParts.Columns[0].HeaderCell).OnCheckBoxClicked += state =>
             {
-                foreach (DataGridViewRow row in dataGridView2.Rows) ((DocumentInfo)row.DataBoundItem).Rename = state;
-                dataGridView2.Refresh();
+                foreach (DataGridViewRow row in dgvParts.Rows) ((DocumentInfo)row.DataBoundItem).Rename = state;
+                dgvParts.Refresh();
             };
             foreach (var filter in new[] { txtname_filter, txtPartNumber_assembly_filter, txtnameParent_assembly_filter })
                 filter.TextChanged += (s, e) => ShowAssemblies();
@@ -1105,7 +1105,7 @@ namespace Prj_ReplaceCopy.forms
 
         private void ShowAssemblies()
         {
-            dataGridView1.DataSource = documents.Where(d => d.DocumentType == Constants.Assembly_type && Matches(d.AssemblyName, txtname_filter)
+            dgvAssemblies.DataSource = documents.Where(d => d.DocumentType == Constants.Assembly_type && Matches(d.AssemblyName, txtname_filter)
                 && Matches(d.ComponentNumber, txtPartNumber_assembly_filter) && Matches(d.ParentName, txtnameParent_assembly_filter)).ToList();
             ShowParts();
         }
@@ -1113,8 +1113,8 @@ namespace Prj_ReplaceCopy.forms
         /// <summary>The parts the selected assembly references.</summary>
         private void ShowParts()
         {
-            var assembly = dataGridView1.CurrentRow?.DataBoundItem as DocumentInfo;
-            dataGridView2.DataSource = documents.Where(d => d.DocumentType == Constants.Part_type && assembly != null && d.ParentId == assembly.AssemblyId
+            var assembly = dgvAssemblies.CurrentRow?.DataBoundItem as DocumentInfo;
+            dgvParts.DataSource = documents.Where(d => d.DocumentType == Constants.Part_type && assembly != null && d.ParentId == assembly.AssemblyId
                 && Matches(d.PartName, txtfilter_by_partName) && Matches(d.ComponentNumber, txtfilter_by_partnumber)).ToList();
         }
 
@@ -1127,7 +1127,7 @@ namespace Prj_ReplaceCopy.forms
 
         private void btnAddregularExpression_Click(object sender, EventArgs e)
         {
-            var type = comboBox1.Text;
+            var type = cmbExpressionType.Text;
             if (!Enum.TryParse(type, out ReguralOptions option) || (option != ReguralOptions.Number && txtValue.Text.Length == 0)
                 || (txtQuantity.Text.Length > 0 && !int.TryParse(txtQuantity.Text, out _)))
             {
@@ -1157,7 +1157,7 @@ namespace Prj_ReplaceCopy.forms
         {
             var number = StartNumber;
             var renamed = 0;
-            foreach (var row in dataGridView2.Rows.Cast<DataGridViewRow>().Where(r => ((DocumentInfo)r.DataBoundItem).Rename).ToList())
+            foreach (var row in dgvParts.Rows.Cast<DataGridViewRow>().Where(r => ((DocumentInfo)r.DataBoundItem).Rename).ToList())
             {
                 var document = (DocumentInfo)row.DataBoundItem;
                 var name = rdbPrefix.Checked ? (txtprefix.Text.Length > 0 ? txtprefix.Text + Path.GetFileNameWithoutExtension(document.FullFileName) : "")
@@ -1169,10 +1169,10 @@ namespace Prj_ReplaceCopy.forms
             await LoadData();
         }
 
-        private async void dataGridView1_CellContentClick(object sender, DataGridViewCellEventArgs e)
+        private async void dgvAssemblies_CellContentClick(object sender, DataGridViewCellEventArgs e)
         {
-            if (e.RowIndex < 0 || dataGridView1.Columns[e.ColumnIndex].Name != "btnRename") return;
-            var row = dataGridView1.Rows[e.RowIndex];
+            if (e.RowIndex < 0 || dgvAssemblies.Columns[e.ColumnIndex].Name != "btnRename") return;
+            var row = dgvAssemblies.Rows[e.RowIndex];
             var name = Convert.ToString(row.Cells["NewName"].Value)?.Trim();
             if (string.IsNullOrEmpty(name) || !ReplaceCopy((DocumentInfo)row.DataBoundItem, name)) return;
             MessageBox.Show("1 assembly renamed.", "Rename", MessageBoxButtons.OK, MessageBoxIcon.Information);
