@@ -57,7 +57,7 @@ namespace Prj_Make_Thread.helpers
             return sheet?.Replace("[", "").Replace("]", "");
         }
 
-        public List<string> getExcel_Sheets_Names2()
+        public List<string> getExcel_Sheets_Names()
         {
             List<string> lst = new List<string>();
             DataTable worksheets;
@@ -108,7 +108,7 @@ namespace Prj_Make_Thread.helpers
 
 
                 //Obtengo informacion del schema de la tabla, necesario cuando se trata de importar columnas con data object
-                DataTable dtSchema = (DataTable)OledbConn.GetSchema();
+                DataTable dtSchema = OledbConn.GetSchema();
                 MyCommand.TableMappings.Add("Table", sheet);
 
                 //// create DataSet
@@ -162,7 +162,7 @@ namespace Prj_Make_Thread.helpers
 
 
                 //Obtengo informacion del schema de la tabla, necesario cuando se trata de importar columnas con data object
-                DataTable dtSchema = (DataTable)OledbConn.GetSchema();
+                DataTable dtSchema = OledbConn.GetSchema();
                 MyCommand.TableMappings.Add("Table", sheet);
 
                 //// create DataSet

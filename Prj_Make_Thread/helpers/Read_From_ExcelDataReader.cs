@@ -34,7 +34,7 @@ namespace Prj_Make_Thread.helpers
             }
         }
 
-        public List<string> getExcel_Sheets_Names2()
+        public List<string> getExcel_Sheets_Names()
         {
             List<string> lst = new List<string>();
 
@@ -172,15 +172,15 @@ namespace Prj_Make_Thread.helpers
                     {
                         var result = reader.AsDataSet();
 
-                        var sheet2 = result.Tables[sheet];
+                        var sheetTable = result.Tables[sheet];
 
-                        if (sheet2 == null)
+                        if (sheetTable == null)
                         {
                             throw new ArgumentException($"Sheet '{sheet}' not found in the workbook.");
                         }
 
                         // Assuming ds.Tables[0].Rows[0][0].ToString() contains a string separated by spaces
-                        var cellValue = sheet2.Rows[0][0]?.ToString();
+                        var cellValue = sheetTable.Rows[0][0]?.ToString();
                         var values = cellValue?.Split(' ') ?? Array.Empty<string>();
 
                         return values;

@@ -31,7 +31,7 @@ namespace Prj_Make_Thread
             {
                 //gives the major, minor, bugfix, and build version numbers ("major.minor.bugfix.build")
                 string[] values = InventorVerion.DisplayVersion.Split('.');
-                if (Convert.ToDouble(values[0].ToString()) <= 2024)
+                if (Convert.ToDouble(values[0]) <= 2024)
                     return System.IO.Path.Combine(_app.FileOptions.DesignDataPath, "XLS", "en-US", "thread.xls");
                 else
                     return System.IO.Path.Combine(_app.FileOptions.DesignDataPath, "XLS", "en-US", "thread.xlsx");

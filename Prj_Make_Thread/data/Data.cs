@@ -21,7 +21,7 @@ namespace Prj_Make_Thread.data
         public List<string> getTypes()
         {
 
-            return _excel_reader.getExcel_Sheets_Names2();
+            return _excel_reader.getExcel_Sheets_Names();
         }
 
         public string[] getMesure_from_type(string type)

@@ -109,7 +109,7 @@ namespace Prj_Make_Thread.helpers
 
         public static PartFeatureExtentDirectionEnum GetPartFeatureExtentDirection(PartFeature partFeature)
         {
-            PartFeatureExtentDirectionEnum PartFeatureExtentDirectionEnum = PartFeatureExtentDirectionEnum.kPositiveExtentDirection;
+            PartFeatureExtentDirectionEnum defaultDirection = PartFeatureExtentDirectionEnum.kPositiveExtentDirection;
 
             if (partFeature.Type == ObjectTypeEnum.kExtrudeFeatureObject)
             {
@@ -128,22 +128,22 @@ namespace Prj_Make_Thread.helpers
 
             if (partFeature.Type == ObjectTypeEnum.kHoleFeatureObject)
             {
-                HoleFeature extrudeFeature = partFeature as Inventor.HoleFeature;
+                HoleFeature holeFeature = partFeature as Inventor.HoleFeature;
         
-                switch (extrudeFeature.ExtentType)
+                switch (holeFeature.ExtentType)
                 {
                     case PartFeatureExtentEnum.kDistanceExtent:
-                        DistanceExtent dExtent = extrudeFeature.Extent as DistanceExtent;
+                        DistanceExtent dExtent = holeFeature.Extent as DistanceExtent;
                         return (dExtent.Direction);
 
                     default:
                        
-                        return PartFeatureExtentDirectionEnum;
+                        return defaultDirection;
                         
 
                 }
             }
-            return  PartFeatureExtentDirectionEnum;
+            return  defaultDirection;
         }
 
         public static WorkPlane CreateWorkPlane(WorkAxis workAxis, PartComponentDefinition oComDef)
