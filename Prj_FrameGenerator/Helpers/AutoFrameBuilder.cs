@@ -111,8 +111,7 @@ namespace Prj_FrameGenerator.Helpers
             matrix.Cell[3, 4] = start.Z;
 
             // Insert into document
-            var memberName = asmDoc.ComponentDefinition.Occurrences.Add((string)((dynamic)frame).FileName, matrix).Name;
-            return memberName;
+            return asmDoc.ComponentDefinition.Occurrences.Add((string)((dynamic)frame).FileName, matrix).Name;
         }
 
         private void TrimConnections()
@@ -130,9 +129,7 @@ namespace Prj_FrameGenerator.Helpers
                 json = reader.ReadToEnd();
             }
 
-            var field = JsonConvert.DeserializeObject<List<FrameMember>>(json);
-
-            return field;
+            return JsonConvert.DeserializeObject<List<FrameMember>>(json);
         }
 
         public List<FrameMember> LoadFromExcel(string path)
