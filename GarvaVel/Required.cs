@@ -23,7 +23,7 @@ namespace GarvaVel
             get
             {
                 var displayVersion = InventorVerion.DisplayVersion.Split('.');
-                return "C:\\Users\\Public\\Documents\\Autodesk\\Inventor " + displayVersion[0].ToString() + "\\Design Data\\XLS\\en-US\\thread.xls";
+                return "C:\\Users\\Public\\Documents\\Autodesk\\Inventor " + displayVersion[0] + "\\Design Data\\XLS\\en-US\\thread.xls";
             }
         }
         public static string PathJsonConfig
@@ -37,8 +37,7 @@ namespace GarvaVel
                 else
                 {
                     var displayVersion = InventorVerion.DisplayVersion.Split('.');
-                    var path = Properties.Resources.PathConfiAutoSavePRD.Replace("version", displayVersion[0].ToString());
-                    return path;
+                    return Properties.Resources.PathConfiAutoSavePRD.Replace("version", displayVersion[0]);
                 }
             }
         }

@@ -339,7 +339,7 @@ namespace GarvaVel
         private void InitializeComponent()
         {
             System.ComponentModel.ComponentResourceManager resources = new System.ComponentModel.ComponentResourceManager(typeof(FrmConfig));
-            groupBox1 = new GroupBox();
+            groupBox_enable = new GroupBox();
             chkEnableAutoSave = new CheckBox();
             chk_enable_long_time = new CheckBox();
             btn_cancel = new Button();
@@ -355,13 +355,13 @@ namespace GarvaVel
             btn_browse_long = new Button();
             chk_docLocation_long = new CheckBox();
             txt_path_location_long = new TextBox();
-            label1 = new Label();
+            lbl_location_long = new Label();
             cbx_every_unit_long = new ComboBox();
-            label2 = new Label();
-            groupBox5 = new GroupBox();
+            lbl_every_long = new Label();
+            groupBox_document = new GroupBox();
             rdb_allDocument = new RadioButton();
             rdb_currentDocument = new RadioButton();
-            groupBox3 = new GroupBox();
+            groupBox_shorttime = new GroupBox();
             ndw_remove_older_short = new NumericUpDown();
             ndw_versions_keep_short = new NumericUpDown();
             numericUpDown_short = new NumericUpDown();
@@ -372,32 +372,32 @@ namespace GarvaVel
             btn_browse = new Button();
             chk_docLocation_short = new CheckBox();
             txt_path_location_short = new TextBox();
-            label3 = new Label();
+            lbl_location_short = new Label();
             cbx_every_unit_short = new ComboBox();
-            LblLongTime = new Label();
+            lbl_every_short = new Label();
             lblDocumentType = new Label();
             Chk_DocumentType = new CheckedListBox();
-            groupBox1.SuspendLayout();
+            groupBox_enable.SuspendLayout();
             groupBox_longtime.SuspendLayout();
             ((System.ComponentModel.ISupportInitialize)ndw_remove_older_long).BeginInit();
             ((System.ComponentModel.ISupportInitialize)ndw_versions_keep_long).BeginInit();
             ((System.ComponentModel.ISupportInitialize)numericUpDown_long).BeginInit();
-            groupBox5.SuspendLayout();
-            groupBox3.SuspendLayout();
+            groupBox_document.SuspendLayout();
+            groupBox_shorttime.SuspendLayout();
             ((System.ComponentModel.ISupportInitialize)ndw_remove_older_short).BeginInit();
             ((System.ComponentModel.ISupportInitialize)ndw_versions_keep_short).BeginInit();
             ((System.ComponentModel.ISupportInitialize)numericUpDown_short).BeginInit();
             SuspendLayout();
             // 
-            // groupBox1
+            // groupBox_enable
             // 
-            groupBox1.Controls.Add(chkEnableAutoSave);
-            groupBox1.Controls.Add(chk_enable_long_time);
-            groupBox1.Location = new System.Drawing.Point(12, 12);
-            groupBox1.Name = "groupBox1";
-            groupBox1.Size = new System.Drawing.Size(452, 49);
-            groupBox1.TabIndex = 0;
-            groupBox1.TabStop = false;
+            groupBox_enable.Controls.Add(chkEnableAutoSave);
+            groupBox_enable.Controls.Add(chk_enable_long_time);
+            groupBox_enable.Location = new System.Drawing.Point(12, 12);
+            groupBox_enable.Name = "groupBox_enable";
+            groupBox_enable.Size = new System.Drawing.Size(452, 49);
+            groupBox_enable.TabIndex = 0;
+            groupBox_enable.TabStop = false;
             // 
             // chkEnableAutoSave
             // 
@@ -460,9 +460,9 @@ namespace GarvaVel
             groupBox_longtime.Controls.Add(btn_browse_long);
             groupBox_longtime.Controls.Add(chk_docLocation_long);
             groupBox_longtime.Controls.Add(txt_path_location_long);
-            groupBox_longtime.Controls.Add(label1);
+            groupBox_longtime.Controls.Add(lbl_location_long);
             groupBox_longtime.Controls.Add(cbx_every_unit_long);
-            groupBox_longtime.Controls.Add(label2);
+            groupBox_longtime.Controls.Add(lbl_every_long);
             groupBox_longtime.Font = new System.Drawing.Font("Microsoft Sans Serif", 7.8F, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, 0);
             groupBox_longtime.ForeColor = System.Drawing.SystemColors.ControlText;
             groupBox_longtime.Location = new System.Drawing.Point(12, 414);
@@ -563,15 +563,15 @@ namespace GarvaVel
             txt_path_location_long.Size = new System.Drawing.Size(258, 22);
             txt_path_location_long.TabIndex = 9;
             // 
-            // label1
+            // lbl_location_long
             // 
-            label1.AutoSize = true;
-            label1.Font = new System.Drawing.Font("Microsoft Sans Serif", 7.8F, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, 0);
-            label1.Location = new System.Drawing.Point(6, 98);
-            label1.Name = "label1";
-            label1.Size = new System.Drawing.Size(103, 16);
-            label1.TabIndex = 8;
-            label1.Text = "Another location";
+            lbl_location_long.AutoSize = true;
+            lbl_location_long.Font = new System.Drawing.Font("Microsoft Sans Serif", 7.8F, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, 0);
+            lbl_location_long.Location = new System.Drawing.Point(6, 98);
+            lbl_location_long.Name = "lbl_location_long";
+            lbl_location_long.Size = new System.Drawing.Size(103, 16);
+            lbl_location_long.TabIndex = 8;
+            lbl_location_long.Text = "Another location";
             // 
             // cbx_every_unit_long
             // 
@@ -581,27 +581,27 @@ namespace GarvaVel
             cbx_every_unit_long.Size = new System.Drawing.Size(182, 24);
             cbx_every_unit_long.TabIndex = 5;
             // 
-            // label2
+            // lbl_every_long
             // 
-            label2.AutoSize = true;
-            label2.Font = new System.Drawing.Font("Microsoft Sans Serif", 7.8F, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, 0);
-            label2.Location = new System.Drawing.Point(6, 37);
-            label2.Name = "label2";
-            label2.Size = new System.Drawing.Size(42, 16);
-            label2.TabIndex = 5;
-            label2.Text = "Every";
+            lbl_every_long.AutoSize = true;
+            lbl_every_long.Font = new System.Drawing.Font("Microsoft Sans Serif", 7.8F, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, 0);
+            lbl_every_long.Location = new System.Drawing.Point(6, 37);
+            lbl_every_long.Name = "lbl_every_long";
+            lbl_every_long.Size = new System.Drawing.Size(42, 16);
+            lbl_every_long.TabIndex = 5;
+            lbl_every_long.Text = "Every";
             // 
-            // groupBox5
+            // groupBox_document
             // 
-            groupBox5.Controls.Add(rdb_allDocument);
-            groupBox5.Controls.Add(rdb_currentDocument);
-            groupBox5.Font = new System.Drawing.Font("Microsoft Sans Serif", 7.8F, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, 0);
-            groupBox5.Location = new System.Drawing.Point(232, 76);
-            groupBox5.Name = "groupBox5";
-            groupBox5.Size = new System.Drawing.Size(230, 102);
-            groupBox5.TabIndex = 24;
-            groupBox5.TabStop = false;
-            groupBox5.Text = "Document to save";
+            groupBox_document.Controls.Add(rdb_allDocument);
+            groupBox_document.Controls.Add(rdb_currentDocument);
+            groupBox_document.Font = new System.Drawing.Font("Microsoft Sans Serif", 7.8F, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, 0);
+            groupBox_document.Location = new System.Drawing.Point(232, 76);
+            groupBox_document.Name = "groupBox_document";
+            groupBox_document.Size = new System.Drawing.Size(230, 102);
+            groupBox_document.TabIndex = 24;
+            groupBox_document.TabStop = false;
+            groupBox_document.Text = "Document to save";
             // 
             // rdb_allDocument
             // 
@@ -625,29 +625,29 @@ namespace GarvaVel
             rdb_currentDocument.Text = "Active document";
             rdb_currentDocument.UseVisualStyleBackColor = true;
             // 
-            // groupBox3
+            // groupBox_shorttime
             // 
-            groupBox3.Controls.Add(ndw_remove_older_short);
-            groupBox3.Controls.Add(ndw_versions_keep_short);
-            groupBox3.Controls.Add(numericUpDown_short);
-            groupBox3.Controls.Add(rdb_keep_versions_all_short);
-            groupBox3.Controls.Add(rdb_remove_files_short);
-            groupBox3.Controls.Add(rdb_version_keep_short);
-            groupBox3.Controls.Add(cbx_remove_unit_short);
-            groupBox3.Controls.Add(btn_browse);
-            groupBox3.Controls.Add(chk_docLocation_short);
-            groupBox3.Controls.Add(txt_path_location_short);
-            groupBox3.Controls.Add(label3);
-            groupBox3.Controls.Add(cbx_every_unit_short);
-            groupBox3.Controls.Add(LblLongTime);
-            groupBox3.Font = new System.Drawing.Font("Microsoft Sans Serif", 7.8F, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, 0);
-            groupBox3.ForeColor = System.Drawing.SystemColors.ControlText;
-            groupBox3.Location = new System.Drawing.Point(12, 184);
-            groupBox3.Name = "groupBox3";
-            groupBox3.Size = new System.Drawing.Size(450, 212);
-            groupBox3.TabIndex = 23;
-            groupBox3.TabStop = false;
-            groupBox3.Text = "Setting to save short time";
+            groupBox_shorttime.Controls.Add(ndw_remove_older_short);
+            groupBox_shorttime.Controls.Add(ndw_versions_keep_short);
+            groupBox_shorttime.Controls.Add(numericUpDown_short);
+            groupBox_shorttime.Controls.Add(rdb_keep_versions_all_short);
+            groupBox_shorttime.Controls.Add(rdb_remove_files_short);
+            groupBox_shorttime.Controls.Add(rdb_version_keep_short);
+            groupBox_shorttime.Controls.Add(cbx_remove_unit_short);
+            groupBox_shorttime.Controls.Add(btn_browse);
+            groupBox_shorttime.Controls.Add(chk_docLocation_short);
+            groupBox_shorttime.Controls.Add(txt_path_location_short);
+            groupBox_shorttime.Controls.Add(lbl_location_short);
+            groupBox_shorttime.Controls.Add(cbx_every_unit_short);
+            groupBox_shorttime.Controls.Add(lbl_every_short);
+            groupBox_shorttime.Font = new System.Drawing.Font("Microsoft Sans Serif", 7.8F, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, 0);
+            groupBox_shorttime.ForeColor = System.Drawing.SystemColors.ControlText;
+            groupBox_shorttime.Location = new System.Drawing.Point(12, 184);
+            groupBox_shorttime.Name = "groupBox_shorttime";
+            groupBox_shorttime.Size = new System.Drawing.Size(450, 212);
+            groupBox_shorttime.TabIndex = 23;
+            groupBox_shorttime.TabStop = false;
+            groupBox_shorttime.Text = "Setting to save short time";
             // 
             // ndw_remove_older_short
             // 
@@ -740,15 +740,15 @@ namespace GarvaVel
             txt_path_location_short.Size = new System.Drawing.Size(252, 22);
             txt_path_location_short.TabIndex = 9;
             // 
-            // label3
+            // lbl_location_short
             // 
-            label3.AutoSize = true;
-            label3.Font = new System.Drawing.Font("Microsoft Sans Serif", 7.8F, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, 0);
-            label3.Location = new System.Drawing.Point(6, 94);
-            label3.Name = "label3";
-            label3.Size = new System.Drawing.Size(103, 16);
-            label3.TabIndex = 8;
-            label3.Text = "Another location";
+            lbl_location_short.AutoSize = true;
+            lbl_location_short.Font = new System.Drawing.Font("Microsoft Sans Serif", 7.8F, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, 0);
+            lbl_location_short.Location = new System.Drawing.Point(6, 94);
+            lbl_location_short.Name = "lbl_location_short";
+            lbl_location_short.Size = new System.Drawing.Size(103, 16);
+            lbl_location_short.TabIndex = 8;
+            lbl_location_short.Text = "Another location";
             // 
             // cbx_every_unit_short
             // 
@@ -758,15 +758,15 @@ namespace GarvaVel
             cbx_every_unit_short.Size = new System.Drawing.Size(182, 24);
             cbx_every_unit_short.TabIndex = 5;
             // 
-            // LblLongTime
+            // lbl_every_short
             // 
-            LblLongTime.AutoSize = true;
-            LblLongTime.Font = new System.Drawing.Font("Microsoft Sans Serif", 7.8F, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, 0);
-            LblLongTime.Location = new System.Drawing.Point(6, 37);
-            LblLongTime.Name = "LblLongTime";
-            LblLongTime.Size = new System.Drawing.Size(42, 16);
-            LblLongTime.TabIndex = 5;
-            LblLongTime.Text = "Every";
+            lbl_every_short.AutoSize = true;
+            lbl_every_short.Font = new System.Drawing.Font("Microsoft Sans Serif", 7.8F, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, 0);
+            lbl_every_short.Location = new System.Drawing.Point(6, 37);
+            lbl_every_short.Name = "lbl_every_short";
+            lbl_every_short.Size = new System.Drawing.Size(42, 16);
+            lbl_every_short.TabIndex = 5;
+            lbl_every_short.Text = "Every";
             // 
             // lblDocumentType
             // 
@@ -795,13 +795,13 @@ namespace GarvaVel
             BackColor = System.Drawing.SystemColors.Control;
             ClientSize = new System.Drawing.Size(474, 683);
             Controls.Add(groupBox_longtime);
-            Controls.Add(groupBox5);
-            Controls.Add(groupBox3);
+            Controls.Add(groupBox_document);
+            Controls.Add(groupBox_shorttime);
             Controls.Add(lblDocumentType);
             Controls.Add(Chk_DocumentType);
             Controls.Add(btnOk);
             Controls.Add(btn_cancel);
-            Controls.Add(groupBox1);
+            Controls.Add(groupBox_enable);
             FormBorderStyle = FormBorderStyle.FixedSingle;
             Icon = (System.Drawing.Icon)resources.GetObject("$this.Icon");
             MaximizeBox = false;
@@ -810,17 +810,17 @@ namespace GarvaVel
             Text = "Autosave Settings";
             FormClosed += new FormClosedEventHandler(FrmConfig_FormClosed);
             Load += new EventHandler(FrmConfig_Load);
-            groupBox1.ResumeLayout(false);
-            groupBox1.PerformLayout();
+            groupBox_enable.ResumeLayout(false);
+            groupBox_enable.PerformLayout();
             groupBox_longtime.ResumeLayout(false);
             groupBox_longtime.PerformLayout();
             ((System.ComponentModel.ISupportInitialize)ndw_remove_older_long).EndInit();
             ((System.ComponentModel.ISupportInitialize)ndw_versions_keep_long).EndInit();
             ((System.ComponentModel.ISupportInitialize)numericUpDown_long).EndInit();
-            groupBox5.ResumeLayout(false);
-            groupBox5.PerformLayout();
-            groupBox3.ResumeLayout(false);
-            groupBox3.PerformLayout();
+            groupBox_document.ResumeLayout(false);
+            groupBox_document.PerformLayout();
+            groupBox_shorttime.ResumeLayout(false);
+            groupBox_shorttime.PerformLayout();
             ((System.ComponentModel.ISupportInitialize)ndw_remove_older_short).EndInit();
             ((System.ComponentModel.ISupportInitialize)ndw_versions_keep_short).EndInit();
             ((System.ComponentModel.ISupportInitialize)numericUpDown_short).EndInit();
@@ -828,7 +828,7 @@ namespace GarvaVel
             PerformLayout();
         }
 
-        private GroupBox groupBox1;
+        private GroupBox groupBox_enable;
         private CheckBox chkEnableAutoSave;
         private Button btn_cancel;
         private Button btnOk;
@@ -844,13 +844,13 @@ namespace GarvaVel
         private Button btn_browse_long;
         private CheckBox chk_docLocation_long;
         private TextBox txt_path_location_long;
-        private Label label1;
+        private Label lbl_location_long;
         private ComboBox cbx_every_unit_long;
-        private Label label2;
-        private GroupBox groupBox5;
+        private Label lbl_every_long;
+        private GroupBox groupBox_document;
         private RadioButton rdb_allDocument;
         private RadioButton rdb_currentDocument;
-        private GroupBox groupBox3;
+        private GroupBox groupBox_shorttime;
         private NumericUpDown ndw_remove_older_short;
         private NumericUpDown ndw_versions_keep_short;
         private NumericUpDown numericUpDown_short;
@@ -861,9 +861,9 @@ namespace GarvaVel
         private Button btn_browse;
         private CheckBox chk_docLocation_short;
         private TextBox txt_path_location_short;
-        private Label label3;
+        private Label lbl_location_short;
         private ComboBox cbx_every_unit_short;
-        private Label LblLongTime;
+        private Label lbl_every_short;
         private Label lblDocumentType;
         private CheckedListBox Chk_DocumentType;
     }
