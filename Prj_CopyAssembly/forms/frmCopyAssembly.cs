@@ -106,7 +106,7 @@ namespace Prj_CopyAssembly.forms
 
                     Progress<int> progress = new Progress<int>(SetProgress);
                     customProgressBar.Visible = true;
-                    await Copy4(progress, application.ActiveDocument as AssemblyDocument,
+                    await CopyAssemblyAsync(progress, application.ActiveDocument as AssemblyDocument,
                         txtAsembly_path.Text, folderAssemblies, folderParts);
                     customProgressBar.Visible = false;
 
@@ -165,8 +165,8 @@ namespace Prj_CopyAssembly.forms
             chkSameFolder.Enabled = copiar;
             bool dosCarpetas = copiar && !chkSameFolder.Checked;
 
-            label2.Enabled = dosCarpetas;
-            label3.Enabled = dosCarpetas;
+            lblSubAssembliesDestination.Enabled = dosCarpetas;
+            lblPartsDestination.Enabled = dosCarpetas;
             txtpath_assemblies.Enabled = dosCarpetas;
             txtpath_parts.Enabled = dosCarpetas;
             btnBrowserLocationAssemblies.Enabled = dosCarpetas;
@@ -319,7 +319,7 @@ namespace Prj_CopyAssembly.forms
             txtpath_parts.Text = SelectFolder();
         }
 
-        private async Task Copy4(
+        private async Task CopyAssemblyAsync(
                                  IProgress<int> prog,
                                  AssemblyDocument sourceAssemblyDoc
                                  , string destinationFolderAssembly
@@ -463,7 +463,7 @@ namespace Prj_CopyAssembly.forms
 
             // Update references in the copied assembly
             string sourceAssemblyPath = filePathMap[sourceFilePath];
-            await UpdateReferencesAsync3(sourceAssemblyPath, filePathMap);
+            await UpdateReferencesAsync(sourceAssemblyPath, filePathMap);
 
             // Update progress
             UpdateProgress(progressInfo, prog);
@@ -517,7 +517,7 @@ namespace Prj_CopyAssembly.forms
             });
         }
 
-        private async Task UpdateReferencesAsync3(
+        private async Task UpdateReferencesAsync(
         string assemblyPath,
         Dictionary<string, string> filePathMap)
         {
@@ -541,7 +541,7 @@ namespace Prj_CopyAssembly.forms
                     if (occurrence.DefinitionDocumentType == DocumentTypeEnum.kAssemblyDocumentObject)
                     {
                         // Recursively update references for sub-assemblies
-                        await UpdateReferencesAsync3(filePathMap[docFullName], filePathMap);
+                        await UpdateReferencesAsync(filePathMap[docFullName], filePathMap);
 
                     }
 

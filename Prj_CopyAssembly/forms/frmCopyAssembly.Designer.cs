@@ -35,10 +35,10 @@ namespace Prj_CopyAssembly.forms
             this.btnclose = new System.Windows.Forms.Button();
             this.txtAsembly_path = new System.Windows.Forms.TextBox();
             this.txtpath_parts = new System.Windows.Forms.TextBox();
-            this.label3 = new System.Windows.Forms.Label();
+            this.lblPartsDestination = new System.Windows.Forms.Label();
             this.txtpath_assemblies = new System.Windows.Forms.TextBox();
             this.btnBrowserLocationParts = new System.Windows.Forms.Button();
-            this.label2 = new System.Windows.Forms.Label();
+            this.lblSubAssembliesDestination = new System.Windows.Forms.Label();
             this.lblLocation = new System.Windows.Forms.Label();
             this.btnBrowserLocationAssemblies = new System.Windows.Forms.Button();
             this.btnCopy = new System.Windows.Forms.Button();
@@ -47,13 +47,13 @@ namespace Prj_CopyAssembly.forms
             this.txtSourceAssembly = new System.Windows.Forms.TextBox();
             this.chkSameFolder = new System.Windows.Forms.CheckBox();
             this.btnSelectPath = new System.Windows.Forms.Button();
-            this.panel2 = new System.Windows.Forms.Panel();
-            this.label1 = new System.Windows.Forms.Label();
+            this.panelReferencedElementsTitle = new System.Windows.Forms.Panel();
+            this.lblReferencedElements = new System.Windows.Forms.Label();
             this.DGV_components = new System.Windows.Forms.DataGridView();
             this.pictureBoxLoad = new System.Windows.Forms.PictureBox();
             this.backgroundWorker1 = new System.ComponentModel.BackgroundWorker();
             this.grbLocation.SuspendLayout();
-            this.panel2.SuspendLayout();
+            this.panelReferencedElementsTitle.SuspendLayout();
             ((System.ComponentModel.ISupportInitialize)(this.DGV_components)).BeginInit();
             ((System.ComponentModel.ISupportInitialize)(this.pictureBoxLoad)).BeginInit();
             this.SuspendLayout();
@@ -91,10 +91,10 @@ namespace Prj_CopyAssembly.forms
             this.grbLocation.Controls.Add(this.btnclose);
             this.grbLocation.Controls.Add(this.txtAsembly_path);
             this.grbLocation.Controls.Add(this.txtpath_parts);
-            this.grbLocation.Controls.Add(this.label3);
+            this.grbLocation.Controls.Add(this.lblPartsDestination);
             this.grbLocation.Controls.Add(this.txtpath_assemblies);
             this.grbLocation.Controls.Add(this.btnBrowserLocationParts);
-            this.grbLocation.Controls.Add(this.label2);
+            this.grbLocation.Controls.Add(this.lblSubAssembliesDestination);
             this.grbLocation.Controls.Add(this.lblLocation);
             this.grbLocation.Controls.Add(this.btnBrowserLocationAssemblies);
             this.grbLocation.Controls.Add(this.btnCopy);
@@ -144,15 +144,15 @@ namespace Prj_CopyAssembly.forms
             this.txtpath_parts.Size = new System.Drawing.Size(520, 27);
             this.txtpath_parts.TabIndex = 11;
             // 
-            // label3
+            // lblPartsDestination
             // 
-            this.label3.AutoSize = true;
-            this.label3.ForeColor = System.Drawing.SystemColors.ControlText;
-            this.label3.Location = new System.Drawing.Point(12, 208);
-            this.label3.Name = "label3";
-            this.label3.Size = new System.Drawing.Size(98, 20);
-            this.label3.TabIndex = 11;
-            this.label3.Text = "Parts destination";
+            this.lblPartsDestination.AutoSize = true;
+            this.lblPartsDestination.ForeColor = System.Drawing.SystemColors.ControlText;
+            this.lblPartsDestination.Location = new System.Drawing.Point(12, 208);
+            this.lblPartsDestination.Name = "lblPartsDestination";
+            this.lblPartsDestination.Size = new System.Drawing.Size(98, 20);
+            this.lblPartsDestination.TabIndex = 11;
+            this.lblPartsDestination.Text = "Parts destination";
             // 
             // txtpath_assemblies
             // 
@@ -175,15 +175,15 @@ namespace Prj_CopyAssembly.forms
             this.btnBrowserLocationParts.UseVisualStyleBackColor = true;
             this.btnBrowserLocationParts.Click += new System.EventHandler(this.btnBrowserLocationParts_Click);
             // 
-            // label2
+            // lblSubAssembliesDestination
             // 
-            this.label2.AutoSize = true;
-            this.label2.ForeColor = System.Drawing.SystemColors.ControlText;
-            this.label2.Location = new System.Drawing.Point(12, 170);
-            this.label2.Name = "label2";
-            this.label2.Size = new System.Drawing.Size(172, 20);
-            this.label2.TabIndex = 10;
-            this.label2.Text = "Sub-assemblies destination";
+            this.lblSubAssembliesDestination.AutoSize = true;
+            this.lblSubAssembliesDestination.ForeColor = System.Drawing.SystemColors.ControlText;
+            this.lblSubAssembliesDestination.Location = new System.Drawing.Point(12, 170);
+            this.lblSubAssembliesDestination.Name = "lblSubAssembliesDestination";
+            this.lblSubAssembliesDestination.Size = new System.Drawing.Size(172, 20);
+            this.lblSubAssembliesDestination.TabIndex = 10;
+            this.lblSubAssembliesDestination.Text = "Sub-assemblies destination";
             // 
             // lblLocation
             // 
@@ -244,28 +244,28 @@ namespace Prj_CopyAssembly.forms
             this.btnSelectPath.UseVisualStyleBackColor = true;
             this.btnSelectPath.Click += new System.EventHandler(this.btnSelectPath_Click);
             // 
-            // panel2
+            // panelReferencedElementsTitle
             // 
-            this.panel2.BackColor = System.Drawing.SystemColors.Control;
-            this.panel2.Controls.Add(this.label1);
-            this.panel2.Location = new System.Drawing.Point(12, 350);
-            this.panel2.Margin = new System.Windows.Forms.Padding(3, 4, 3, 4);
-            this.panel2.Name = "panel2";
-            this.panel2.Size = new System.Drawing.Size(832, 44);
-            this.panel2.TabIndex = 24;
+            this.panelReferencedElementsTitle.BackColor = System.Drawing.SystemColors.Control;
+            this.panelReferencedElementsTitle.Controls.Add(this.lblReferencedElements);
+            this.panelReferencedElementsTitle.Location = new System.Drawing.Point(12, 350);
+            this.panelReferencedElementsTitle.Margin = new System.Windows.Forms.Padding(3, 4, 3, 4);
+            this.panelReferencedElementsTitle.Name = "panelReferencedElementsTitle";
+            this.panelReferencedElementsTitle.Size = new System.Drawing.Size(832, 44);
+            this.panelReferencedElementsTitle.TabIndex = 24;
             // 
-            // label1
+            // lblReferencedElements
             // 
-            this.label1.AutoSize = true;
-            this.label1.BackColor = System.Drawing.SystemColors.Control;
-            this.label1.Dock = System.Windows.Forms.DockStyle.Bottom;
-            this.label1.Font = new System.Drawing.Font("Microsoft Sans Serif", 10F, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, ((byte)(0)));
-            this.label1.ForeColor = System.Drawing.SystemColors.ControlText;
-            this.label1.Location = new System.Drawing.Point(0, 0);
-            this.label1.Name = "label1";
-            this.label1.Size = new System.Drawing.Size(168, 20);
-            this.label1.TabIndex = 0;
-            this.label1.Text = "Referenced elements";
+            this.lblReferencedElements.AutoSize = true;
+            this.lblReferencedElements.BackColor = System.Drawing.SystemColors.Control;
+            this.lblReferencedElements.Dock = System.Windows.Forms.DockStyle.Bottom;
+            this.lblReferencedElements.Font = new System.Drawing.Font("Microsoft Sans Serif", 10F, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, ((byte)(0)));
+            this.lblReferencedElements.ForeColor = System.Drawing.SystemColors.ControlText;
+            this.lblReferencedElements.Location = new System.Drawing.Point(0, 0);
+            this.lblReferencedElements.Name = "lblReferencedElements";
+            this.lblReferencedElements.Size = new System.Drawing.Size(168, 20);
+            this.lblReferencedElements.TabIndex = 0;
+            this.lblReferencedElements.Text = "Referenced elements";
             // 
             // DGV_components
             // 
@@ -309,7 +309,7 @@ namespace Prj_CopyAssembly.forms
             this.BackColor = System.Drawing.SystemColors.Control;
             this.ClientSize = new System.Drawing.Size(856, 810);
             this.Controls.Add(this.pictureBoxLoad);
-            this.Controls.Add(this.panel2);
+            this.Controls.Add(this.panelReferencedElementsTitle);
             this.Controls.Add(this.DGV_components);
             this.Controls.Add(this.grbLocation);
             this.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle;
@@ -322,8 +322,8 @@ namespace Prj_CopyAssembly.forms
             this.Load += new System.EventHandler(this.frmCopyAssembly_Load);
             this.grbLocation.ResumeLayout(false);
             this.grbLocation.PerformLayout();
-            this.panel2.ResumeLayout(false);
-            this.panel2.PerformLayout();
+            this.panelReferencedElementsTitle.ResumeLayout(false);
+            this.panelReferencedElementsTitle.PerformLayout();
             ((System.ComponentModel.ISupportInitialize)(this.DGV_components)).EndInit();
             ((System.ComponentModel.ISupportInitialize)(this.pictureBoxLoad)).EndInit();
             this.ResumeLayout(false);
@@ -337,8 +337,8 @@ namespace Prj_CopyAssembly.forms
         private System.Windows.Forms.CheckBox chkSameFolder;
         private System.Windows.Forms.Label lblSourceAssembly;
         private System.Windows.Forms.TextBox txtSourceAssembly;
-        private System.Windows.Forms.Panel panel2;
-        private System.Windows.Forms.Label label1;
+        private System.Windows.Forms.Panel panelReferencedElementsTitle;
+        private System.Windows.Forms.Label lblReferencedElements;
         private System.Windows.Forms.DataGridView DGV_components;
         private System.Windows.Forms.Button btnCopy;
         private System.Windows.Forms.Button btnBrowserLocationAssemblies;
@@ -347,8 +347,8 @@ namespace Prj_CopyAssembly.forms
         private System.Windows.Forms.TextBox txtpath_parts;
         private System.Windows.Forms.Label lblLocation;
 
-        private System.Windows.Forms.Label label3;
-        private System.Windows.Forms.Label label2;
+        private System.Windows.Forms.Label lblPartsDestination;
+        private System.Windows.Forms.Label lblSubAssembliesDestination;
         private System.Windows.Forms.TextBox txtAsembly_path;
         private System.Windows.Forms.PictureBox pictureBoxLoad;
         private System.ComponentModel.BackgroundWorker backgroundWorker1;
