@@ -17,7 +17,7 @@ Public Module Globals
             Dim guidAttr As System.Runtime.InteropServices.GuidAttribute
             guidAttr = CType(objAttrs(0), System.Runtime.InteropServices.GuidAttribute)
 
-            clientId = "{" & guidAttr.Value.ToString & "}"
+            clientId = "{" & guidAttr.Value & "}"
         Catch
         End Try
 
