@@ -47,8 +47,8 @@ namespace Prj_ReplaceCopy.Helpers
                     ParentId = string.Empty,
                     ParentName = string.Empty,
                     FullFileName = assembly.FullFileName,
-                    DocumentType = "Assembly",
-                    ComponentNumber = Convert.ToString( GetPropertyValue(assembly,"Design Tracking Properties","Part Number")),
+                    DocumentType = Constants.Assembly_type,
+                    ComponentNumber = Convert.ToString( GetPropertyValue(assembly,Constants.DesignTrackingProperties,Constants.PartNumberProperty)),
                     Document = assembly,
                     image = await PictureConvert.GetPictureFromIPicture(assembly.Thumbnail)
 
@@ -85,7 +85,7 @@ namespace Prj_ReplaceCopy.Helpers
 
                 System.Drawing.Image? image = null;
 
-                stdole.IPictureDisp? pic = GetPropertyValue(document, "Inventor Summary Information", "Thumbnail");
+                stdole.IPictureDisp? pic = GetPropertyValue(document, Constants.InventorSummaryInformationProperties, Constants.ThumbnailProperty);
                 if (pic != null)
                 {
                     image = await PictureConvert.GetPictureFromIPicture(pic);
@@ -103,7 +103,7 @@ namespace Prj_ReplaceCopy.Helpers
                     ParentName = parent.DisplayName,
                     FullFileName = oFD.FullFileName,
                     DocumentType = GetType(oFD.ReferencedFileType),
-                    ComponentNumber = Convert.ToString(GetPropertyValue(document, "Design Tracking Properties", "Part Number")),
+                    ComponentNumber = Convert.ToString(GetPropertyValue(document, Constants.DesignTrackingProperties, Constants.PartNumberProperty)),
                     Document = document,
                     image = image,
                     fileDescriptor = oFD
@@ -126,10 +126,10 @@ namespace Prj_ReplaceCopy.Helpers
         {
             switch (type)
             {
-                case FileTypeEnum.kPartFileType: return "Part";
-                case FileTypeEnum.kAssemblyFileType: return "Assembly";
+                case FileTypeEnum.kPartFileType: return Constants.Part_type;
+                case FileTypeEnum.kAssemblyFileType: return Constants.Assembly_type;
                 case FileTypeEnum.kDrawingFileType: return "Drawing";
-                case FileTypeEnum.kPresentationFileType: return "Assembly";
+                case FileTypeEnum.kPresentationFileType: return Constants.Assembly_type;
                 default: return "Not Found";
             }
         }
@@ -235,12 +235,12 @@ namespace Prj_ReplaceCopy.Helpers
 
                 // Encontrar la propiedad específica en un PropertySet
                 PropertySet? designTrackingProperties = document.PropertySets.OfType<PropertySet>()
-                  .FirstOrDefault(ps => ps.Name == "Design Tracking Properties");
+                  .FirstOrDefault(ps => ps.Name == Constants.DesignTrackingProperties);
 
 
                 var properties = designTrackingProperties.OfType<Property>();
 
-                Property? property = properties.FirstOrDefault(pro => pro.Name == "Part Number");
+                Property? property = properties.FirstOrDefault(pro => pro.Name == Constants.PartNumberProperty);
 
 
                     var image = await PictureConvert.GetPictureFromIPicture(document.Thumbnail);
