@@ -30,7 +30,7 @@ namespace Prj_Copy_Part
             txtfilter_by_partnumber = new System.Windows.Forms.TextBox();
             label11 = new System.Windows.Forms.Label();
             txtfilter_by_partName = new System.Windows.Forms.TextBox();
-            pictureBox2 = new System.Windows.Forms.PictureBox();
+            pictureBoxPreview = new System.Windows.Forms.PictureBox();
             DGV_Assemblies = new System.Windows.Forms.DataGridView();
             tableLayoutPanel1 = new System.Windows.Forms.TableLayoutPanel();
             panel2 = new System.Windows.Forms.Panel();
@@ -44,7 +44,7 @@ namespace Prj_Copy_Part
             panel5 = new System.Windows.Forms.Panel();
             label1 = new System.Windows.Forms.Label();
             ((System.ComponentModel.ISupportInitialize)DGV_Parts).BeginInit();
-            ((System.ComponentModel.ISupportInitialize)pictureBox2).BeginInit();
+            ((System.ComponentModel.ISupportInitialize)pictureBoxPreview).BeginInit();
             ((System.ComponentModel.ISupportInitialize)DGV_Assemblies).BeginInit();
             tableLayoutPanel1.SuspendLayout();
             panel2.SuspendLayout();
@@ -154,16 +154,16 @@ namespace Prj_Copy_Part
             txtfilter_by_partName.TabIndex = 24;
             txtfilter_by_partName.TextChanged += txtfilter_by_partName_TextChanged;
             // 
-            // pictureBox2
+            // pictureBoxPreview
             // 
-            pictureBox2.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle;
-            pictureBox2.Dock = System.Windows.Forms.DockStyle.Fill;
-            pictureBox2.Location = new System.Drawing.Point(0, 0);
-            pictureBox2.Margin = new System.Windows.Forms.Padding(3, 4, 3, 4);
-            pictureBox2.Name = "pictureBox2";
-            pictureBox2.Size = new System.Drawing.Size(186, 179);
-            pictureBox2.TabIndex = 15;
-            pictureBox2.TabStop = false;
+            pictureBoxPreview.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle;
+            pictureBoxPreview.Dock = System.Windows.Forms.DockStyle.Fill;
+            pictureBoxPreview.Location = new System.Drawing.Point(0, 0);
+            pictureBoxPreview.Margin = new System.Windows.Forms.Padding(3, 4, 3, 4);
+            pictureBoxPreview.Name = "pictureBoxPreview";
+            pictureBoxPreview.Size = new System.Drawing.Size(186, 179);
+            pictureBoxPreview.TabIndex = 15;
+            pictureBoxPreview.TabStop = false;
             // 
             // DGV_Assemblies
             // 
@@ -294,7 +294,7 @@ namespace Prj_Copy_Part
             // 
             // panel4
             // 
-            panel4.Controls.Add(pictureBox2);
+            panel4.Controls.Add(pictureBoxPreview);
             panel4.Location = new System.Drawing.Point(699, 3);
             panel4.Name = "panel4";
             panel4.Size = new System.Drawing.Size(186, 179);
@@ -359,7 +359,7 @@ namespace Prj_Copy_Part
             Text = "Copy Part";
             Load += frmCopy_Load;
             ((System.ComponentModel.ISupportInitialize)DGV_Parts).EndInit();
-            ((System.ComponentModel.ISupportInitialize)pictureBox2).EndInit();
+            ((System.ComponentModel.ISupportInitialize)pictureBoxPreview).EndInit();
             ((System.ComponentModel.ISupportInitialize)DGV_Assemblies).EndInit();
             tableLayoutPanel1.ResumeLayout(false);
             panel2.ResumeLayout(false);
@@ -385,7 +385,7 @@ namespace Prj_Copy_Part
         private System.Windows.Forms.Label label11;
         private System.Windows.Forms.TextBox txtfilter_by_partName;
         private System.Windows.Forms.DataGridView DGV_Assemblies;
-        private System.Windows.Forms.PictureBox pictureBox2;
+        private System.Windows.Forms.PictureBox pictureBoxPreview;
         private System.Windows.Forms.TableLayoutPanel tableLayoutPanel1;
         private System.Windows.Forms.Panel panel2;
         private System.Windows.Forms.TableLayoutPanel tableLayoutPanel2;

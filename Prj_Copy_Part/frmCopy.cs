@@ -263,8 +263,8 @@ namespace Prj_Copy_Part
 
         private void showImage(Image image)
         {
-            this.pictureBox2.Image = image;
-            this.pictureBox2.SizeMode = PictureBoxSizeMode.StretchImage;
+            this.pictureBoxPreview.Image = image;
+            this.pictureBoxPreview.SizeMode = PictureBoxSizeMode.StretchImage;
         }
 
         private void Btn_rename_Click(object sender, EventArgs e)
