@@ -27,14 +27,14 @@ namespace Prj_ReplaceCopy.forms
         private Panel controlPanel;
         private GroupBox groupBox_rename;
         private Button Btn_rename;
-        private PictureBox pictureBox2;
+        private PictureBox pictureBoxPreview;
         private TextBox txtprefix;
         private RadioButton rdbPrefix;
         private TextBox txtconsecutive;
         private RadioButton rdbConsecutive;
         private Label label3;
         private RadioButton rdbNone;
-        private GroupBox groupBox1;
+        private GroupBox groupBoxRenameOptions;
         private Button btnClose;
         private Button btnRename_parts;
         private Panel pnlAssembliesTitle;
@@ -480,7 +480,7 @@ namespace Prj_ReplaceCopy.forms
             groupBox_rename.Controls.Add(rdbPrefix);
             groupBox_rename.Location = new System.Drawing.Point(967, 470);
             groupBox_rename.Margin = new System.Windows.Forms.Padding(3, 4, 3, 4);
-            groupBox_rename.Name = "groupBox1";
+            groupBox_rename.Name = "groupBoxRenameOptions";
             groupBox_rename.Padding = new System.Windows.Forms.Padding(3, 4, 3, 4);
             groupBox_rename.Size = new System.Drawing.Size(358, 489);
             groupBox_rename.TabIndex = 11;
@@ -552,21 +552,21 @@ namespace Prj_ReplaceCopy.forms
             rdbNone.Text = "None";
             rdbNone.UseVisualStyleBackColor = true;
             // 
-            // groupBox1
+            // groupBoxRenameOptions
             // 
-            groupBox1.Controls.Add(pnlcustom);
-            groupBox1.Controls.Add(pnlprefix);
-            groupBox1.Controls.Add(rdbNone);
-            groupBox1.Controls.Add(rdbConsecutive);
-            groupBox1.Controls.Add(rdbPrefix);
-            groupBox1.Location = new System.Drawing.Point(967, 470);
-            groupBox1.Margin = new System.Windows.Forms.Padding(3, 4, 3, 4);
-            groupBox1.Name = "groupBox1";
-            groupBox1.Padding = new System.Windows.Forms.Padding(3, 4, 3, 4);
-            groupBox1.Size = new System.Drawing.Size(358, 489);
-            groupBox1.TabIndex = 11;
-            groupBox1.TabStop = false;
-            groupBox1.Text = "Options to rename parts";
+            groupBoxRenameOptions.Controls.Add(pnlcustom);
+            groupBoxRenameOptions.Controls.Add(pnlprefix);
+            groupBoxRenameOptions.Controls.Add(rdbNone);
+            groupBoxRenameOptions.Controls.Add(rdbConsecutive);
+            groupBoxRenameOptions.Controls.Add(rdbPrefix);
+            groupBoxRenameOptions.Location = new System.Drawing.Point(967, 470);
+            groupBoxRenameOptions.Margin = new System.Windows.Forms.Padding(3, 4, 3, 4);
+            groupBoxRenameOptions.Name = "groupBoxRenameOptions";
+            groupBoxRenameOptions.Padding = new System.Windows.Forms.Padding(3, 4, 3, 4);
+            groupBoxRenameOptions.Size = new System.Drawing.Size(358, 489);
+            groupBoxRenameOptions.TabIndex = 11;
+            groupBoxRenameOptions.TabStop = false;
+            groupBoxRenameOptions.Text = "Options to rename parts";
             // 
             // pnlcustom
             // 
@@ -787,15 +787,15 @@ namespace Prj_ReplaceCopy.forms
             pictureBoxLoad.TabIndex = 22;
             pictureBoxLoad.TabStop = false;
             // 
-            // pictureBox2
+            // pictureBoxPreview
             // 
-            pictureBox2.BorderStyle = BorderStyle.FixedSingle;
-            pictureBox2.Location = new Point(963, 141);
-            pictureBox2.Margin = new Padding(3, 4, 3, 4);
-            pictureBox2.Name = "pictureBox2";
-            pictureBox2.Size = new System.Drawing.Size(361, 335);
-            pictureBox2.TabIndex = 10;
-            pictureBox2.TabStop = false;
+            pictureBoxPreview.BorderStyle = BorderStyle.FixedSingle;
+            pictureBoxPreview.Location = new Point(963, 141);
+            pictureBoxPreview.Margin = new Padding(3, 4, 3, 4);
+            pictureBoxPreview.Name = "pictureBoxPreview";
+            pictureBoxPreview.Size = new System.Drawing.Size(361, 335);
+            pictureBoxPreview.TabIndex = 10;
+            pictureBoxPreview.TabStop = false;
             // 
             // statusStrip1
             // 
@@ -943,8 +943,8 @@ namespace Prj_ReplaceCopy.forms
             Controls.Add(pnlAssembliesTitle);
             Controls.Add(btnRename_parts);
             Controls.Add(btnClose);
-            Controls.Add(groupBox1);
-            Controls.Add(pictureBox2);
+            Controls.Add(groupBoxRenameOptions);
+            Controls.Add(pictureBoxPreview);
             Controls.Add(Btn_rename);
             Controls.Add(pnlAssembliesFilters);
             Controls.Add(pnlPartsFilters);
@@ -954,8 +954,8 @@ namespace Prj_ReplaceCopy.forms
             MinimizeBox = false;
             Name = "frmReplaceCopy";
             Text = "Rename part";
-            groupBox1.ResumeLayout(false);
-            groupBox1.PerformLayout();
+            groupBoxRenameOptions.ResumeLayout(false);
+            groupBoxRenameOptions.PerformLayout();
             pnlcustom.ResumeLayout(false);
             pnlcustom.PerformLayout();
             pnlprefix.ResumeLayout(false);
@@ -965,7 +965,7 @@ namespace Prj_ReplaceCopy.forms
             pnlPartsTitle.ResumeLayout(false);
             pnlPartsTitle.PerformLayout();
             ((System.ComponentModel.ISupportInitialize)pictureBoxLoad).EndInit();
-            ((System.ComponentModel.ISupportInitialize)pictureBox2).EndInit();
+            ((System.ComponentModel.ISupportInitialize)pictureBoxPreview).EndInit();
             statusStrip1.ResumeLayout(false);
             statusStrip1.PerformLayout();
             pnlAssembliesFilters.ResumeLayout(false);
@@ -982,7 +982,7 @@ namespace Prj_ReplaceCopy.forms
         private void CreateRenameControls()
         {
             groupBox_rename = new GroupBox();
-            groupBox1 = new GroupBox();
+            groupBoxRenameOptions = new GroupBox();
             pnlprefix = new Panel();
             pnlcustom = new Panel();
             rdbNone = new RadioButton();
@@ -1021,7 +1021,7 @@ namespace Prj_ReplaceCopy.forms
             txtnameParent_assembly_filter = new TextBox();
             txtfilter_by_partName = new TextBox();
             txtfilter_by_partnumber = new TextBox();
-            pictureBox2 = new PictureBox();
+            pictureBoxPreview = new PictureBox();
             pictureBoxLoad = new PictureBox();
             statusStrip1 = new StatusStrip();
             toolStripStatusLabel1 = new ToolStripStatusLabel();
@@ -1037,13 +1037,13 @@ namespace Prj_ReplaceCopy.forms
             mainLayout.Controls.Add(Stack(dgvAssemblies, pnlAssembliesFilters, pnlAssembliesTitle), 0, 0);
             mainLayout.Controls.Add(Stack(dgvParts, pnlPartsFilters, pnlPartsTitle), 0, 1);
             controlPanel.AutoScroll = true;
-            groupBox1.Location = new Point(0, 0);
-            controlPanel.Controls.Add(groupBox1);
-            btnRename_parts.Location = new Point(groupBox1.Right + 10, 20);
-            btnClose.Location = new Point(groupBox1.Right + 10, 60);
+            groupBoxRenameOptions.Location = new Point(0, 0);
+            controlPanel.Controls.Add(groupBoxRenameOptions);
+            btnRename_parts.Location = new Point(groupBoxRenameOptions.Right + 10, 20);
+            btnClose.Location = new Point(groupBoxRenameOptions.Right + 10, 60);
             controlPanel.Controls.AddRange(new Control[] { btnRename_parts, btnClose });
             Btn_rename.Visible = false;
-            pictureBox2.Visible = false;
+            pictureBoxPreview.Visible = false;
             pictureBoxLoad.Visible = false;
             listview_regexpre.Columns.Add("Type", 100);
             listview_regexpre.Columns.Add("Value", 140);
